@@ -1,0 +1,22 @@
+using TORTEZA.FileSystemItems;
+using TORTEZA.FileSystemReader;
+using System.Runtime.CompilerServices;
+
+namespace TORTEZA.NTFSReader
+{
+  /// <summary>
+  /// Returns readers only through IFileSystemReader, so callers need not know the NTFSReader type.
+  /// </summary>
+  public class NTFSReaderFactory : IFileSystemReaderFactory
+  {
+    [MethodImpl(MethodImplOptions.NoInlining)]
+    public override IFileSystemReader CreateInstance(FileSystemReaderParams p_objFileSystemReaderParams)
+    {
+      IFileSystemReader fileSystemReader = null;
+      // Passes the caller's settings unchanged; each call builds a new reader.
+      NTFSReader ntfsReader = new NTFSReader(p_objFileSystemReaderParams);
+      fileSystemReader = ntfsReader;
+      return fileSystemReader;
+    }
+  }
+}
