@@ -2,7 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.Runtime.InteropServices;
 using System.IO;
-using FAT32CommonStructures;
+using static TORTEZA.FAT32Reader.FAT32CommonStructures;
 using log4net;
 using TORTEZA.FileSystemReader;
 using TORTEZA.FileSystemItems;
@@ -581,7 +581,7 @@ namespace TORTEZA.FAT32Reader
 
 
             objInfo = new PartitionInfo();
-            objInfo.FileSystemType = FileSystemType.FAT;
+            objInfo.FileSystemType = FileSystemType.FAT32;
             objInfo.PartitionLabel = "Partition0";
 
             objMem.Position = 32;

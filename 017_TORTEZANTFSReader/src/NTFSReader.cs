@@ -921,7 +921,7 @@ namespace TORTEZA.NTFSReader
 
                      switch (headerType)
                      {
-                        case (int)AttrType.AT_STANDARD_INFORMATION: //standard info attributes
+                        case (int)ATTRIBUTES.STANDARD_INFO: //standard info attributes
                            br1.BaseStream.Position += 0x10;
 
                            //time when file was created.
@@ -937,7 +937,7 @@ namespace TORTEZA.NTFSReader
 
                            break;
 
-                        case (int)AttrType.AT_FILE_NAME:
+                        case (int)ATTRIBUTES.FILE_NAME:
 
                            br1.BaseStream.Position += 0x10;
 
@@ -982,7 +982,7 @@ namespace TORTEZA.NTFSReader
                            }
                            break;
 
-                        case (int)AttrType.AT_DATA: //data
+                        case (int)ATTRIBUTES.DATA: //data
                            // Only the first data attribute fills the size and runs; a later data
                            // stream in the same record is skipped once a size has been set.
                            if ((tmpSysFile.SizeOnDisk == 0) && (tmpSysFile.ActualSize == 0))
@@ -1199,7 +1199,7 @@ namespace TORTEZA.NTFSReader
 
                      switch (headerType)
                      {
-                        case (int)AttrType.AT_STANDARD_INFORMATION: //standard info attributes
+                        case (int)ATTRIBUTES.STANDARD_INFO: //standard info attributes
                            br1.BaseStream.Position += 0x10;
 
                            //time when folder was created.
@@ -1214,7 +1214,7 @@ namespace TORTEZA.NTFSReader
                            tmpSysFolder.LastAccess = DateTime.FromFileTime(br1.ReadInt64());
                            break;
 
-                        case (int)AttrType.AT_FILE_NAME:
+                        case (int)ATTRIBUTES.FILE_NAME:
                            br1.BaseStream.Position += 0x10;
 
                            tmpSysFolder.ParentFolderID = br1.ReadInt32();
@@ -1592,7 +1592,7 @@ namespace TORTEZA.NTFSReader
 
                             nextAttributeSize = m_br__1.ReadInt32();
 
-                            if (nextAttribute == (int)AttrType.AT_FILE_NAME)
+                            if (nextAttribute == (int)ATTRIBUTES.FILE_NAME)
                             {
                                 m_file0.Position += 16;
                                 parentFolderNo = m_br__1.ReadInt32();
