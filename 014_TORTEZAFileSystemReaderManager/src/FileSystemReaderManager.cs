@@ -179,7 +179,7 @@ namespace TORTEZA.FileSystemReaderManager
             try
             {
                 string dllName = Assembly.GetExecutingAssembly().Location;
-                dllName = dllName.Remove(dllName.LastIndexOf("\\") + 1);
+                dllName = dllName.Remove(dllName.LastIndexOf(System.IO.Path.DirectorySeparatorChar) + 1);
                 dllName = dllName + strDllName;
                 assembly = Assembly.LoadFile(dllName);
 
