@@ -27,7 +27,7 @@ namespace TORTEZA.SysMessagingItems
 		/// </summary>
 		public Folder()
 		{
-			m_FolderType = FolderType.NOTE; //default type
+			m_FolderType = FolderType.Note; //default type
 			m_strMailboxName = string.Empty;
 			m_strFolderName = string.Empty;
 			m_parentFolderID = string.Empty;
@@ -40,8 +40,8 @@ namespace TORTEZA.SysMessagingItems
 		public Folder(FolderID p_objFolderID, string p_strMailboxName, 
 						string p_parentFolderID, string p_strFolderName)
 		{
-			// Both constructors start every folder as NOTE; callers set another type afterwards.
-			m_FolderType = FolderType.NOTE;
+			// Both constructors start every folder as Note; callers set another type afterwards.
+			m_FolderType = FolderType.Note;
 			// This constructor leaves m_folderPath null rather than empty, unlike the default
 			// constructor.
 			m_objFolderID = p_objFolderID;
