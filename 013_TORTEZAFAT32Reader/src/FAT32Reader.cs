@@ -1678,7 +1678,7 @@ namespace TORTEZA.FAT32Reader
             {
                 if (p_strPath.Equals(@".\."))
                 {
-                    p_strPath = "Partition0" + Path.DirectorySeparatorChar;
+                    p_strPath = "Partition0\\";
                 }
                 else
                 {
@@ -1686,7 +1686,7 @@ namespace TORTEZA.FAT32Reader
                     {
                         p_strPath = p_strPath.Remove(0, p_strPath.IndexOf(@"\") + 1);
                     }
-                    p_strPath = "Partition0" + Path.DirectorySeparatorChar + p_strPath;
+                    p_strPath = "Partition0\\" + p_strPath;
                 }
             }
             return p_strPath;
@@ -1710,7 +1710,7 @@ namespace TORTEZA.FAT32Reader
                     objFolder = FolderIDToFolderObjMap[p_intParentID];
                     if ((objFolder != null))
                     {
-                        p_strName = objFolder.Name + Path.DirectorySeparatorChar + p_strName;
+                        p_strName = objFolder.Name + '\\' + p_strName;
                     }
                     if ((int)objFolder.ParentFolderID == p_intParentID)
                     {

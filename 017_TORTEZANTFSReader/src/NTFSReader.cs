@@ -1492,7 +1492,7 @@ namespace TORTEZA.NTFSReader
                 // the bare partition label.
                 if (p_strPath.Equals(".\\.")) //if its the root metafile
                 {
-                   p_strPath = "Partition0" + Path.DirectorySeparatorChar;
+                   p_strPath = "Partition0\\";
                 }
                 else
                 {
@@ -1504,7 +1504,7 @@ namespace TORTEZA.NTFSReader
                       p_strPath = p_strPath.Remove(0, p_strPath.IndexOf("\\") + 1);
                    }
 
-                   p_strPath = "Partition0" + Path.DirectorySeparatorChar + p_strPath;
+                   p_strPath = "Partition0\\" + p_strPath;
                 }
             }
             return p_strPath;
@@ -1629,7 +1629,7 @@ namespace TORTEZA.NTFSReader
                                         nameLen *= 2;
                                         unicodeStr = unicode.GetString(m_br__1.ReadBytes(nameLen));
 
-                                        p_strName = unicodeStr + Path.DirectorySeparatorChar + p_strName;
+                                        p_strName = unicodeStr + '\\' + p_strName;
                                         bStatus = true;
                                         // A name of "." marks the root record, so the walk stops
                                         // here and the built path starts with ".\".
