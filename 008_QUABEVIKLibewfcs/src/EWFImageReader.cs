@@ -88,7 +88,7 @@ namespace QUABEVIK.Libewfcs
             {
                 int chunkIndex = (int)(imageAddress / ChunkSize);
                 int localChunkSize = ewfChunkReader.ReadChunk(chunkIndex, tempBytes, 0);
-                int localRead = localChunkSize - bufferOffset;
+                int localRead = Math.Max(0, localChunkSize - bufferOffset);
                 // For example ChunkSize 32768, imageAddress 32868 and count 50: bufferOffset is
                 // 100 and 50 bytes are copied.
                 localRead = localRead > count ? count : localRead;
@@ -203,7 +203,7 @@ namespace QUABEVIK.Libewfcs
             imageSize = (long)lastChunkIndex * ChunkSize + localChunkSize;
 
             Trace.TraceInformation("EWFImageReader.ReadImageSize: lastChunkIndex: {0}, ChunkSize: {1}, last chunk length: {2}, final size: {3}",
-                lastChunkIndex, ChunkSize, tempBytes.Length,  imageSize);
+                lastChunkIndex, ChunkSize, localChunkSize, imageSize);
             
             return imageSize;
         }
