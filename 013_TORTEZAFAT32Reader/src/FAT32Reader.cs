@@ -270,7 +270,7 @@ namespace TORTEZA.FAT32Reader
             List<SysFile> lstRootDirFiles = null;
             List<object> lstFSItems = null;
             SysFile objFile = null;
-            if (FolderToSubObjectsMap.TryGetValue((long)8176, out lstFSItems))
+            if (FolderToSubObjectsMap.TryGetValue(RootDirOffset / BytesPerSector, out lstFSItems))
             {
                 foreach (object objItem in lstFSItems)
                 {
@@ -786,7 +786,7 @@ namespace TORTEZA.FAT32Reader
         /// <param name="p_uintStartClusterNumber">Start Cluster number</param>
         /// <param name="p_lngOldParentID">Old Parent ID</param>
         /// <returns></returns>
-        private bool ReadNode(long p_lngOffset, long p_lngOffsetForRootDirectory, ref uint p_uintStartClusterNumber, long p_lngOldParentID)
+        private bool ReadNode(long p_lngOffset, long p_lngOffsetForRootDirectory, ref uint p_uintStartClusterNumber, long p_lngOldParentID, string p_strLongName = null)
         {
             bool blIsValid = false;
             //handle used to pin the read buffer
@@ -823,9 +823,9 @@ namespace TORTEZA.FAT32Reader
             //Holds a folder id object
             FAT32FolderID objFolderID = null;
 
-            bool blIsLongNameEntry = false;
-            string strTmpFileName = null, strFileName = null;
-            int tmpIntParentFolderOffset = 0;
+            bool blIsLongNameEntry = p_strLongName != null;
+            string strTmpFileName = p_strLongName, strFileName = null;
+            int tmpIntParentFolderOffset = (int)((p_lngOldParentID * BytesPerSector - RootDirOffset) / BytesPerCluster + 2);
 
 
             try
@@ -1035,7 +1035,7 @@ namespace TORTEZA.FAT32Reader
 
                                     strFileName = strFileName.Trim();
                                     if (CalculateFileInfo(out objSysFile, shortEntry, p_lngOffsetForRootDirectory,
-                                        ISTART + (p_lngOffsetForRootDirectory) + (tmpIntParentFolderOffset - 2L) * BytesPerCluster, strFileName, tmpIntParentFolderOffset))
+                                        p_lngOffset + ISTART, strFileName, tmpIntParentFolderOffset))
                                     {
                                         if (objSysFile != null)
                                         {
@@ -1125,7 +1125,7 @@ namespace TORTEZA.FAT32Reader
                         ISTART += 32;
                         if (ISTART >= this.BytesPerCluster)
                         {
-                            uint uintClusterNumberStarCluster = (uint)tmpIntParentFolderOffset;
+                            uint uintClusterNumberStarCluster = (uint)((p_lngOffset - RootDirOffset) / BytesPerCluster + 2);
                             uint uintNewStartCluster = this.CalculateNextClusterNumberFromFAT(ref uintClusterNumberStarCluster);
                             if (IsValidDataCluster(uintNewStartCluster) &&
                                 ((long)m_intDirChainDepth * BytesPerCluster) < MAX_DIRECTORY_BYTES)
@@ -1134,7 +1134,7 @@ namespace TORTEZA.FAT32Reader
                                 DataExceedInNextCluster = true;
 
                                 m_intDirChainDepth++;
-                                ReadNode(lngFATNextOffset, p_lngOffsetForRootDirectory, ref uintNewStartCluster, p_lngOldParentID);
+                                ReadNode(lngFATNextOffset, p_lngOffsetForRootDirectory, ref uintNewStartCluster, p_lngOldParentID, blIsLongNameEntry ? strTmpFileName : null);
                                 m_intDirChainDepth--;
                             }
                         }
@@ -1510,7 +1510,7 @@ namespace TORTEZA.FAT32Reader
                         RootDirFirstCluster = objTmpBinary.ReadInt32();
 
                         BytesPerCluster = BytesPerSector * SectorsPerCluster;
-                        RootDirOffset = ((NoOfReservedSectors + (NoOfFATs * SectorsPerFAT)) * 512);
+                        RootDirOffset = ((NoOfReservedSectors + (NoOfFATs * SectorsPerFAT)) * BytesPerSector);
                     }
                 }
             }
