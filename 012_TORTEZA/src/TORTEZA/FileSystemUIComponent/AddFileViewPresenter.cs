@@ -4,7 +4,7 @@ using System.IO;
 using System.Reflection;
 using System.Windows.Forms;
 using TORTEZA.FileSystemItems;
-using Common;
+using static TORTEZA.FileSystemUIComponent.Common;
 using SysFramework.Tools;
 using SYSLocalLibrary;
 
@@ -436,7 +436,7 @@ namespace TORTEZA.FileSystemUIComponent
                 }
                 else
                 {
-                    PrinoVex.Gadgets.Util.ShowAlert(AppSettings.Company, AppSettings.Product + " " + AppSettings.Version, "Please select input type : File/Folder.", PrinoVex.Gadgets.Choice.Ok, PrinoVex.Gadgets.IconType.Information);
+                    SysUtil.ShowAlert(AppSettings.Company, AppSettings.Product + " " + AppSettings.Version, "Please select input type : File/Folder.", Choice.Ok, IconType.Information);
                 }
             }
             catch (Exception exc)
@@ -464,7 +464,7 @@ namespace TORTEZA.FileSystemUIComponent
         {
             if (!string.IsNullOrEmpty(p_strPath) && !File.Exists(p_strPath))
             {
-                PrinoVex.Gadgets.Util.ShowAlert(AppSettings.Company, AppSettings.Product + " " + AppSettings.Version, "Selected file does not exists.", PrinoVex.Gadgets.Choice.Ok, PrinoVex.Gadgets.IconType.Information);
+                SysUtil.ShowAlert(AppSettings.Company, AppSettings.Product + " " + AppSettings.Version, "Selected file does not exists.", Choice.Ok, IconType.Information);
             }
        }
 

@@ -2,7 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.Reflection;
 using TORTEZA.FileSystemItems;
-using Common;
+using static TORTEZA.FileSystemUIComponent.Common;
 using SysFramework.Tools;
 using SYSLocalLibrary;
 

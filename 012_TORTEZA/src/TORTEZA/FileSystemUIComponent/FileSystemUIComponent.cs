@@ -323,7 +323,6 @@ namespace TORTEZA.FileSystemUIComponent
         private System.Windows.Forms.ToolTip m_objToolTip;
 
         #region ctor()
-        [Obfuscation]
         public FileSystemUIComponent()
         {
             //

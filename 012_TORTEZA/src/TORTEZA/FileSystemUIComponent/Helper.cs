@@ -10,7 +10,7 @@ using SysDataGridViewColumn = System.Windows.Forms.DataGridViewColumn;
 using System.Runtime.InteropServices;
 using System.Collections;
 using System.IO;
-using Common;
+using static TORTEZA.FileSystemUIComponent.Common;
 using TORTEZA.FileSystemUIComponent.View;
 using System.Reflection;
 

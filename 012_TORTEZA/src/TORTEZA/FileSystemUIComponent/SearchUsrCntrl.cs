@@ -401,7 +401,7 @@ namespace TORTEZA.FileSystemUIComponent
                             objParams.FilterType = SearchFilterType.Modified;
                             break;
                         case "LastAccess":
-                            objParams.FilterType = SearchFilterType.LastAccessed;
+                            objParams.FilterType = SearchFilterType.LastAccess;
                             break;
                     }
 

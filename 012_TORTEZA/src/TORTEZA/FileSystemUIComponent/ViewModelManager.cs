@@ -10,12 +10,12 @@ using TORTEZA.FileSystemItems;
 using System.Diagnostics;
 using System.ComponentModel;
 using System.Xml;
-using TORTEZA.Controls.Grid;
 using System.Windows.Forms;
 using System.Reflection;
 
 namespace TORTEZA.FileSystemUIComponent
 {
+    using StorageReaderManager = TORTEZA.StorageReaderManager.StorageReaderManager;
     /// <summary>
     /// Single shared manager that maps reader IDs to open storage readers and routes reader events
     /// to the file system presenter.

@@ -29,28 +29,28 @@ namespace TORTEZA.FileSystemUIComponent.View
         private void InitializeComponent()
         {
             System.ComponentModel.ComponentResourceManager resources = new System.ComponentModel.ComponentResourceManager(typeof(ScanOptionsView));
-            this.sysTableLayoutPanelMain = new GalneVan.Tools.SysTableLayout.SysTableLayoutPanel();
-            this.sysPanelBottom = new GalneVan.Tools.SysPanel.SysPanel();
-            this.sysTableLayoutPanelBottom = new GalneVan.Tools.SysTableLayout.SysTableLayoutPanel();
-            this.sysPanelScanTypeLabel = new GalneVan.Tools.SysPanel.SysPanel();
-            this.sysLabelScanType = new GalneVan.Tools.SysButton.SysLabel();
-            this.sysPanelScanFilterLabel = new GalneVan.Tools.SysPanel.SysPanel();
-            this.sysLabelScanFilter = new GalneVan.Tools.SysButton.SysLabel();
-            this.sysPanelNormalScan = new GalneVan.Tools.SysPanel.SysPanel();
-            this.sysRadioButtonAdvance = new GalneVan.Tools.SysRadioButton.SysRadioButton();
-            this.sysLabelScanDescription = new GalneVan.Tools.SysButton.SysLabel();
-            this.sysRadioButtonNormal = new GalneVan.Tools.SysRadioButton.SysRadioButton();
-            this.sysPanelScanFilters1 = new GalneVan.Tools.SysPanel.SysPanel();
-            this.sysRadioButtonPST = new GalneVan.Tools.SysRadioButton.SysRadioButton();
-            this.sysRadioButtonEDB = new GalneVan.Tools.SysRadioButton.SysRadioButton();
-            this.sysRadioButtonMBOX = new GalneVan.Tools.SysRadioButton.SysRadioButton();
-            this.sysRadioButtonOST = new GalneVan.Tools.SysRadioButton.SysRadioButton();
-            this.sysRadioButtonAll = new GalneVan.Tools.SysRadioButton.SysRadioButton();
-            this.sysPanelBottomRight = new GalneVan.Tools.SysPanel.SysPanel();
-            this.sysButtonOK = new GalneVan.Tools.SysButton.SysButton();
-            this.sysPanelTop = new GalneVan.Tools.SysPanel.SysPanel();
-            this.sysLabelTitle = new GalneVan.Tools.SysButton.SysLabel();
-            this.sysPictureBoxTitle = new GalneVan.Tools.SysPictureBox.SysPictureBox();
+            this.sysTableLayoutPanelMain = new SysFramework.Tools.SysTableLayout.SysTableLayoutPanel();
+            this.sysPanelBottom = new SysFramework.Tools.SysPanel.SysPanel();
+            this.sysTableLayoutPanelBottom = new SysFramework.Tools.SysTableLayout.SysTableLayoutPanel();
+            this.sysPanelScanTypeLabel = new SysFramework.Tools.SysPanel.SysPanel();
+            this.sysLabelScanType = new SysFramework.Tools.SysButton.SysLabel();
+            this.sysPanelScanFilterLabel = new SysFramework.Tools.SysPanel.SysPanel();
+            this.sysLabelScanFilter = new SysFramework.Tools.SysButton.SysLabel();
+            this.sysPanelNormalScan = new SysFramework.Tools.SysPanel.SysPanel();
+            this.sysRadioButtonAdvance = new SysFramework.Tools.SysRadioButton.SysRadioButton();
+            this.sysLabelScanDescription = new SysFramework.Tools.SysButton.SysLabel();
+            this.sysRadioButtonNormal = new SysFramework.Tools.SysRadioButton.SysRadioButton();
+            this.sysPanelScanFilters1 = new SysFramework.Tools.SysPanel.SysPanel();
+            this.sysRadioButtonPST = new SysFramework.Tools.SysRadioButton.SysRadioButton();
+            this.sysRadioButtonEDB = new SysFramework.Tools.SysRadioButton.SysRadioButton();
+            this.sysRadioButtonMBOX = new SysFramework.Tools.SysRadioButton.SysRadioButton();
+            this.sysRadioButtonOST = new SysFramework.Tools.SysRadioButton.SysRadioButton();
+            this.sysRadioButtonAll = new SysFramework.Tools.SysRadioButton.SysRadioButton();
+            this.sysPanelBottomRight = new SysFramework.Tools.SysPanel.SysPanel();
+            this.sysButtonOK = new SysFramework.Tools.SysButton.SysButton();
+            this.sysPanelTop = new SysFramework.Tools.SysPanel.SysPanel();
+            this.sysLabelTitle = new SysFramework.Tools.SysButton.SysLabel();
+            this.sysPictureBoxTitle = new SysFramework.Tools.SysPictureBox.SysPictureBox();
             this.sysTableLayoutPanelMain.SuspendLayout();
             this.sysPanelBottom.SuspendLayout();
             this.sysTableLayoutPanelBottom.SuspendLayout();
@@ -90,7 +90,7 @@ namespace TORTEZA.FileSystemUIComponent.View
             this.sysPanelBottom.Margin = new System.Windows.Forms.Padding(0);
             this.sysPanelBottom.Movable = false;
             this.sysPanelBottom.Name = "sysPanelBottom";
-            this.sysPanelBottom.PanelBorderColor = GalneVan.Tools.SysPanel.SysPanel.MyEnum.Default;
+            this.sysPanelBottom.PanelBorderColor = SysFramework.Tools.SysPanel.SysPanel.MyEnum.Default;
             this.sysPanelBottom.Size = new System.Drawing.Size(554, 165);
             this.sysPanelBottom.TabIndex = 0;
             // 
@@ -125,7 +125,7 @@ namespace TORTEZA.FileSystemUIComponent.View
             this.sysPanelScanTypeLabel.Margin = new System.Windows.Forms.Padding(0);
             this.sysPanelScanTypeLabel.Movable = false;
             this.sysPanelScanTypeLabel.Name = "sysPanelScanTypeLabel";
-            this.sysPanelScanTypeLabel.PanelBorderColor = GalneVan.Tools.SysPanel.SysPanel.MyEnum.Default;
+            this.sysPanelScanTypeLabel.PanelBorderColor = SysFramework.Tools.SysPanel.SysPanel.MyEnum.Default;
             this.sysPanelScanTypeLabel.Size = new System.Drawing.Size(125, 52);
             this.sysPanelScanTypeLabel.TabIndex = 0;
             // 
@@ -150,7 +150,7 @@ namespace TORTEZA.FileSystemUIComponent.View
             this.sysPanelScanFilterLabel.Margin = new System.Windows.Forms.Padding(0);
             this.sysPanelScanFilterLabel.Movable = false;
             this.sysPanelScanFilterLabel.Name = "sysPanelScanFilterLabel";
-            this.sysPanelScanFilterLabel.PanelBorderColor = GalneVan.Tools.SysPanel.SysPanel.MyEnum.Default;
+            this.sysPanelScanFilterLabel.PanelBorderColor = SysFramework.Tools.SysPanel.SysPanel.MyEnum.Default;
             this.sysPanelScanFilterLabel.Size = new System.Drawing.Size(125, 76);
             this.sysPanelScanFilterLabel.TabIndex = 1;
             // 
@@ -177,7 +177,7 @@ namespace TORTEZA.FileSystemUIComponent.View
             this.sysPanelNormalScan.Margin = new System.Windows.Forms.Padding(0);
             this.sysPanelNormalScan.Movable = false;
             this.sysPanelNormalScan.Name = "sysPanelNormalScan";
-            this.sysPanelNormalScan.PanelBorderColor = GalneVan.Tools.SysPanel.SysPanel.MyEnum.Default;
+            this.sysPanelNormalScan.PanelBorderColor = SysFramework.Tools.SysPanel.SysPanel.MyEnum.Default;
             this.sysPanelNormalScan.Size = new System.Drawing.Size(429, 52);
             this.sysPanelNormalScan.TabIndex = 2;
             // 
@@ -230,7 +230,7 @@ namespace TORTEZA.FileSystemUIComponent.View
             this.sysPanelScanFilters1.Margin = new System.Windows.Forms.Padding(0);
             this.sysPanelScanFilters1.Movable = false;
             this.sysPanelScanFilters1.Name = "sysPanelScanFilters1";
-            this.sysPanelScanFilters1.PanelBorderColor = GalneVan.Tools.SysPanel.SysPanel.MyEnum.Default;
+            this.sysPanelScanFilters1.PanelBorderColor = SysFramework.Tools.SysPanel.SysPanel.MyEnum.Default;
             this.sysPanelScanFilters1.Size = new System.Drawing.Size(429, 76);
             this.sysPanelScanFilters1.TabIndex = 4;
             // 
@@ -301,7 +301,7 @@ namespace TORTEZA.FileSystemUIComponent.View
             this.sysPanelBottomRight.Margin = new System.Windows.Forms.Padding(0);
             this.sysPanelBottomRight.Movable = false;
             this.sysPanelBottomRight.Name = "sysPanelBottomRight";
-            this.sysPanelBottomRight.PanelBorderColor = GalneVan.Tools.SysPanel.SysPanel.MyEnum.Default;
+            this.sysPanelBottomRight.PanelBorderColor = SysFramework.Tools.SysPanel.SysPanel.MyEnum.Default;
             this.sysPanelBottomRight.Size = new System.Drawing.Size(429, 37);
             this.sysPanelBottomRight.TabIndex = 5;
             // 
@@ -330,7 +330,7 @@ namespace TORTEZA.FileSystemUIComponent.View
             this.sysPanelTop.Margin = new System.Windows.Forms.Padding(0);
             this.sysPanelTop.Movable = false;
             this.sysPanelTop.Name = "sysPanelTop";
-            this.sysPanelTop.PanelBorderColor = GalneVan.Tools.SysPanel.SysPanel.MyEnum.Default;
+            this.sysPanelTop.PanelBorderColor = SysFramework.Tools.SysPanel.SysPanel.MyEnum.Default;
             this.sysPanelTop.Size = new System.Drawing.Size(554, 31);
             this.sysPanelTop.TabIndex = 1;
             // 
@@ -389,27 +389,27 @@ namespace TORTEZA.FileSystemUIComponent.View
 
         #endregion
 
-        private GalneVan.Tools.SysTableLayout.SysTableLayoutPanel sysTableLayoutPanelMain;
-        private GalneVan.Tools.SysPanel.SysPanel sysPanelBottom;
-        private GalneVan.Tools.SysPanel.SysPanel sysPanelTop;
-        private GalneVan.Tools.SysPictureBox.SysPictureBox sysPictureBoxTitle;
-        private GalneVan.Tools.SysButton.SysLabel sysLabelTitle;
-        private GalneVan.Tools.SysTableLayout.SysTableLayoutPanel sysTableLayoutPanelBottom;
-        private GalneVan.Tools.SysPanel.SysPanel sysPanelScanTypeLabel;
-        private GalneVan.Tools.SysPanel.SysPanel sysPanelScanFilterLabel;
-        private GalneVan.Tools.SysButton.SysLabel sysLabelScanType;
-        private GalneVan.Tools.SysButton.SysLabel sysLabelScanFilter;
-        private GalneVan.Tools.SysPanel.SysPanel sysPanelNormalScan;
-        private GalneVan.Tools.SysRadioButton.SysRadioButton sysRadioButtonNormal;
-        private GalneVan.Tools.SysButton.SysLabel sysLabelScanDescription;
-        private GalneVan.Tools.SysPanel.SysPanel sysPanelScanFilters1;
-        private GalneVan.Tools.SysRadioButton.SysRadioButton sysRadioButtonAll;
-        private GalneVan.Tools.SysPanel.SysPanel sysPanelBottomRight;
-        private GalneVan.Tools.SysButton.SysButton sysButtonOK;
-        private GalneVan.Tools.SysRadioButton.SysRadioButton sysRadioButtonOST;
-        private GalneVan.Tools.SysRadioButton.SysRadioButton sysRadioButtonMBOX;
-        private GalneVan.Tools.SysRadioButton.SysRadioButton sysRadioButtonAdvance;
-        private GalneVan.Tools.SysRadioButton.SysRadioButton sysRadioButtonPST;
-        private GalneVan.Tools.SysRadioButton.SysRadioButton sysRadioButtonEDB;
+        private SysFramework.Tools.SysTableLayout.SysTableLayoutPanel sysTableLayoutPanelMain;
+        private SysFramework.Tools.SysPanel.SysPanel sysPanelBottom;
+        private SysFramework.Tools.SysPanel.SysPanel sysPanelTop;
+        private SysFramework.Tools.SysPictureBox.SysPictureBox sysPictureBoxTitle;
+        private SysFramework.Tools.SysButton.SysLabel sysLabelTitle;
+        private SysFramework.Tools.SysTableLayout.SysTableLayoutPanel sysTableLayoutPanelBottom;
+        private SysFramework.Tools.SysPanel.SysPanel sysPanelScanTypeLabel;
+        private SysFramework.Tools.SysPanel.SysPanel sysPanelScanFilterLabel;
+        private SysFramework.Tools.SysButton.SysLabel sysLabelScanType;
+        private SysFramework.Tools.SysButton.SysLabel sysLabelScanFilter;
+        private SysFramework.Tools.SysPanel.SysPanel sysPanelNormalScan;
+        private SysFramework.Tools.SysRadioButton.SysRadioButton sysRadioButtonNormal;
+        private SysFramework.Tools.SysButton.SysLabel sysLabelScanDescription;
+        private SysFramework.Tools.SysPanel.SysPanel sysPanelScanFilters1;
+        private SysFramework.Tools.SysRadioButton.SysRadioButton sysRadioButtonAll;
+        private SysFramework.Tools.SysPanel.SysPanel sysPanelBottomRight;
+        private SysFramework.Tools.SysButton.SysButton sysButtonOK;
+        private SysFramework.Tools.SysRadioButton.SysRadioButton sysRadioButtonOST;
+        private SysFramework.Tools.SysRadioButton.SysRadioButton sysRadioButtonMBOX;
+        private SysFramework.Tools.SysRadioButton.SysRadioButton sysRadioButtonAdvance;
+        private SysFramework.Tools.SysRadioButton.SysRadioButton sysRadioButtonPST;
+        private SysFramework.Tools.SysRadioButton.SysRadioButton sysRadioButtonEDB;
     }
 }

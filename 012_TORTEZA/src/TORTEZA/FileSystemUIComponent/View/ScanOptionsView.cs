@@ -1,11 +1,11 @@
 using System.Windows.Forms;
 using TORTEZA.FileSystemItems;
 using TORTEZA.FileSystemUIComponent.Presenter;
-using GalneVan.Tools.SysButton;
-using GalneVan.Tools.SysPanel;
-using GalneVan.Tools.SysPictureBox;
-using GalneVan.Tools.SysTableLayout;
-using GalneVan.Tools.SysRadioButton;
+using SysFramework.Tools.SysButton;
+using SysFramework.Tools.SysPanel;
+using SysFramework.Tools.SysPictureBox;
+using SysFramework.Tools.SysTableLayout;
+using SysFramework.Tools.SysRadioButton;
 
 namespace TORTEZA.FileSystemUIComponent.View
 {
@@ -44,11 +44,11 @@ namespace TORTEZA.FileSystemUIComponent.View
             // silently map to SCAN_DEEP.
             if (sysRadioButtonNormal.Checked == true)
             {
-                mscantype = ScanType.SCAN_NORMAL;
+                mscantype = ScanType.Quick;
             }
             else
             {
-                mscantype = ScanType.SCAN_DEEP;
+                mscantype = ScanType.Advance;
             }
             // The five filter buttons share one panel, so exactly one flag ends up true; All is
             // checked by default.
