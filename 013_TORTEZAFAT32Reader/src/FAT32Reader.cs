@@ -426,19 +426,16 @@ namespace TORTEZA.FAT32Reader
                                 return intReadCount;
                             }
 
-                            lngOffset = (int)(RootDirOffset + (long)((uiStartClustor - 2) * BytesPerCluster));
+                            lngOffset = RootDirOffset + (long)(uiStartClustor - 2) * BytesPerCluster;
 
                         }
 
-                        if (eGetBufferEvent!=null)
-                        {
-                            intTmpReadCount = eGetBufferEvent(out p_btBuffer, lngOffset + (p_lngOffset % BytesPerCluster), (long)p_intSize);
-                        }
-                       
-                        intReadCount = intTmpReadCount;
+                        // the reads below go on from the cluster holding the offset
+                        lngTmpOffset = lngOffset;
+                        p_lngOffset %= BytesPerCluster;
                     }
 
-                    else if (p_intSize <= BytesPerCluster)
+                    if (p_lngOffset + p_intSize <= BytesPerCluster)
                     {
                         if (eGetBufferEvent!=null)
                         {
@@ -450,10 +447,11 @@ namespace TORTEZA.FAT32Reader
                     else//If data to be read exceeds one cluster
                     {
 
-                        intSize = BytesPerCluster;
+                        intSize = BytesPerCluster - (int)p_lngOffset;
+                        lngTmpOffset += p_lngOffset;
                         while (intReadCount != p_intSize)
                         {
-                            if ((p_intSize - intReadCount) < BytesPerCluster)
+                            if ((p_intSize - intReadCount) < intSize)
                             {
                                 intSize = p_intSize - intReadCount;
                             }
@@ -473,7 +471,7 @@ namespace TORTEZA.FAT32Reader
                                     break;
                                 }
 
-                                lngTmpOffset = (int)(RootDirOffset + (uiStartClustor - 2) * BytesPerCluster);
+                                lngTmpOffset = RootDirOffset + (long)(uiStartClustor - 2) * BytesPerCluster;
                             }
                             if (eGetBufferEvent!=null)
                             {
@@ -491,7 +489,7 @@ namespace TORTEZA.FAT32Reader
                             }
 
                             intReadCount += intTmpReadCount;
-                            p_lngOffset = p_lngOffset + this.BytesPerCluster;
+                            intSize = BytesPerCluster;
                         }
 
                     }
@@ -1130,7 +1128,7 @@ namespace TORTEZA.FAT32Reader
                             if (IsValidDataCluster(uintNewStartCluster) &&
                                 ((long)m_intDirChainDepth * BytesPerCluster) < MAX_DIRECTORY_BYTES)
                             {
-                                long lngFATNextOffset = (int)(RootDirOffset + (long)(((uintNewStartCluster - 2) * BytesPerCluster)));
+                                long lngFATNextOffset = RootDirOffset + (long)(uintNewStartCluster - 2) * BytesPerCluster;
                                 DataExceedInNextCluster = true;
 
                                 m_intDirChainDepth++;
