@@ -1178,8 +1178,8 @@ namespace TORTEZA.FAT32Reader
                     btCombinedValue[i] = highBytes[i];
                 }
                 btCombinedValue[highBytes.Length] = p_HighByte[0];
-                //The shortfilename entery doesnot have 4bytes for cluster no if the 4th byte is 0.
-                if (p_HighByte[0] != 0 && p_HighByte[1] != 0)
+                //The second high byte is the top byte of the cluster number.
+                if (p_HighByte[1] != 0)
                 {
                     btCombinedValue[highBytes.Length + 1] = p_HighByte[1];
                 }
