@@ -9,8 +9,15 @@ namespace Readers.Tests
     /// <summary>
     /// The EWF reader (008) against the raw image bytes ewfacquire was given.
     /// </summary>
-    public class EwfImageReaderTests
+    public class EwfImageReaderTests : IDisposable
     {
+        readonly string folder = EwfTestImages.NewFolder();
+
+        public void Dispose()
+        {
+            Directory.Delete(folder, true);
+        }
+
         /// <summary>
         /// 1.6 MB of random bytes (stored uncompressed) then zeros (compressed), 2500096 bytes in all,
         /// so the last 32 KiB chunk is short.
@@ -31,7 +38,6 @@ namespace Readers.Tests
         [InlineData("-c none", false)]
         public void ImageStreamGivesTheRawBytes(string options, bool twoSegments)
         {
-            string folder = EwfTestImages.NewFolder();
             byte[] raw = MakeRaw(folder);
             string e01 = EwfTestImages.MakeE01(Path.Combine(folder, "raw.img"), "img", options);
             Assert.Equal(twoSegments, File.Exists(Path.Combine(folder, "img.E02")));
@@ -57,7 +63,6 @@ namespace Readers.Tests
         [Fact]
         public void DamagedChunkFailsItsAdler32()
         {
-            string folder = EwfTestImages.NewFolder();
             MakeRaw(folder);
             string e01 = EwfTestImages.MakeE01(Path.Combine(folder, "raw.img"), "img", "-c none");
             // The first chunk (stored uncompressed) follows the 76-byte sectors section descriptor.

@@ -1,3 +1,4 @@
+using System;
 using System.Collections.Generic;
 using System.IO;
 using System.Xml;
@@ -11,8 +12,15 @@ namespace Readers.Tests
     /// The storage reader named in XML/StorageReader.xml, created by the storage reader manager (018),
     /// opening an E01 of a FAT32 image and handing it to the file-system reader that 014 picks.
     /// </summary>
-    public class StorageReaderManagerTests
+    public class StorageReaderManagerTests : IDisposable
     {
+        readonly string folder = EwfTestImages.NewFolder();
+
+        public void Dispose()
+        {
+            Directory.Delete(folder, true);
+        }
+
         static readonly string BinFolder = Path.GetDirectoryName(typeof(StorageReaderManagerTests).Assembly.Location);
 
         /// <summary>
@@ -38,7 +46,6 @@ namespace Readers.Tests
         [Fact]
         public void E01OfFat32IsOpenedAndScanned()
         {
-            string folder = EwfTestImages.NewFolder();
             string e01 = EwfTestImages.MakeE01(EwfTestImages.MakeFat32(folder), "fat", "-c deflate:fast");
 
             IStorageReader reader = OpenThroughXml(e01);
@@ -53,14 +60,18 @@ namespace Readers.Tests
             List<string> files = new List<string>();
             reader.eFolderFound += delegate (SysFolder found) { folders.Add(found.Name); };
             reader.eFileFound += delegate (SysFile found) { files.Add(found.Name); };
-            Assert.True(reader.Scan(new FSReaderScanParams()));
+            FSReaderScanParams scanParams = new FSReaderScanParams();
+            SCAN_FILTER filter = new SCAN_FILTER();
+            filter.PST = true;
+            scanParams.ScanFilter = filter;
+            Assert.True(reader.Scan(scanParams));
             Assert.Contains("Mail", folders);
+            Assert.Contains(files, name => name.Equals("inbox.pst", StringComparison.OrdinalIgnoreCase));
         }
 
         [Fact]
         public void MissingImageGivesNoReader()
         {
-            string folder = EwfTestImages.NewFolder();
             Assert.Null(OpenThroughXml(Path.Combine(folder, "absent.E01")));
         }
     }
