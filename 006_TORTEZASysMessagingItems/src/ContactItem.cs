@@ -110,6 +110,7 @@ namespace TORTEZA.SysMessagingItems
         public string Profession { get; set; }
         public string RadioTelephoneNumber { get; set; }
         public string ReferredBy { get; set; }
+        public int SelectedMailingAddress { get; set; }
         public string Spouse { get; set; }
         public string Suffix { get; set; }
         public string TTYTDDTelephoneNumber { get; set; }

@@ -325,7 +325,7 @@ namespace Microsoft.Office.Interop.Outlook
         public string CardData { get; set; }
         public bool Complete { get; set; }
         public string ContactNames { get; set; }
-        public object Contacts { get; set; }
+        public string Contacts { get; set; }
         public DateTime DateCompleted { get; set; }
         public int DelegationState { get; set; }
         public string Delegator { get; set; }

@@ -1,17 +1,7 @@
 using System;
 using System.Windows.Forms;
-using DevComponents.AdvTree;
-using SysMessagingItems;
 using SelriVel.Search.FastSearch;
-using SelriVel.Search.FastSearch.KeyWordSearch;
-using MailExaminer;
-using SysMessagingItems.Controls.SysPreviewList;
-using SysMessagingItems.Controls;
-using SysMessagingItems.Common;
-using SysMessagingItems.Object_Wrapper;
-using SelriVel.FileSearch;
 using Logger;
-using SelriVel.ISearch;
 using SysFramework.Widgets.BriroNex.TabControls;
 using BriroNex = SysFramework.Widgets.BriroNex;
 

@@ -1,15 +1,6 @@
 using System.Windows.Forms;
-using SysMessagingItems;
 using SelriVel.Search.FastSearch;
-using SelriVel.Search.FastSearch.KeyWordSearch;
-using MailExaminer;
-using SysMessagingItems.Controls.SysPreviewList;
-using SysMessagingItems.Controls;
-using SysMessagingItems.Common;
-using SysMessagingItems.Object_Wrapper;
-using SelriVel.FileSearch;
 using Logger;
-using SelriVel.ISearch;
 
 namespace SelriVel.Search.FastSearch
 {

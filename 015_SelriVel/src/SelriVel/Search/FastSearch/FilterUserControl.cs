@@ -19,11 +19,9 @@ using System.Xml;
 using System.Windows.Forms;
 using System.Resources;
 
-using SysFramework.Tools.SysLabel;
 using SysFramework.Tools.SysTableLayout;
 using DevComponents.DotNetBar.Controls;
 using SysFramework.Tools.SysPanel;
-using SysStyle;
 using DevComponents.DotNetBar;
 using TORTEZA.MailExaminerCommon;
 using PrinoVex.ISearch;
@@ -440,7 +438,7 @@ namespace SelriVel.Search.FastSearch
                                     {
                                         // The combo is found by the same "comboBox_" prefix that
                                         // addComboBoxFilterForField gave it; its selected item is
-                                        // a DotNetBar ComboBoxItem.
+                                        // ComboBoxItem.
                                         ComboBox objField = (ComboBox)objCurrentControl.Controls["comboBox_" + objCurrentControl.Name];
                                         ComboBoxItem objItemField = (ComboBoxItem)objField.SelectedItem;
 
@@ -1326,7 +1324,7 @@ namespace SelriVel.Search.FastSearch
                 
                 foreach (KeyValuePair<string, string> _kvPair in p_DictItemNameAndDisplayName)
                 {
-                    _ComboBox.Items.Add(new DevComponents.DotNetBar.ComboBoxItem(_kvPair.Value, _kvPair.Key));
+                    _ComboBox.Items.Add(new ComboBoxItem(_kvPair.Value, _kvPair.Key));
                 }
 
                 // An empty dictionary leaves the combo empty with nothing selected.
@@ -1752,7 +1750,7 @@ namespace SelriVel.Search.FastSearch
         /// <summary>
         /// Builds a fresh builder, separate from m_objQueryBuilder, for a single search string.
         /// With attachment search checked it holds one filter on "Attachment"; otherwise it holds
-        /// one filter per loaded field named subject, from, to, cc, bcc or body, in any letter
+        /// one filter per loaded field named subject, senderemailaddress, to, cc, bcc or body, in any letter
         /// case. Fields absent from the XML are not searched.
         /// </summary>
         internal QueryBuilderClass StratQuerryBuildingForGlobalSearch(string p_strStringToSearch,MessagingItemType p_objItemType)
@@ -1782,7 +1780,7 @@ namespace SelriVel.Search.FastSearch
                         case "subject":
                             l_objQueryBuilder.AddTextFilterToFiltersList(l_strKey, p_strStringToSearch, "", "1", p_objItemType, FilterType.None);
                             break;
-                        case "from":
+                        case "senderemailaddress":
                             l_objQueryBuilder.AddTextFilterToFiltersList(l_strKey, p_strStringToSearch, "", "1", p_objItemType, FilterType.None);
                             break;
                         case "to":

@@ -1,11 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.Windows.Forms;
-using SelriVel.FileSearch;
-using SelriVel.Search.FastSearch.KeyWordSearch;
 using Logger;
-using MailExaminer;
-using SysMessagingItems.Object_Wrapper;
 using System.Collections;
 
 namespace SelriVel.Search.FastSearch

@@ -6,16 +6,11 @@ namespace SelriVel.Search.FastSearch
     using System.Text.RegularExpressions;
     using System.Windows.Forms;
     using TORTEZA.SysMessagingItems;
-    using IrmCacheWorkspace;
     using Microsoft.Win32;
     using SysFramework.Widgets.BriroNex.TabControls;
     using SelriVel.UI.MailPreview;
-    using MailExaminer.Utilities;
     using System.Drawing;
-    using MailExaminer.ToolLocator;
     using System.Diagnostics;
-    using SysFrameworkUtils.UtilityClasses;
-    using MailExaminerCommon.MessagingHelper;
     /// <summary>
     /// Class Name 		: MailPreviewControlAdapter
     /// 
@@ -108,7 +103,7 @@ namespace SelriVel.Search.FastSearch
 
                 //Create Attachment Preview Tab Control
                 m_objAttachmentPreviewTabControl = new SysAttachmentPreviewTabControl();
-                m_objAttachmentPreviewTabControl.OnRequestItem += new SysPreviewTabControl.RequestItem(m_objAttachmentPreviewTabControl_OnRequestItem);
+                m_objAttachmentPreviewTabControl.OnRequestItem += new SysPreviewTabControl.RequestItem(m_objMailPreviewTabControl_OnRequestItem);
             }
             catch (Exception ex)
             {

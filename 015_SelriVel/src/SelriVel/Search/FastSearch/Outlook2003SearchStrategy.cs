@@ -31,6 +31,16 @@ namespace SelriVel.Search.FastSearch
             m_objLoggerObject = Common.CreateLogger.GetInstance();
         }
 
+        /// <summary>
+        /// Attaches the AdvancedSearch completion and stop handlers to the Outlook application.
+        /// </summary>
+        public override void RegisterSerachEvents(Object f_objOutlookApplicationObj)
+        {
+            Outlook.Application l_objOutlookApplication = (Outlook.Application)f_objOutlookApplicationObj;
+            l_objOutlookApplication.AdvancedSearchComplete += f_objOutlookApplication_AdvancedSearchComplete;
+            l_objOutlookApplication.AdvancedSearchStopped += f_objOutlookApplication_AdvancedSearchStopped;
+        }
+
         public override void StartFastSearch(Microsoft.Office.Interop.Outlook.Application p_objOutlookApp, Microsoft.Office.Interop.Outlook.NameSpace p_objOutlookNamespace, QueryBuilderClass p_objQueryBuilder, Dictionary<string, string> m_ReaderId_FilePath)
         {
             string searchFolderPath = "";

@@ -24,6 +24,16 @@ namespace SelriVel.Search.FastSearch
         }
 
         /// <summary>
+        /// Attaches the AdvancedSearch completion and stop handlers to the Outlook application.
+        /// </summary>
+        public override void RegisterSerachEvents(Object f_objOutlookApplicationObj)
+        {
+            Outlook.Application l_objOutlookApplication = (Outlook.Application)f_objOutlookApplicationObj;
+            l_objOutlookApplication.AdvancedSearchComplete += f_objOutlookApplication_AdvancedSearchComplete;
+            l_objOutlookApplication.AdvancedSearchStopped += f_objOutlookApplication_AdvancedSearchStopped;
+        }
+
+        /// <summary>
         /// Returns the message or attachment object for the given item id.
         /// </summary>
         /// <param name="p_objectID">MailID or AttachmentID of the item.</param>

@@ -1,10 +1,7 @@
 using System;
 using System.Windows.Forms;
 using SelriVel;
-using SelriVel.Search.Custom;
-using SelriVel.Search.Model.Data;
 using TORTEZA.SysMessagingItems;
-using SelriVel.Search.Model.Controller;
 using System.Collections;
 
 namespace SelriVel.Search.FastSearch

@@ -3,13 +3,9 @@ using System.Linq;
 using System.Windows.Forms;
 using System.Collections;
 using PrinoVex;
-using SysLogger;
 using PrinoVex.ISearch;
-using TORTEZA.MailExaminerInterop;
 using System.Collections.Generic;
 using TORTEZA.SysMessagingItems;
-using DevComponents.DotNetBar.Metro;
-using DevComponents.DotNetBar.Metro.ColorTables;
 
 namespace SelriVel.Search.FastSearch
 {
@@ -445,17 +441,18 @@ namespace SelriVel.Search.FastSearch
             PrinoVex.ISearch.ISearch.Conjuntions conjuntion = PrinoVex.ISearch.ISearch.Conjuntions.NONE;
             try
             {
-                // UI codes: "1" is AND, "2" is OR; "0", null and anything else fall back to NONE.
+                // UI codes are positions in FilterUserControl.m_ConjunctionList: "1" is OR, "2" is AND; "0",
+                // null and anything else fall back to NONE.
                 switch (p_strConjuntion)
                 {
                     case "0":
                         conjuntion = PrinoVex.ISearch.ISearch.Conjuntions.NONE;
                         break;
                     case "1":
-                        conjuntion = PrinoVex.ISearch.ISearch.Conjuntions.AND;
+                        conjuntion = PrinoVex.ISearch.ISearch.Conjuntions.OR;
                         break;
                     case "2":
-                        conjuntion = PrinoVex.ISearch.ISearch.Conjuntions.OR;
+                        conjuntion = PrinoVex.ISearch.ISearch.Conjuntions.AND;
                         break;
                     default:
                         conjuntion = PrinoVex.ISearch.ISearch.Conjuntions.NONE;

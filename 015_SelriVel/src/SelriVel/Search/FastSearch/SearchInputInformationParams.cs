@@ -6,7 +6,6 @@ using TORTEZA.SysMessagingItems;
 using PrinoVex.ISearch;
 using Logger;
 using Microsoft.Office.Interop.Outlook;
-using SelriVel.Common;
 
 namespace SelriVel.Search.FastSearch
 {
@@ -266,6 +265,8 @@ namespace SelriVel.Search.FastSearch
                         }
                         else
                         {
+                            int l_intDaslLength = f_strSearchDASLQuery.Length;
+                            int l_intJetLength = f_strSearchJETQueryy.Length;
                             /// Switch cases id for all filter option contains in outlook query builder
                            switch (l_objfilter.Operand1.ToLower())
                            {
@@ -328,10 +329,11 @@ namespace SelriVel.Search.FastSearch
                             ///  if condition tink for taking the Conjunction like AND or 
                             /// OR between given option in Email Search Query combaining the option with space
                             /// e.g subject= Sysmail OR CC=address.
-                            if(i < l_objArryListNoneTypeFilter.Count - 1)
+                            /// NONE joins nothing; the conjunction goes only into the string this filter was added to.
+                            if(i < l_objArryListNoneTypeFilter.Count - 1 && l_objfilter.Conjuntion != PrinoVex.ISearch.ISearch.Conjuntions.NONE)
                             {                               
-                                f_strSearchDASLQuery +=" " + l_objfilter.Conjuntion + " ";
-                                f_strSearchJETQueryy += " " + l_objfilter.Conjuntion + " ";
+                                if (f_strSearchDASLQuery.Length > l_intDaslLength) f_strSearchDASLQuery +=" " + l_objfilter.Conjuntion + " ";
+                                if (f_strSearchJETQueryy.Length > l_intJetLength) f_strSearchJETQueryy += " " + l_objfilter.Conjuntion + " ";
                             }
                         }
                     }                      

@@ -7,8 +7,6 @@ using System.Runtime.InteropServices;
 using System.Runtime.CompilerServices;
 using Logger;
 using SelriVel.Search.FastSearch;
-using SelriVel.Search.FastSearch.Outlook2003Strategy;
-using SelriVel.Search.FastSearch.Outlook2007Strategy;
 
 namespace SelriVel.Search.FastSearch
 {
