@@ -339,8 +339,8 @@ namespace TORTEZA.FileSystemUIComponent
             // index through ImageIndex = 0.
             Icon objIcon = GetFileIcon("hi", true);
 
-            // If GetFileIcon returned null, this Add call receives null.
-            m_imgList.Images.Add(objIcon);
+            // Where the shell gives no icon (no shell32 under Mono) the resource folder icon stands in.
+            m_imgList.Images.Add(objIcon ?? Properties.Resources.folder24);
             //Remove checkboxes for the treeview..
             sysTreeViewExplore.CheckBoxes = false;
             // The tooltip is created only after InitializeComponent. The LabelScanning setter uses
