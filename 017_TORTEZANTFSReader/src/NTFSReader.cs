@@ -319,7 +319,7 @@ namespace TORTEZA.NTFSReader
                 {
                     tmpFile = (SysFile)tmpObj;
                     if (tmpFile != null && tmpFile.Offsets != null && tmpFile.Sizes != null &&
-                        (p_lngOffset + p_intSize) < tmpFile.SizeOnDisk)
+                        (p_lngOffset + p_intSize) <= tmpFile.SizeOnDisk)
                     {
                         //If data resident flag is set and also 
                         //the no of data offsets is just 1 then we will have to
@@ -335,13 +335,14 @@ namespace TORTEZA.NTFSReader
                             }
                             UpdateSequenceBytes(ref files__0blk);
                             p_btBuffer = new byte[p_intSize];
-                            Array.Copy(files__0blk, (tmpFile.Offsets[0] % 1024), p_btBuffer, 0, p_intSize);
+                            Array.Copy(files__0blk, (tmpFile.Offsets[0] % 1024) + p_lngOffset, p_btBuffer, 0, p_intSize);
+                            readBytes = p_intSize;
                         }
                         else
                         {
                             for (int blockIndex = 0; blockIndex < tmpFile.Offsets.Count; blockIndex++)
                             {
-                                if (p_lngOffset < tmpFile.Sizes[blockIndex])
+                                if (p_lngOffset < actualOffsetTillFound + tmpFile.Sizes[blockIndex])
                                 {
                                     // Before any run is passed actualOffsetTillFound is 0 and the
                                     // offset is taken as is; after runs are passed, their total
@@ -354,7 +355,7 @@ namespace TORTEZA.NTFSReader
                                     // A request that fits in one run is read straight into the
                                     // output buffer; otherwise pieces are copied into a new buffer
                                     // at bytesReadSoFar.
-                                    if (p_intSize <= tmpFile.Sizes[blockIndex] && files__0blk == null)
+                                    if (p_lngOffset + p_intSize <= actualOffsetTillFound + tmpFile.Sizes[blockIndex] && files__0blk == null)
                                     {
                                         if (eGetBufferEvent != null)
                                         {
@@ -368,11 +369,11 @@ namespace TORTEZA.NTFSReader
                                             p_btBuffer = new byte[p_intSize];
                                         }
 
-                                        if ((p_intSize - bytesReadSoFar) >= tmpFile.Sizes[blockIndex])
+                                        if ((p_intSize - bytesReadSoFar) >= actualOffsetTillFound + tmpFile.Sizes[blockIndex] - p_lngOffset)
                                         {
                                             if (eGetBufferEvent != null)
                                             {
-                                                readBytes = eGetBufferEvent(out files__0blk, startingOffsetOfDataRun, (long)tmpFile.Sizes[blockIndex]);
+                                                readBytes = eGetBufferEvent(out files__0blk, startingOffsetOfDataRun, actualOffsetTillFound + tmpFile.Sizes[blockIndex] - p_lngOffset);
                                             }
                                         }
                                         else
@@ -385,12 +386,10 @@ namespace TORTEZA.NTFSReader
                                         Array.Copy(files__0blk, 0, p_btBuffer, bytesReadSoFar, files__0blk.Length);
                                     }
                                 }
-                                else
-                                {
-                                    actualOffsetTillFound += tmpFile.Sizes[blockIndex];
-                                }
+                                actualOffsetTillFound += tmpFile.Sizes[blockIndex];
 
                                 bytesReadSoFar += readBytes;
+                                p_lngOffset += readBytes;
                                 if (bytesReadSoFar == p_intSize)
                                     return bytesReadSoFar;
                             }
@@ -401,7 +400,7 @@ namespace TORTEZA.NTFSReader
                 {
                     tmpEDBFile = (EDBFile)tmpObj;
                     if (tmpEDBFile != null && tmpEDBFile.Offsets != null && tmpEDBFile.Sizes != null &&
-                        (p_lngOffset + p_intSize) < tmpEDBFile.SizeOnDisk)
+                        (p_lngOffset + p_intSize) <= tmpEDBFile.SizeOnDisk)
                     {
                         //If data resident flag is set and also 
                         //the no of data offsets is just 1 then we will have to
@@ -414,20 +413,21 @@ namespace TORTEZA.NTFSReader
                             }
                             UpdateSequenceBytes(ref files__0blk);
                             p_btBuffer = new byte[p_intSize];
-                            Array.Copy(files__0blk, (tmpEDBFile.Offsets[0] % 1024), p_btBuffer, 0, p_intSize);
+                            Array.Copy(files__0blk, (tmpEDBFile.Offsets[0] % 1024) + p_lngOffset, p_btBuffer, 0, p_intSize);
+                            readBytes = p_intSize;
                         }
                         else
                         {
                             for (int blockIndex = 0; blockIndex < tmpEDBFile.Offsets.Count; blockIndex++)
                             {
-                                if (p_lngOffset < tmpEDBFile.Sizes[blockIndex])
+                                if (p_lngOffset < actualOffsetTillFound + tmpEDBFile.Sizes[blockIndex])
                                 {
                                     if (actualOffsetTillFound == 0)
                                         startingOffsetOfDataRun = tmpEDBFile.Offsets[blockIndex] + p_lngOffset;
                                     else
                                         startingOffsetOfDataRun = tmpEDBFile.Offsets[blockIndex] + (p_lngOffset - actualOffsetTillFound);
 
-                                    if (p_intSize <= tmpEDBFile.Sizes[blockIndex] && files__0blk == null)
+                                    if (p_lngOffset + p_intSize <= actualOffsetTillFound + tmpEDBFile.Sizes[blockIndex] && files__0blk == null)
                                     {
                                         if (eGetBufferEvent != null)
                                         {
@@ -441,11 +441,11 @@ namespace TORTEZA.NTFSReader
                                             p_btBuffer = new byte[p_intSize];
                                         }
 
-                                        if ((p_intSize - bytesReadSoFar) >= tmpEDBFile.Sizes[blockIndex])
+                                        if ((p_intSize - bytesReadSoFar) >= actualOffsetTillFound + tmpEDBFile.Sizes[blockIndex] - p_lngOffset)
                                         {
                                             if (eGetBufferEvent != null)
                                             {
-                                                readBytes = eGetBufferEvent(out files__0blk, startingOffsetOfDataRun, (long)tmpEDBFile.Sizes[blockIndex]);
+                                                readBytes = eGetBufferEvent(out files__0blk, startingOffsetOfDataRun, actualOffsetTillFound + tmpEDBFile.Sizes[blockIndex] - p_lngOffset);
                                             }
                                         }
                                         else
@@ -458,12 +458,10 @@ namespace TORTEZA.NTFSReader
                                         Array.Copy(files__0blk, 0, p_btBuffer, bytesReadSoFar, files__0blk.Length);
                                     }
                                 }
-                                else
-                                {
-                                    actualOffsetTillFound += tmpEDBFile.Sizes[blockIndex];
-                                }
+                                actualOffsetTillFound += tmpEDBFile.Sizes[blockIndex];
 
                                 bytesReadSoFar += readBytes;
+                                p_lngOffset += readBytes;
                                 if (bytesReadSoFar == p_intSize)
                                     return bytesReadSoFar;
                             }
@@ -1031,26 +1029,25 @@ namespace TORTEZA.NTFSReader
                                     // instead of forward.
                                     if (offsetBuf != null && offsetBuf.Length > 0 && offsetBuf[offsetBuf.Length - 1] > 0x7F)
                                     {
-                                       // ConvertToUlong scaled by 4096, so dividing by 4096 gives
-                                       // the raw cluster count back before the negative value is
-                                       // worked out.
-                                       dataRunOffset = dataRunOffset / 4096;
+                                       // ConvertToUlong scaled by the cluster size, so dividing by it
+                                       // gives the raw cluster count back before the negative value
+                                       // is worked out.
+                                       dataRunOffset = dataRunOffset / (ulong)BytesPerCluster;
                                        dataRunOffset = calNegDataRunOffset(offsetBuf, dataRunOffset);
                                        dataRunCumulativeOffset -= dataRunOffset;
                                     }
                                     else
                                     {
-                                       dataRunCumulativeOffset += (dataRunOffset / 4096);
+                                       dataRunCumulativeOffset += (dataRunOffset / (ulong)BytesPerCluster);
                                     }
 
                                     // Run offsets in NTFS are relative to the run before; the sum
-                                    // is kept in clusters and multiplied by 4096 to give a byte
-                                    // offset. For example runs of +100 and then -20 clusters give
-                                    // 409600 and 327680.
-                                    tmpSysFile.Offsets.Add((long)dataRunCumulativeOffset * 4096);
-                                    // The run length was already multiplied by 4096 in
-                                    // ConvertToUlong, so Sizes holds bytes, on the assumption of
-                                    // 4096-byte clusters.
+                                    // is kept in clusters and multiplied by the cluster size to give
+                                    // a byte offset. For example runs of +100 and then -20 clusters
+                                    // give 409600 and 327680 with 4096-byte clusters.
+                                    tmpSysFile.Offsets.Add((long)dataRunCumulativeOffset * BytesPerCluster);
+                                    // The run length was already multiplied by the cluster size in
+                                    // ConvertToUlong, so Sizes holds bytes.
                                     tmpSysFile.Sizes.Add((long)offsetToRun);
 
                                     dataRunInfo = br1.ReadByte();
@@ -1736,9 +1733,8 @@ namespace TORTEZA.NTFSReader
 
                 copyBytesReverse(size, offset);
                 convertedValue = BitConverter.ToUInt64(size, 0);
-                // The field is scaled by 4096 here, so callers get bytes on the assumption of
-                // 4096-byte clusters.
-                convertedValue = convertedValue * 4096;
+                // The field is scaled by the cluster size here, so callers get bytes.
+                convertedValue = convertedValue * (ulong)BytesPerCluster;
             }
             catch (Exception exc)
             {
@@ -1763,7 +1759,7 @@ namespace TORTEZA.NTFSReader
 
                 copyBytesReverse(size, offset);
                 convertedValue = BitConverter.ToUInt64(size, 0);
-                convertedValue = (convertedValue * 4096);
+                convertedValue = (convertedValue * (ulong)BytesPerCluster);
                 p_btOffsetBytes = offset;
             }
             catch (Exception exc)
