@@ -1,4 +1,4 @@
-namespace GalneVan.Widgets.BriroNex
+namespace SysFramework.Widgets.BriroNex
 {
     public partial class MainUserControl
     {
@@ -28,7 +28,7 @@ namespace GalneVan.Widgets.BriroNex
         /// </summary>
         private void InitializeComponent()
         {
-            this.splitContainerPreview = new GalneVan.Tools.NonFlickerSplitContainer();
+            this.splitContainerPreview = new SysFramework.Tools.NonFlickerSplitContainer();
             this.splitContainerPreview.SuspendLayout();
 
             this.SuspendLayout();

@@ -1,12 +1,12 @@
-namespace GalneVan.Widgets.BriroNex {
+namespace SysFramework.Widgets.BriroNex {
     using System;
     using System.Data.SqlClient;
     using System.Windows.Forms;
     using System.Data.OleDb;
-    using GalneVan.Tools;
-    using GalneVan.Widgets;
+    using SysFramework.Tools;
+    using SysFramework.Widgets;
     using System.Drawing.Drawing2D;
-    using MessagingHelper;
+    using TORTEZA.MessagingHelper;
 
 
     public partial class MainUserControl : UserControl
@@ -18,7 +18,7 @@ namespace GalneVan.Widgets.BriroNex {
         /// </summary>
         public log4net.ILog AppLogObject { get { return MessageClass.m_objLogFile; } set { MessageClass.m_objLogFile = value; } }
         private static string CLASS_NAME = "MainUserControl";
-        private GalneVan.Tools.NonFlickerSplitContainer splitContainerPreview;
+        private SysFramework.Tools.NonFlickerSplitContainer splitContainerPreview;
 
         /// <summary>
         /// Constructor

@@ -1,4 +1,4 @@
-namespace GalneVan.Widgets.BriroNex
+namespace SysFramework.Widgets.BriroNex
 {
     using System;
 

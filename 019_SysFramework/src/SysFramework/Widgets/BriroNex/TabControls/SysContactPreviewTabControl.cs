@@ -15,7 +15,7 @@ namespace SysFramework.Widgets.BriroNex.TabControls
         /// </summary>
         private String CLASS_NAME;
 
-        private TabsVisibilityDetails m_TabsVisibility;
+        private TabsVisibilityDetails m_TabsVisibility = new TabsVisibilityDetails { ContactView = true, ContactPropertyView = true, AttachmentView = true };
 
         #endregion
 
@@ -102,8 +102,7 @@ namespace SysFramework.Widgets.BriroNex.TabControls
             try
             {            
                
-                // m_TabsVisibility is never assigned in this class, so this runs with its default
-                // value unless it is set elsewhere.
+                // m_TabsVisibility starts with the contact, contact property and attachment tabs.
                 this.ShowTabs(m_TabsVisibility);
             }
             catch (Exception ex)

@@ -1,11 +1,11 @@
 using System;
 using System.Text;
-using SysMVPCommon;
+using SysFramework.Tools.SysMVPCommon;
 using TORTEZA.SysMessagingItems;
-using GalneVan.Widgets.MailPreview;
+using SysFramework.Widgets.BriroNex;
 using PropertyGridEx;
 
-namespace GalneVan.Widgets.BriroNex.TabPages.Presenter
+namespace SysFramework.Widgets.BriroNex.TabPages.Presenter
 {
     /// <summary>
     /// Subclass of <see cref="GalneVan.Widgets.MailPreview.ViewPresenter"/> class
@@ -154,7 +154,7 @@ namespace GalneVan.Widgets.BriroNex.TabPages.Presenter
                     //Add a new row to the propertygrid- home address etc.
                     l_property = ResourceFetcher.GetString("CONTACTPROPERTYDETAILS_DISPNAME_HOMECITY");
                     l_category = ResourceFetcher.GetString("CONTACTPROPERTYDETAILS_CATEGORY_HOME");
-                    l_description = ResourceFetcher.GetString("CONTACTPROPERTYDETAILS_DISPNAME_HOMECITY");
+                    l_description = ResourceFetcher.GetString("CONTACTPROPERTYDETAILS_DESCRIP_HOMECITY");
 
                     //Instantiate the Property class with the parameter to be displayed.
                     property = new CustomProperty(l_property, Convert.ToString(l_contactMessageObject.HomeAddressCity),
@@ -192,7 +192,7 @@ namespace GalneVan.Widgets.BriroNex.TabPages.Presenter
                     //Add a new row to the propertygrid- mobile number.
                     l_property = ResourceFetcher.GetString("CONTACTPROPERTYDETAILS_DISPNAME_HOMEMOBILE");
                     l_category = ResourceFetcher.GetString("CONTACTPROPERTYDETAILS_CATEGORY_HOME");
-                    l_description = ResourceFetcher.GetString("CONTACTPROPERTYDETAILS_DISPNAME_HOMECITY");
+                    l_description = ResourceFetcher.GetString("CONTACTPROPERTYDETAILS_DESCRIP_HOMEMOBILE");
 
                     //Instantiate the Property class with the parameter to be displayed.
                     property = new CustomProperty(l_property, Convert.ToString(l_contactMessageObject.MobileTelephoneNumber),
@@ -231,7 +231,7 @@ namespace GalneVan.Widgets.BriroNex.TabPages.Presenter
                     //Add a new row to the propertygrid- web page.
                     l_property = ResourceFetcher.GetString("CONTACTPROPERTYDETAILS_DISPNAME_HOMEWEBSITE");
                     l_category = ResourceFetcher.GetString("CONTACTPROPERTYDETAILS_CATEGORY_HOME");
-                    l_description = ResourceFetcher.GetString("CONTACTPROPERTYDETAILS_DISPNAME_HOMEWEBSITE");
+                    l_description = ResourceFetcher.GetString("CONTACTPROPERTYDETAILS_DESCRIP_HOMEWEBSITE");
 
                     //Instantiate the Property class with the parameter to be displayed.
                     property = new CustomProperty(l_property, Convert.ToString(l_contactMessageObject.WebPage),

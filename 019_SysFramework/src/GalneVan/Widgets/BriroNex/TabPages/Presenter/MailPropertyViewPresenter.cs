@@ -4,8 +4,9 @@ using System.Collections.Generic;
 using System.Text;
 
 using TORTEZA.SysMessagingItems;
+using PropertyGridEx;
 
-namespace GalneVan.Widgets.BriroNex.TabPages.Presenter
+namespace SysFramework.Widgets.BriroNex.TabPages.Presenter
 {
     /// <summary>
     /// Builds the property grid data for a single mail: fixed rows for identifiers, dates, flags,

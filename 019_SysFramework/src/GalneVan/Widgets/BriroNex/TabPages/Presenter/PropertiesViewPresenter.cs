@@ -1,7 +1,7 @@
 using System;
 using System.Windows.Forms;
 
-namespace GalneVan.Widgets.BriroNex.TabPages.Presenter
+namespace SysFramework.Widgets.BriroNex.TabPages.Presenter
 {
     /// <summary>
     /// Presenter for a generic properties view; as it stands it always hands back null view

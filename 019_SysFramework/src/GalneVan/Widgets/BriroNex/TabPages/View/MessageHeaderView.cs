@@ -9,7 +9,7 @@ using TORTEZA.SysMessagingItems;
 
 using Microsoft.Win32;
 
-namespace GalneVan.Widgets.BriroNex.TabPages.View
+namespace SysFramework.Widgets.BriroNex.TabPages.View
 {
     /// <summary>
     /// Read-only view that shows a message's raw header text in a borderless rich text box filling

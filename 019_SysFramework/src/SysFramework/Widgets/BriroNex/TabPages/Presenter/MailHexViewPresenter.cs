@@ -33,8 +33,8 @@ namespace SysFramework.Widgets.BriroNex.TabPages.Presenter
 
         #region Initialize
         /// <summary>
-        /// Returns the path stored on the mail. It is read before ConvertEmailItemToEml runs, so a
-        /// path set by that call is not returned. A wrong type is logged and returns null.
+        /// Returns the path stored on the mail, read after ConvertEmailItemToEml has written it. A
+        /// wrong type is logged and returns null.
         /// </summary>
         internal override Object InitViewDetails(Object p_objectToView)
         {
@@ -46,8 +46,8 @@ namespace SysFramework.Widgets.BriroNex.TabPages.Presenter
                 m_objMail = (Mail)p_objectToView;
                 if (m_objMail != null)
                 {
-                    p_strEMLFilePath = m_objMail.m_strEMLFilePath;
                     ConvertEmailItemToEml(m_objMail);
+                    p_strEMLFilePath = m_objMail.m_strEMLFilePath;
                 }
             }
             catch (Exception objEx)

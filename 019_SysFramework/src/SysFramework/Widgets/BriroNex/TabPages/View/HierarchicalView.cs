@@ -100,15 +100,14 @@ namespace SysFramework.Widgets.BriroNex.TabPages.View
                 else
                 { strFolderStructure = new string[] { strViewDetails }; }
 
-                AddAllNodesToTreeView(strFolderStructure);              
+                functionReturnValue = AddAllNodesToTreeView(strFolderStructure);
             }
             catch (System.Exception ex)
             {
                 //Log File error
                 MainUserControl.LogError(CLASS_NAME, "LoadViewDetails", ex);
             }
-            // The result is always false here; the success flag from AddAllNodesToTreeView is not
-            // passed on.
+            // The result is the success flag from AddAllNodesToTreeView.
             return functionReturnValue;
         }
 

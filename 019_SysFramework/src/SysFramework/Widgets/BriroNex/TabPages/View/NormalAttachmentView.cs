@@ -323,6 +323,7 @@ namespace SysFramework.Widgets.BriroNex.TabPages.View
                         // Navigated handler refreshes a control that is already on screen.
                         m_webBrowserControl.Navigate(objPreviewAttachmentsDetails.FilePath);
                     } 
+                    functionReturnValue = !string.IsNullOrEmpty(objPreviewAttachmentsDetails.FilePath);
                 }
                 else
                 {
@@ -352,7 +353,7 @@ namespace SysFramework.Widgets.BriroNex.TabPages.View
             {
                 objPreviewAttachmentsDetails = null;
             }
-            // Always false; callers get no sign of which preview, if any, was shown.
+            // True when a preview host was given a file.
             return functionReturnValue;
         }
         #endregion LoadViewDetails
