@@ -79,22 +79,22 @@ Public Class RichTextBox
     End Enum
 
     <Runtime.InteropServices.DllImport("user32", EntryPoint:="SendMessageA", CharSet:=Runtime.InteropServices.CharSet.Auto, SetLastError:=True)> _
-    Private Shared Function SendMessage(ByVal hWnd As IntPtr, ByVal Msg As Integer, ByVal wParam As Integer, ByRef lParam As CharFormat2) As Boolean
+    Private Shared Function NativeSendMessage(ByVal hWnd As IntPtr, ByVal Msg As Integer, ByVal wParam As Integer, ByRef lParam As CharFormat2) As Boolean
     End Function
-    <Runtime.InteropServices.DllImport("user32", ExactSpelling:=True, CharSet:=Runtime.InteropServices.CharSet.Ansi, SetLastError:=True)> _
-    Private Shared Function GetScrollInfo(ByVal hWnd As IntPtr, ByVal fnBar As ScrollBarTypes, ByRef lpsi As SCROLLINFO) As Boolean
+    <Runtime.InteropServices.DllImport("user32", EntryPoint:="GetScrollInfo", ExactSpelling:=True, CharSet:=Runtime.InteropServices.CharSet.Ansi, SetLastError:=True)> _
+    Private Shared Function NativeGetScrollInfo(ByVal hWnd As IntPtr, ByVal fnBar As ScrollBarTypes, ByRef lpsi As SCROLLINFO) As Boolean
     End Function
     ''' <summary>
     ''' To avoid flickering during update.
     ''' </summary>
-    <Runtime.InteropServices.DllImport("user32.dll", ExactSpelling:=True, CharSet:=Runtime.InteropServices.CharSet.Ansi, SetLastError:=True)> _
-    Private Shared Function LockWindowUpdate(ByVal hWndLock As IntPtr) As Boolean
+    <Runtime.InteropServices.DllImport("user32.dll", EntryPoint:="LockWindowUpdate", ExactSpelling:=True, CharSet:=Runtime.InteropServices.CharSet.Ansi, SetLastError:=True)> _
+    Private Shared Function NativeLockWindowUpdate(ByVal hWndLock As IntPtr) As Boolean
     End Function
     ''' <summary>
     ''' Get the range of a scroll bar.
     ''' </summary>
-    <Runtime.InteropServices.DllImport("user32", ExactSpelling:=True, CharSet:=Runtime.InteropServices.CharSet.Ansi, SetLastError:=True)> _
-    Private Shared Function GetScrollRange(ByVal hWnd As IntPtr, ByVal nBar As Integer, ByRef lpMinPos As Integer, ByRef lpMaxPos As Integer) As Boolean
+    <Runtime.InteropServices.DllImport("user32", EntryPoint:="GetScrollRange", ExactSpelling:=True, CharSet:=Runtime.InteropServices.CharSet.Ansi, SetLastError:=True)> _
+    Private Shared Function NativeGetScrollRange(ByVal hWnd As IntPtr, ByVal nBar As Integer, ByRef lpMinPos As Integer, ByRef lpMaxPos As Integer) As Boolean
     End Function
 
     ''' <summary>
@@ -102,14 +102,14 @@ Public Class RichTextBox
     ''' sequential x, y fields.
     ''' </summary>
     <Runtime.InteropServices.DllImport("user32", EntryPoint:="SendMessageA", CharSet:=Runtime.InteropServices.CharSet.Auto, SetLastError:=True)> _
-    Private Shared Function SendMessage(ByVal hWnd As IntPtr, ByVal msg As Integer, ByVal wParam As Integer, ByVal lParam As POINT) As IntPtr
+    Private Shared Function NativeSendMessage(ByVal hWnd As IntPtr, ByVal msg As Integer, ByVal wParam As Integer, ByVal lParam As POINT) As IntPtr
     End Function
 
     ''' <summary>
     ''' Reads or sets the background colour of the current selection only. The same mask value is
     ''' used in both directions.
     ''' </summary>
-    Public Property SelectionBackColor As Color
+    Public Shadows Property SelectionBackColor As Color
         Get
 
             Dim selectionCharFormat As New CharFormat2
@@ -385,6 +385,9 @@ __RestoreSelection:
         Dim l_Max As Integer
         Dim l_Min As Integer
 
+        ' Without user32 (Mono on Linux) the caret is moved to the end and scrolled into view.
+        If Not m_blnHasUser32 Then Me.Select(Me.TextLength, 0) : Me.ScrollToCaret() : Return
+
         ' Bar 1 is SB_VERT.
         GetScrollRange(Me.Handle, 1, l_Min, l_Max)
 
@@ -397,6 +400,9 @@ __RestoreSelection:
     Public Sub ScrollToStart()
         Dim l_Max As Integer
         Dim l_Min As Integer
+
+        ' Without user32 (Mono on Linux) the caret is moved to the start and scrolled into view.
+        If Not m_blnHasUser32 Then Me.Select(0, 0) : Me.ScrollToCaret() : Return
 
         GetScrollRange(Me.Handle, 1, l_Min, l_Max)
 
