@@ -1,6 +1,7 @@
 using System;
 using System.Linq;
 using System.Data;
+using TORTEZA.FileSystemItems;
 
 namespace TORTEZA.MailExaminerCommon
 {

@@ -7,11 +7,6 @@ using System.Security.Cryptography;
 using System.Windows.Forms;
 using TORTEZA.SysMessagingItems;
 
-using Itenso.Rtf;
-using Itenso.Rtf.Converter.Html;
-using Itenso.Rtf.Interpreter;
-using Itenso.Rtf.Parser;
-using Itenso.Sys;
 namespace TORTEZA.MessagingHelper
 {
     public class MessageCLASS
