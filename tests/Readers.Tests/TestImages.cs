@@ -116,21 +116,20 @@ namespace Readers.Tests
         /// </summary>
         internal static IFileSystemReader Open(string image)
         {
-            byte[] bytes = File.ReadAllBytes(image);
+            FileStream stream = File.OpenRead(image);
             FileSystemReaderParams parameters = new FileSystemReaderParams();
             parameters.ReaderID = "R1";
             parameters.DriveFilePath = image;
             parameters.BootSectorBlock = new byte[512];
-            Array.Copy(bytes, parameters.BootSectorBlock, 512);
+            stream.Read(parameters.BootSectorBlock, 0, 512);
             IFileSystemReader reader = new TORTEZA.FileSystemReaderManager.FileSystemReaderManager().GetFileSystemReader(parameters);
             if (reader != null)
                 reader.eGetBufferEvent += delegate (out byte[] buffer, long offset, long size)
                 {
                     buffer = new byte[size];
-                    if (offset >= bytes.Length) return 0;
-                    int count = (int)Math.Min(size, bytes.Length - offset);
-                    Array.Copy(bytes, offset, buffer, 0, count);
-                    return count;
+                    if (offset >= stream.Length) return 0;
+                    stream.Seek(offset, SeekOrigin.Begin);
+                    return stream.Read(buffer, 0, (int)size);
                 };
             return reader;
         }
