@@ -8,7 +8,6 @@ using System.IO;
 using System.Reflection;
 using System.Diagnostics;
 using System.Collections.Specialized;
-using SelriVel.MailPreview;
 using SelriVel.UI.MailViewer.Forms;
 using Microsoft.Win32;
 
@@ -60,6 +59,7 @@ namespace SelriVel.UI.MailPreview.Forms
             this.webBrowser_AttachmentPreview.Name = "webBrowser_AttachmentPreview";
             this.webBrowser_AttachmentPreview.Size = new System.Drawing.Size(794, 572);
             this.webBrowser_AttachmentPreview.TabIndex = 0;
+            this.webBrowser_AttachmentPreview.Navigating += new System.Windows.Forms.WebBrowserNavigatingEventHandler(this.webBrowser_AttachmentPreview_Navigating);
             // 
             // pnlBack
             // 

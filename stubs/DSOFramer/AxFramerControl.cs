@@ -23,8 +23,12 @@ namespace DSOFramer
 
 namespace AxDSOFramer
 {
-    public class AxFramerControl : Control
+    public class AxFramerControl : Control, System.ComponentModel.ISupportInitialize
     {
+        // The form designer brackets the control's setup with these (009 AttachmentPreview).
+        public void BeginInit() { }
+        public void EndInit() { }
+
         public bool Menubar { get; set; }
         public bool MenuAccelerators { get; set; }
         public bool Toolbars { get; set; }
