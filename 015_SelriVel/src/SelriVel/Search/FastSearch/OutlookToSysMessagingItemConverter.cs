@@ -88,9 +88,7 @@ namespace SelriVel.Search.FastSearch
                 else if (p_objOutlookItem is Microsoft.Office.Interop.Outlook.NoteItem)
                 {
                     objOutlookMailFolder = (Microsoft.Office.Interop.Outlook.MAPIFolder)(p_objOutlookItem as Microsoft.Office.Interop.Outlook.NoteItem).Parent;
-                    // Notes are tagged Inbox here, while GetSysMessagingGenericItemFromOutlookItem
-                    // and GetFolderType use Note.
-                    objFolderID = new FolderID(p_strReaderID, objOutlookMailFolder.StoreID, objOutlookMailFolder.EntryID, FolderType.Inbox);
+                    objFolderID = new FolderID(p_strReaderID, objOutlookMailFolder.StoreID, objOutlookMailFolder.EntryID, FolderType.Note);
                 }
                 else if (p_objOutlookItem is Microsoft.Office.Interop.Outlook.JournalItem)
                 {
