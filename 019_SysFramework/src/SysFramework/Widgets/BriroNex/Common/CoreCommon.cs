@@ -57,7 +57,18 @@ namespace Core
             l_objGrid.Columns[MessageClass.constants.AttachmentsDTCols.SOURCE_FILE_NAME].Visible = false;
             l_objGrid.Columns[MessageClass.constants.AttachmentsDTCols.Mail_ID_CLASS_OBJECT].Visible = false;
             l_objGrid.Columns[MessageClass.constants.AttachmentsDTCols.ATTACHMENT_ID_CLASS_OBJECT].Visible = false;
+            l_objGrid.CellFormatting += new DataGridViewCellFormattingEventHandler(AttachmentGrid_CellFormatting);
             return l_objGrid;
+        }
+
+        /// <summary>Shows an icon cell's bytes (an image file) as the image.</summary>
+        private static void AttachmentGrid_CellFormatting(object sender, DataGridViewCellFormattingEventArgs e)
+        {
+            if (e.Value is byte[])
+            {
+                e.Value = System.Drawing.Image.FromStream(new System.IO.MemoryStream((byte[])e.Value));
+                e.FormattingApplied = true;
+            }
         }
     }
 }

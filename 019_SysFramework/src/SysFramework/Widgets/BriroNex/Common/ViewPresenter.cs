@@ -73,7 +73,7 @@ namespace SysFramework.Widgets.BriroNex
                 StringBuilder l_sbEml = new StringBuilder(TabPages.Presenter.MessageHeaderViewPresenter.GetHeaderText(p_objMail));
                 l_sbEml.Append("\r\n");
                 l_sbEml.Append(p_objMail.Body);
-                File.WriteAllText(l_strPath, l_sbEml.ToString(), Encoding.UTF8);
+                File.WriteAllText(l_strPath, l_sbEml.ToString(), new UTF8Encoding(false));
                 p_objMail.m_strEMLFilePath = l_strPath;
                 m_FileCreated(l_strPath);
             }
