@@ -29,11 +29,11 @@ namespace PropertyGridEx
 
         public void Add(CustomProperty p_objProperty) { List.Add(p_objProperty); }
 
-        /// <summary>True when a row of the same name is held already.</summary>
+        /// <summary>True when a row of the same name and category is held already.</summary>
         public bool Contains(CustomProperty p_objProperty)
         {
             foreach (CustomProperty l_objProperty in List)
-                if (l_objProperty.Name == p_objProperty.Name) return true;
+                if (l_objProperty.Name == p_objProperty.Name && l_objProperty.Category == p_objProperty.Category) return true;
             return false;
         }
 
