@@ -457,7 +457,7 @@ namespace TORTEZA.FileSystemUIComponent
                     AssignFilters(ref val, ref Name);
                     // The form is hidden, not closed, so this instance and its path lists stay
                     // alive for the caller.
-                    Visible = false;
+                    DialogResult = DialogResult.OK;
                 }
             }
             catch (Exception objException)

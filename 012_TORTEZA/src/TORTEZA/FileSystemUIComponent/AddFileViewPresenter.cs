@@ -144,7 +144,7 @@ namespace TORTEZA.FileSystemUIComponent
                         objAddFileView.sysTextBoxPath.Text = string.Empty;
                         return blnResult;
                     }
-                    objAddFileView.SelectedFilesPath.Add(objAddFileView.sysTextBoxPath.Text.ToLower());
+                    objAddFileView.SelectedFilesPath.Add(objAddFileView.sysTextBoxPath.Text);
                     objAddFileView.ScannedFilesPath.Add(objAddFileView.sysTextBoxPath.Text.ToLower());
                 }
                 // If folder is selected then increment counter. This will traverse only folder.
@@ -263,7 +263,7 @@ namespace TORTEZA.FileSystemUIComponent
                         if (!string.IsNullOrEmpty(strFilePath)
                             && strFilePath.ToLower().EndsWith(AppSettings.ScanFileExt.ToLower()))
                         {
-                            lstFilesPath.Add(strFilePath.ToLower());
+                            lstFilesPath.Add(strFilePath);
                         }
                     }
                     catch(Exception exc)

@@ -772,10 +772,8 @@ namespace TORTEZA.FileSystemUIComponent
             try
             {
                 // The root is always the last top-level node, so the image added most recently
-                // must receive its folders and partitions before another image is added. The index
-                // comes from the explore tree's count for both trees; this assumes both trees
-                // always get their top-level nodes in the same order.
-                f_objRoot = p_objTreeView.Nodes[sysTreeViewExplore.Nodes.Count - 1];
+                // must receive its folders and partitions before another image is added.
+                f_objRoot = p_objTreeView.Nodes[p_objTreeView.Nodes.Count - 1];
                 ///Get the parent node to which this node has to be added onto..
                 f_objNodesCollection = f_objRoot.Nodes.Find(p_objFolder.ParentFolderID.ToString(), true);
 
@@ -787,9 +785,9 @@ namespace TORTEZA.FileSystemUIComponent
                 {
                     // The fallback parent is the node named after the first path component.
                     // Partition nodes are named by their label, so a top-level folder lands under
-                    // its partition. A FolderPath without a backslash makes IndexOf return -1 and
-                    // Substring throw; the throw is logged and the node is not added.
-                    f_objNodesCollection = f_objRoot.Nodes.Find(p_objFolder.FolderPath.Substring(0, p_objFolder.FolderPath.IndexOf('\\')), true);
+                    // its partition. A FolderPath without a separator (\ or the readers' / on Linux) makes
+                    // IndexOfAny return -1 and Substring throw; the throw is logged and the node is not added.
+                    f_objNodesCollection = f_objRoot.Nodes.Find(p_objFolder.FolderPath.Substring(0, p_objFolder.FolderPath.IndexOfAny(new char[] { '\\', '/' })), true);
                     if (f_objNodesCollection != null && f_objNodesCollection.Length > 0)
                     {
                         f_objParent = f_objNodesCollection[0];
@@ -866,7 +864,7 @@ namespace TORTEZA.FileSystemUIComponent
         private void AddPartitions(PartitionInfo[] p_objPartitions,ref SysFramework.Tools.SysTreeView.SysTreeView p_objTreeView)
         {
             //Root is the last node of the tree-view
-            TreeNode Root = p_objTreeView.Nodes[sysTreeViewExplore.Nodes.Count - 1];
+            TreeNode Root = p_objTreeView.Nodes[p_objTreeView.Nodes.Count - 1];
             TreeNode newNode = null;
             TagProperies nodeTag = null;
             try
@@ -1327,10 +1325,9 @@ namespace TORTEZA.FileSystemUIComponent
         {
             try
             {
-                string strFilePath = System.IO.Path.GetDirectoryName(Assembly.GetExecutingAssembly().CodeBase);
+                // CodeBase is a file URI; its LocalPath is the assembly's file-system path.
+                string strFilePath = System.IO.Path.GetDirectoryName(new Uri(Assembly.GetExecutingAssembly().CodeBase).LocalPath);
                 string preveiwFolder = Path.Combine(strFilePath, "Previews");
-                // CodeBase is a file URI. Converting it through Uri.LocalPath gives a normal
-                // file-system path for the Previews folder.
                 Uri objURI = new Uri(preveiwFolder);
                 preveiwFolder = objURI.LocalPath;
                 // The Previews folder is created on first use beside the assembly.

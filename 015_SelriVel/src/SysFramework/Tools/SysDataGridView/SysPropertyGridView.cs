@@ -1,4 +1,5 @@
 using System;
+using System.Collections.Generic;
 using System.Drawing;
 using System.Windows.Forms;
 
@@ -14,6 +15,27 @@ namespace SysFramework.Tools.SysDataGridView
         public bool IsMainTainDeletedProperty { get; set; }
         public string DeletedDTColumnName { get; set; }
         public string ReadDTColumnName { get; set; }
+
+        private static readonly bool s_bMono = Type.GetType("Mono.Runtime") != null;
+        private readonly Dictionary<Icon, Bitmap> m_dicIconBitmaps = new Dictionary<Icon, Bitmap>();
+
+        /// <summary>
+        /// Mono's image cell paints only Image values (an Icon throws InvalidCastException), so there an icon
+        /// cell value is handed on as its bitmap, made once per icon.
+        /// </summary>
+        protected override void OnCellFormatting(DataGridViewCellFormattingEventArgs e)
+        {
+            Icon l_objIcon = e.Value as Icon;
+            if (s_bMono && l_objIcon != null)
+            {
+                Bitmap l_objBitmap;
+                if (!m_dicIconBitmaps.TryGetValue(l_objIcon, out l_objBitmap))
+                    m_dicIconBitmaps[l_objIcon] = l_objBitmap = l_objIcon.ToBitmap();
+                e.Value = l_objBitmap;
+                e.FormattingApplied = true;
+            }
+            base.OnCellFormatting(e);
+        }
 
         protected override void OnRowPrePaint(DataGridViewRowPrePaintEventArgs e)
         {
