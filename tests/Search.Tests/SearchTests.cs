@@ -102,6 +102,10 @@ namespace Search.Tests
             QueryBuilderClass l_objQuery = new QueryBuilderClass();
             l_objQuery.AddTextFilterToFiltersList("Subject", "o", null, "0", MessagingItemType.MAIL, FilterType.None);
 
+            // The mail program searches on its UI thread: Outlook raises the completion there, through the
+            // message loop, after the search call has returned (xunit's own context would run it on a pool
+            // thread, racing the strategy's record of the running search).
+            SynchronizationContext.SetSynchronizationContext(new WindowsFormsSynchronizationContext());
             SearchManager l_objManager = new SearchManager();
             List<Mail> l_objFound = new List<Mail>();
             ManualResetEvent l_objDone = new ManualResetEvent(false);
@@ -112,7 +116,6 @@ namespace Search.Tests
             };
             l_objManager.StartSearch(l_objQuery, new Dictionary<string, string> { { "reader-1", l_strNamed } });
 
-            // Outlook raises the completion through the message loop when the caller has one.
             for (int i = 0; i < 200 && !l_objDone.WaitOne(50); i++)
                 Application.DoEvents();
             Assert.True(l_objDone.WaitOne(0));
