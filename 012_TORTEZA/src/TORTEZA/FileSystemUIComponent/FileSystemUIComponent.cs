@@ -1861,7 +1861,7 @@ namespace TORTEZA.FileSystemUIComponent
                     }
                 }
                 m_objExploreUsrCntrl.ClearGrid();
-                m_objSrchUsrCntrl.ClearGrid();
+                m_objSrchUsrCntrl?.ClearGrid();
                 // Only nodes whose tag is a string, meaning image file nodes, are removed from
                 // both trees and closed. For any other node the grids are still cleared.
                 if (propsSelctedNode != null && propsSelctedNode.objTag.GetType() == typeof(string))
@@ -1874,11 +1874,11 @@ namespace TORTEZA.FileSystemUIComponent
                 // The search view is told whether any image remains open.
                 if (sysTreeViewSearch.Nodes.Count == 0)
                 {
-                    m_objSrchUsrCntrl.ClearDataView(true);
+                    m_objSrchUsrCntrl?.ClearDataView(true);
                 }
                 else
                 {
-                    m_objSrchUsrCntrl.ClearDataView(false);
+                    m_objSrchUsrCntrl?.ClearDataView(false);
                 }
             }
         }

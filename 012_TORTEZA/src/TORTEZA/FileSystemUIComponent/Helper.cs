@@ -101,6 +101,7 @@ namespace TORTEZA.FileSystemUIComponent
         {
             try
             {
+                addCheckBoxColumn(p_dataGrid, " ", true);
                 addImageColumn(p_dataGrid, "Type", true);
                 addCheckBoxColumn(p_dataGrid, "Deleted", false);
                 addTextBoxColumn(p_dataGrid, "Name", true);
@@ -190,6 +191,8 @@ namespace TORTEZA.FileSystemUIComponent
             try
             {
                 p_dataTable = new DataTable();
+                // " " is the row selection check box that SetCheckedStatus and getSelectedIds use.
+                p_dataTable.Columns.Add(" ", typeof(Boolean));
                 if (!p_dataTable.Columns.Contains("Type"))
                 {
                     p_dataTable.Columns.Add("Type", typeof(Icon));
@@ -298,6 +301,7 @@ namespace TORTEZA.FileSystemUIComponent
                     row["Size (MB)"] = iSizeInKB;
 
                 row["Deleted"] = p_objFile.Deleted;
+                row[" "] = p_bSelNodeStatus;
                 row["File_ID"] = p_objFile.FileID.FileNodeNumber;
 
                 if (filesTable.Columns.Contains("Reader ID"))
@@ -432,6 +436,7 @@ namespace TORTEZA.FileSystemUIComponent
                     row["Size (MB)"] = iSizeInKB;
 
                 row["Deleted"] = p_objFile.Deleted;
+                row[" "] = p_bSelNodeStatus;
                 row["File_ID"] = p_objFile.FileID.FileNodeNumber;
 
                 filesTable.Rows.Add(row);
