@@ -1,7 +1,7 @@
 // Stand-in for the outside mail viewer programs OutlookViewer.exe, OSTViewer.exe and EDBViewer.exe, which the
 // main window starts for a .pst, .ost or .edb file found in a disk image. It takes its one argument back apart
 // with the project's ObjectConverter (image path, type, serialized SysFile), prints which file of which image
-// it was asked to open, and shows the same in a window. It does not read mail.
+// it was asked to open (also to Logs/MailViewer.log beside it), and shows the same in a window. It does not read mail.
 using System;
 using System.IO;
 using System.Reflection;
@@ -31,6 +31,10 @@ namespace MailViewer
             string l_strReport = l_strViewer + " asked to open " + l_objFile.Name + " (" + l_strInImage + ", " + l_objFile.ActualSize
                 + " bytes" + (l_objFile.Deleted ? ", deleted" : "") + ") of image " + l_strImage;
             Console.WriteLine(l_strReport);
+            // The same line goes to Logs/MailViewer.log beside the program, where the program's own log lies.
+            string l_strLogs = Path.Combine(Path.GetDirectoryName(Assembly.GetEntryAssembly().Location), "Logs");
+            Directory.CreateDirectory(l_strLogs);
+            File.AppendAllText(Path.Combine(l_strLogs, "MailViewer.log"), l_strReport + Environment.NewLine);
 
             Application.EnableVisualStyles();
             using (Form l_objForm = new Form())

@@ -78,7 +78,7 @@ namespace SysFramework.Tools
             {
                 l_objForm.Text = "About " + p_strTitle;
                 l_objForm.FormBorderStyle = FormBorderStyle.FixedDialog;
-                l_objForm.StartPosition = FormStartPosition.CenterParent;
+                l_objForm.StartPosition = FormStartPosition.CenterScreen;
                 l_objForm.MinimizeBox = l_objForm.MaximizeBox = l_objForm.ShowInTaskbar = false;
                 l_objForm.ClientSize = new Size(360, 150);
 
