@@ -165,7 +165,7 @@ namespace MainWindow.Tests
         }
 
         [Fact]
-        public void SearchFindsTickedFolderFilesByNameAndAlertsWithoutCriteria()
+        public void SearchFindsTickedFolderFilesByNameOrDateWithItsAlerts()
         {
             WithScannedImage((objForm, objDriver) =>
             {
@@ -187,6 +187,17 @@ namespace MainWindow.Tests
                 objText.Text = "NOTE";
                 objButton.PerformClick();
                 Assert.Equal(new[] { "NOTE.TXT" }, Names(objSearch));
+
+                // By date: files modified today (the image was made today); a range ending tomorrow is refused.
+                objText.Text = string.Empty;
+                Field<ComboBox>(objSearch, "comboBxFilterType").SelectedItem = "Modified";
+                objButton.PerformClick();
+                Assert.Equal(new[] { "NOTE.TXT", "PIC.PNG", "?ONE.TXT" }, Names(objSearch));
+                Field<DateTimePicker>(objSearch, "dateTimePickerTo").Value = DateTime.Now.AddDays(1);
+                objButton.PerformClick();
+                Assert.Equal("Please enter a proper date range.", objDriver.Alerts.Last());
+                Field<DateTimePicker>(objSearch, "dateTimePickerTo").Value = DateTime.Now;
+                objButton.PerformClick();
                 // Ticking the node again ticks the result rows with it.
                 Node(objTree, m_strPath).Checked = false;
                 Assert.False(Node(objTree, "DOCS").Checked);
