@@ -785,9 +785,9 @@ namespace TORTEZA.FileSystemUIComponent
                 {
                     // The fallback parent is the node named after the first path component.
                     // Partition nodes are named by their label, so a top-level folder lands under
-                    // its partition. A FolderPath without a separator (\ or the readers' / on Linux) makes
-                    // IndexOfAny return -1 and Substring throw; the throw is logged and the node is not added.
-                    f_objNodesCollection = f_objRoot.Nodes.Find(p_objFolder.FolderPath.Substring(0, p_objFolder.FolderPath.IndexOfAny(new char[] { '\\', '/' })), true);
+                    // its partition. A FolderPath without a backslash makes IndexOf return -1 and
+                    // Substring throw; the throw is logged and the node is not added.
+                    f_objNodesCollection = f_objRoot.Nodes.Find(p_objFolder.FolderPath.Substring(0, p_objFolder.FolderPath.IndexOf('\\')), true);
                     if (f_objNodesCollection != null && f_objNodesCollection.Length > 0)
                     {
                         f_objParent = f_objNodesCollection[0];
