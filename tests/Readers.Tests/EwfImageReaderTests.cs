@@ -11,7 +11,7 @@ namespace Readers.Tests
     /// </summary>
     public class EwfImageReaderTests : IDisposable
     {
-        readonly string folder = EwfTestImages.NewFolder();
+        readonly string folder = TestImages.NewFolder();
 
         public void Dispose()
         {

@@ -14,7 +14,7 @@ namespace Readers.Tests
     /// </summary>
     public class StorageReaderManagerTests : IDisposable
     {
-        readonly string folder = EwfTestImages.NewFolder();
+        readonly string folder = TestImages.NewFolder();
 
         public void Dispose()
         {
