@@ -783,6 +783,7 @@ namespace TORTEZA.FAT32Reader
         /// <param name="p_lngOffsetForRootDirectory">Root Directory Offset</param>
         /// <param name="p_uintStartClusterNumber">Start Cluster number</param>
         /// <param name="p_lngOldParentID">Old Parent ID</param>
+        /// <param name="p_strLongName">Long name begun at the end of the cluster before, if any</param>
         /// <returns></returns>
         private bool ReadNode(long p_lngOffset, long p_lngOffsetForRootDirectory, ref uint p_uintStartClusterNumber, long p_lngOldParentID, string p_strLongName = null)
         {

@@ -455,8 +455,8 @@ namespace TORTEZA.FileSystemUIComponent
                     // all checked in that mode anyway.
                     objAddFileViewPresenter.objScanFilter.ALL = sysRadioButtonAll.Checked;
                     AssignFilters(ref val, ref Name);
-                    // The form is hidden, not closed, so this instance and its path lists stay
-                    // alive for the caller.
+                    // The modal dialog ends but is not disposed, so this instance and its path
+                    // lists stay alive for the caller.
                     DialogResult = DialogResult.OK;
                 }
             }

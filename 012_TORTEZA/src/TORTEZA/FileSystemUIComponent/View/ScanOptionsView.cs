@@ -41,7 +41,7 @@ namespace TORTEZA.FileSystemUIComponent.View
             }
 
             // Anything other than Normal counts as deep, so a new scan-type radio button would
-            // silently map to SCAN_DEEP.
+            // silently map to Advance.
             if (sysRadioButtonNormal.Checked == true)
             {
                 mscantype = ScanType.Quick;
