@@ -1,5 +1,3 @@
-using System.Text;
-
 namespace QUABEVIK.Libewfcs
 {
     /// <summary>

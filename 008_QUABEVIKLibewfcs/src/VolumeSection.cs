@@ -6,7 +6,6 @@ namespace QUABEVIK.Libewfcs
     /// </summary>
     class VolumeSection
     {
-        internal readonly int ChunkCount;
         internal readonly int SectorsPerChunk;
         internal readonly int BytesPerSector;
 
@@ -14,7 +13,6 @@ namespace QUABEVIK.Libewfcs
         {
             byte[] data = new byte[sectionPrefix.SectionSize - SectionPrefix.Size];
             reader.ReadAdler32(sectionPrefix.SegmentName, sectionPrefix.Offset + SectionPrefix.Size, data.Length, data, 0);
-            ChunkCount = (int)EWFSegmentFileReader.BytesToUInt(data, 4);
             SectorsPerChunk = (int)EWFSegmentFileReader.BytesToUInt(data, 8);
             BytesPerSector = (int)EWFSegmentFileReader.BytesToUInt(data, 12);
         }
