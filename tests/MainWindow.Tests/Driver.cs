@@ -1,10 +1,10 @@
 using System;
 using System.Collections.Generic;
-using System.Diagnostics;
 using System.IO;
 using System.Linq;
 using System.Reflection;
 using System.Windows.Forms;
+using Readers.Tests;
 
 namespace MainWindow.Tests
 {
@@ -60,27 +60,11 @@ namespace MainWindow.Tests
             m_objTimer.Stop();
             m_objTimer.Dispose();
         }
-
-        /// <summary>
-        /// Runs a program the tests need (mkfs.vfat, mtools, ewfacquire) and fails on a non-zero exit.
-        /// </summary>
-        internal static void Run(string p_strProgram, string p_strArgs, string p_strFolder)
-        {
-            ProcessStartInfo objStart = new ProcessStartInfo(p_strProgram, p_strArgs) { WorkingDirectory = p_strFolder, UseShellExecute = false, RedirectStandardOutput = true, RedirectStandardError = true };
-            objStart.EnvironmentVariables["MTOOLS_SKIP_CHECK"] = "1";
-            using (Process objProcess = Process.Start(objStart))
-            {
-                string strOut = objProcess.StandardOutput.ReadToEnd() + objProcess.StandardError.ReadToEnd();
-                objProcess.WaitForExit();
-                if (objProcess.ExitCode != 0)
-                    throw new InvalidOperationException(p_strProgram + " " + p_strArgs + ": " + strOut);
-            }
-        }
     }
 
     /// <summary>
-    /// One E01 of a 40 MiB FAT32 image, made once: DOCS holds NOTE.TXT, PIC.PNG and a deleted GONE.TXT; the root
-    /// holds MAIL.PST and README.TXT.
+    /// One E01 of a 40 MiB FAT32 image, made once (with the Readers tests' TestImages): DOCS holds NOTE.TXT,
+    /// PIC.PNG and a deleted GONE.TXT; the root holds MAIL.PST and README.TXT.
     /// </summary>
     public sealed class Fat32Image : IDisposable
     {
@@ -88,21 +72,19 @@ namespace MainWindow.Tests
 
         public Fat32Image()
         {
-            string strFolder = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "mainwindow-" + Guid.NewGuid().ToString("N"));
-            Directory.CreateDirectory(strFolder);
+            string strFolder = TestImages.NewFolder();
             File.WriteAllText(System.IO.Path.Combine(strFolder, "note.txt"), "hello text file\n");
             File.WriteAllBytes(System.IO.Path.Combine(strFolder, "mail.pst"), new byte[3000]);
             using (FileStream objStream = File.Create(System.IO.Path.Combine(strFolder, "fat.img"))) objStream.SetLength(40 * 1024 * 1024);
-            Driver.Run("mkfs.vfat", "-F 32 -S 512 -s 1 fat.img", strFolder);
-            Driver.Run("mmd", "-i fat.img ::/docs", strFolder);
-            Driver.Run("mcopy", "-i fat.img note.txt ::/docs/note.txt", strFolder);
-            Driver.Run("mcopy", "-i fat.img mail.pst ::/docs/pic.png", strFolder);
-            Driver.Run("mcopy", "-i fat.img note.txt ::/docs/gone.txt", strFolder);
-            Driver.Run("mdel", "-i fat.img ::/docs/gone.txt", strFolder);
-            Driver.Run("mcopy", "-i fat.img mail.pst ::/mail.pst", strFolder);
-            Driver.Run("mcopy", "-i fat.img note.txt ::/readme.txt", strFolder);
-            Driver.Run("ewfacquire", "-u -q -f encase6 -c deflate:fast -t Fat fat.img", strFolder);
-            Path = System.IO.Path.Combine(strFolder, "Fat.E01");
+            TestImages.Run(strFolder, "mkfs.vfat", "-F 32 -S 512 -s 1 fat.img");
+            TestImages.Run(strFolder, "mmd", "-i fat.img ::/docs");
+            TestImages.Run(strFolder, "mcopy", "-i fat.img note.txt ::/docs/note.txt");
+            TestImages.Run(strFolder, "mcopy", "-i fat.img mail.pst ::/docs/pic.png");
+            TestImages.Run(strFolder, "mcopy", "-i fat.img note.txt ::/docs/gone.txt");
+            TestImages.Run(strFolder, "mdel", "-i fat.img ::/docs/gone.txt");
+            TestImages.Run(strFolder, "mcopy", "-i fat.img mail.pst ::/mail.pst");
+            TestImages.Run(strFolder, "mcopy", "-i fat.img note.txt ::/readme.txt");
+            Path = TestImages.MakeE01(System.IO.Path.Combine(strFolder, "fat.img"), "Fat", "-c deflate:fast");
         }
 
         public void Dispose()

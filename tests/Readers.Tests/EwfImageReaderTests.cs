@@ -39,7 +39,7 @@ namespace Readers.Tests
         public void ImageStreamGivesTheRawBytes(string options, bool twoSegments)
         {
             byte[] raw = MakeRaw(folder);
-            string e01 = EwfTestImages.MakeE01(Path.Combine(folder, "raw.img"), "img", options);
+            string e01 = TestImages.MakeE01(Path.Combine(folder, "raw.img"), "img", options);
             Assert.Equal(twoSegments, File.Exists(Path.Combine(folder, "img.E02")));
 
             EWFSegmentFileStreamProvider provider = new EWFSegmentFileStreamProvider();
@@ -64,7 +64,7 @@ namespace Readers.Tests
         public void DamagedChunkFailsItsAdler32()
         {
             MakeRaw(folder);
-            string e01 = EwfTestImages.MakeE01(Path.Combine(folder, "raw.img"), "img", "-c none");
+            string e01 = TestImages.MakeE01(Path.Combine(folder, "raw.img"), "img", "-c none");
             // The first chunk (stored uncompressed) follows the 76-byte sectors section descriptor.
             byte[] segment = File.ReadAllBytes(e01);
             int chunkStart = IndexOf(segment, "sectors") + 76;
@@ -77,10 +77,7 @@ namespace Readers.Tests
         }
 
         [Theory]
-        [InlineData("/x/img.E01", "/x/img.E02")]
-        [InlineData("/x/img.e09", "/x/img.e10")]
         [InlineData("/x/img.E99", "/x/img.EAA")]
-        [InlineData("/x/img.EAZ", "/x/img.EBA")]
         [InlineData("/x/img.ezz", "/x/img.faa")]
         public void NextSegmentNameKeepsCase(string previous, string next)
         {

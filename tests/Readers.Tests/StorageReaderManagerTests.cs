@@ -46,7 +46,7 @@ namespace Readers.Tests
         [Fact]
         public void E01OfFat32IsOpenedAndScanned()
         {
-            string e01 = EwfTestImages.MakeE01(EwfTestImages.MakeFat32(folder), "fat", "-c deflate:fast");
+            string e01 = TestImages.MakeE01(TestImages.MakeFat32(folder), "fat", "-c deflate:fast");
 
             IStorageReader reader = OpenThroughXml(e01);
             Assert.NotNull(reader);

@@ -9,9 +9,9 @@ using TORTEZA.FileSystemReader;
 namespace Readers.Tests
 {
     /// <summary>
-    /// Makes small raw FAT32 (dosfstools, mtools) and NTFS (ntfs-3g's mkntfs, ntfscp) images at test
-    /// time in a temporary folder, and opens them the way E01Reader does: boot sector to
-    /// FileSystemReaderManager, image bytes through DelGetBuffer.
+    /// Makes small raw FAT32 (dosfstools, mtools) and NTFS (ntfs-3g's mkntfs, ntfscp) images and their
+    /// EWF copies (ewf-tools) at test time in a temporary folder, and opens them the way E01Reader does:
+    /// boot sector to FileSystemReaderManager, image bytes through DelGetBuffer.
     /// </summary>
     static class TestImages
     {
@@ -58,6 +58,16 @@ namespace Readers.Tests
         {
             using (FileStream stream = File.Create(Path.Combine(folder, name))) stream.SetLength(mebibytes * 1024L * 1024);
             return Path.Combine(folder, name);
+        }
+
+        /// <summary>
+        /// ewfacquire's EnCase 6 copy of a raw image; returns the path of the first segment, target.E01.
+        /// </summary>
+        internal static string MakeE01(string rawImage, string target, string options)
+        {
+            string folder = Path.GetDirectoryName(rawImage);
+            Run(folder, "ewfacquire", "-u -q -f encase6 -b 64 " + options + " -t " + target + " " + Path.GetFileName(rawImage));
+            return Path.Combine(folder, target + ".E01");
         }
 
         /// <summary>
