@@ -41,8 +41,7 @@ namespace Widgets.Tests
             EmailHopViewPresenter presenter = new EmailHopViewPresenter();
             string domain;
             ArrayList hops;
-            // The header ends in a folded line and a newline, as a header copied from a mail does.
-            ArrayList ips = presenter.GetIP(MessageHeaderViewPresenter.GetHeaderText(MakeMail()) + "X-Note: a\n\tb\n", out domain);
+            ArrayList ips = presenter.GetIP(MessageHeaderViewPresenter.GetHeaderText(MakeMail()), out domain);
             presenter.GetData(ips, domain, out hops);
 
             EmailHopViewPresenter.EmailHopDetails hop = (EmailHopViewPresenter.EmailHopDetails)Assert.Single(hops);

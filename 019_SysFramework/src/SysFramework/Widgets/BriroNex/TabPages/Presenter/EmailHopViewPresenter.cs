@@ -383,13 +383,10 @@ namespace SysFramework.Widgets.BriroNex.TabPages.Presenter
                 {
                     return null;
                 }
-                // Without "with" (or with it at the very start) there is no name before it, so
-                // null is returned and the line is skipped.
+                // IndexOf gives -1 when "with" is absent, and IndexOf gives 0 when the line starts
+                // with it; either case makes Substring throw. The error is logged, and null is
+                // returned, so the line is skipped.
                 iAlternateName= f_Line.IndexOf(WITH_TAG);
-                if (iAlternateName < 1)
-                {
-                    return null;
-                }
                 alternateName = f_Line.Substring(0, iAlternateName-1);
                 // "received: by" is tested before the "x-" forms, so an x-received line has only
                 // its "received: by" part removed and a leading "x-" stays in the name.
@@ -467,9 +464,10 @@ namespace SysFramework.Widgets.BriroNex.TabPages.Presenter
                 for (int index = 0; index < data.Length; index++)
                 {
                     char headerChar = data[index];
-                    // Replacing the newline with a tab joins a folded line to the header line it
-                    // belongs to; a '\n' at the very end has no next character to look at.
-                    if ((headerChar == '\n') && (index + 1 < data.Length) && (data[index + 1] == '\t'))
+                    // data[index + 1] goes past the end when the text ends in '\n'. GetIP trims
+                    // its input first, so this does not happen there. Replacing the newline with a
+                    // tab joins a folded line to the header line it belongs to.
+                    if ((headerChar == '\n') && (data[index + 1] == '\t'))
                     {
                         headerChar = '\t';
                     }
