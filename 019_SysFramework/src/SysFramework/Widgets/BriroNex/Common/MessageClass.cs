@@ -57,7 +57,6 @@ namespace SysFramework.Widgets.BriroNex
         /// <summary>Element and attribute names of the attachment category XML.</summary>
         internal static class Attachment
         {
-            internal const string Category = "Category";
             internal const string Sub_Category = "Sub_Category";
             internal const string Extension = "Extension";
             internal const string DISPLAY_NAME = "DISPLAY_NAME";

@@ -170,8 +170,6 @@ namespace SysFramework.Widgets.BriroNex.TabControls
                 if (l_objView == null)
                     continue;
                 m_allTabPages.Add(l_objPage);
-                l_objView.ViewParent = l_objPage;
-                l_objView.ViewContainer = this;
                 if (l_objView.ObjViewPresenter != null)
                 {
                     l_objView.ObjViewPresenter.m_OnRequestItem = RaiseRequestItem;

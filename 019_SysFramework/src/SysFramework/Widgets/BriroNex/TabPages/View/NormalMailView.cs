@@ -15,14 +15,14 @@ namespace SysFramework.Widgets.BriroNex.TabPages.View
     {
         private TextBox m_txtHeaders;
         private ListBox m_listAttachments;
-        private RichTextBox m_rtbBody;
+        private Weldazo.Windows.Forms.RichTextBox m_rtbBody;
         private WebBrowser m_webBrowserBody;
 
         public NormalMailView()
         {
             m_txtHeaders = new TextBox { Multiline = true, ReadOnly = true, Dock = DockStyle.Top, Height = 96, BackColor = Color.White, BorderStyle = BorderStyle.None };
             m_listAttachments = new ListBox { Dock = DockStyle.Bottom, Height = 48 };
-            m_rtbBody = new RichTextBox { Dock = DockStyle.Fill, ReadOnly = true, BackColor = Color.White, BorderStyle = BorderStyle.None };
+            m_rtbBody = new Weldazo.Windows.Forms.RichTextBox { Dock = DockStyle.Fill, ReadOnly = true, BackColor = Color.White, BorderStyle = BorderStyle.None };
             m_webBrowserBody = new WebBrowser { Dock = DockStyle.Fill, ScriptErrorsSuppressed = true, Visible = false };
             Controls.Add(m_rtbBody);
             Controls.Add(m_webBrowserBody);
@@ -84,24 +84,18 @@ namespace SysFramework.Widgets.BriroNex.TabPages.View
             return true;
         }
 
-        /// <summary>Gives every occurrence of each hit a yellow background.</summary>
+        /// <summary>Gives every occurrence of each hit a yellow background (the 004 RichTextBox's Highlight).</summary>
         private void MarkTokens(HighlightTokens[] p_tokens)
         {
             if (p_tokens == null)
                 return;
+            System.Collections.Generic.List<Weldazo.Windows.Forms.SelectionIndex> l_lstHits = new System.Collections.Generic.List<Weldazo.Windows.Forms.SelectionIndex>();
             foreach (HighlightTokens l_objToken in p_tokens)
             {
                 string l_strToken = (l_objToken.value ?? string.Empty).Trim('\\').Trim('"');
-                if (l_strToken.Length == 0)
-                    continue;
-                for (int l_intIndex = m_rtbBody.Text.IndexOf(l_strToken, StringComparison.OrdinalIgnoreCase); l_intIndex >= 0;
-                     l_intIndex = m_rtbBody.Text.IndexOf(l_strToken, l_intIndex + l_strToken.Length, StringComparison.OrdinalIgnoreCase))
-                {
-                    m_rtbBody.Select(l_intIndex, l_strToken.Length);
-                    m_rtbBody.SelectionBackColor = Color.Yellow;
-                }
+                if (l_strToken.Length > 0)
+                    m_rtbBody.Highlight(l_strToken, Color.Yellow, false, false, ref l_lstHits);
             }
-            m_rtbBody.Select(0, 0);
         }
 
         internal override void ResetControl()
