@@ -438,7 +438,7 @@ namespace SelriVel.Search.FastSearch
                                     {
                                         // The combo is found by the same "comboBox_" prefix that
                                         // addComboBoxFilterForField gave it; its selected item is
-                                        // ComboBoxItem.
+                                        // a ComboBoxItem.
                                         ComboBox objField = (ComboBox)objCurrentControl.Controls["comboBox_" + objCurrentControl.Name];
                                         ComboBoxItem objItemField = (ComboBoxItem)objField.SelectedItem;
 
