@@ -9,10 +9,7 @@ namespace DSOFramer
 {
     public enum dsoActivationPolicy
     {
-        dsoDefaultBehavior = 0,
-        dsoKeepUIActiveOnAppDeactive = 1,
-        dsoCompCloseOnAppDeactive = 2,
-        dsoIPDeactivateOnCompDeactive = 4
+        dsoKeepUIActiveOnAppDeactive = 1
     }
 
     /// <summary>The COM class; creating it stands for "the control is registered".</summary>

@@ -8,13 +8,13 @@ using System.Windows.Forms;
 namespace DevComponents.DotNetBar
 {
     /// <summary>Corner shape of a control's border.</summary>
-    public enum eCornerType { Inherit, Square, Rounded, Diagonal }
+    public enum eCornerType { Square }
 
     /// <summary>Colour scheme of a ButtonX.</summary>
-    public enum eButtonColor { Flat, Blue, BlueWithBackground, Orange, OrangeWithBackground, Office2007WithBackground }
+    public enum eButtonColor { Flat, BlueWithBackground }
 
     /// <summary>Visual style of a control.</summary>
-    public enum eDotNetBarStyle { OfficeXP, Office2003, Office2007, StyleManagerControlled }
+    public enum eDotNetBarStyle { StyleManagerControlled }
 
     /// <summary>
     /// Border settings of a control: Class names a border style, CornerType its corners.
@@ -95,7 +95,7 @@ namespace DevComponents.DotNetBar.Validator
         public string LicenseKey { get; set; }
 
         /// <summary>Colour of the focused control.</summary>
-        public Color FocusHighlightColor { get; set; } = Color.FromArgb(250, 209, 135);
+        private static readonly Color FocusHighlightColor = Color.FromArgb(250, 209, 135);
 
         public void SetHighlightOnFocus(Control p_objControl, bool p_bHighlight)
         {

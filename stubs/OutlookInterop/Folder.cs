@@ -124,7 +124,7 @@ namespace Microsoft.Office.Interop.Outlook
         }
     }
 
-    /// <summary>The subfolders of a folder; the indexer counts from 1.</summary>
+    /// <summary>The subfolders of a folder.</summary>
     public class Folders : IEnumerable
     {
         private readonly MAPIFolder m_objParent;
@@ -133,16 +133,6 @@ namespace Microsoft.Office.Interop.Outlook
         internal Folders(MAPIFolder p_objParent)
         {
             m_objParent = p_objParent;
-        }
-
-        public int Count
-        {
-            get { return m_objFolders.Count; }
-        }
-
-        public MAPIFolder this[object Index]
-        {
-            get { return m_objFolders[Convert.ToInt32(Index) - 1]; }
         }
 
         /// <summary>Creates a subfolder; Type is its OlItemType (default: the parent's).</summary>
@@ -160,7 +150,7 @@ namespace Microsoft.Office.Interop.Outlook
         }
     }
 
-    /// <summary>The items of a folder; the indexer counts from 1.</summary>
+    /// <summary>The items of a folder.</summary>
     public class Items : IEnumerable
     {
         private readonly MAPIFolder m_objFolder;
@@ -169,16 +159,6 @@ namespace Microsoft.Office.Interop.Outlook
         internal Items(MAPIFolder p_objFolder)
         {
             m_objFolder = p_objFolder;
-        }
-
-        public int Count
-        {
-            get { return List.Count; }
-        }
-
-        public object this[object Index]
-        {
-            get { return List[Convert.ToInt32(Index) - 1]; }
         }
 
         /// <summary>Creates a new item of the given OlItemType (default: the folder's) in this folder.</summary>

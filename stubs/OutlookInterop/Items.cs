@@ -407,7 +407,7 @@ namespace Microsoft.Office.Interop.Outlook
         }
     }
 
-    /// <summary>The attachments of an item; the indexer counts from 1.</summary>
+    /// <summary>The attachments of an item.</summary>
     public class Attachments : IEnumerable
     {
         private readonly List<Attachment> m_objAttachments = new List<Attachment>();
@@ -415,11 +415,6 @@ namespace Microsoft.Office.Interop.Outlook
         public int Count
         {
             get { return m_objAttachments.Count; }
-        }
-
-        public Attachment this[object Index]
-        {
-            get { return m_objAttachments[Convert.ToInt32(Index) - 1]; }
         }
 
         /// <summary>Attaches a copy of the file at Source (a path).</summary>
@@ -446,11 +441,6 @@ namespace Microsoft.Office.Interop.Outlook
     public class Recipients : IEnumerable
     {
         private readonly List<Recipient> m_objRecipients = new List<Recipient>();
-
-        public int Count
-        {
-            get { return m_objRecipients.Count; }
-        }
 
         public IEnumerator GetEnumerator()
         {

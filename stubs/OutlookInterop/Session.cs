@@ -77,7 +77,7 @@ namespace Microsoft.Office.Interop.Outlook
 
             List<object> l_objItems = new List<object>();
             l_objFolder.CollectItems(l_objItems, Convert.ToBoolean(SearchSubFolders));
-            Search l_objSearch = new Search(Scope, Convert.ToString(Filter), Convert.ToBoolean(SearchSubFolders), Convert.ToString(Tag), new Results(l_objItems));
+            Search l_objSearch = new Search(Convert.ToString(Tag), new Results(l_objItems));
 
             SendOrPostCallback l_objRaise = delegate { RaiseSearchEnd(l_objSearch); };
             SynchronizationContext l_objContext = SynchronizationContext.Current;
@@ -204,12 +204,9 @@ namespace Microsoft.Office.Interop.Outlook
         {
             FilePath = p_strFilePath;
             StoreID = Guid.NewGuid().ToString("N").ToUpperInvariant();
-            DisplayName = System.IO.Path.GetFileNameWithoutExtension(p_strFilePath);
             IsInstantSearchEnabled = true;
-            m_objRootFolder = new Folder(this, null, DisplayName, OlItemType.olMailItem);
+            m_objRootFolder = new Folder(this, null, System.IO.Path.GetFileNameWithoutExtension(p_strFilePath), OlItemType.olMailItem);
         }
-
-        public string DisplayName { get; set; }
 
         public string FilePath { get; private set; }
 
@@ -258,20 +255,11 @@ namespace Microsoft.Office.Interop.Outlook
     /// <summary>A running or finished AdvancedSearch.</summary>
     public class Search
     {
-        internal Search(string p_strScope, string p_strFilter, bool p_bSearchSubFolders, string p_strTag, Results p_objResults)
+        internal Search(string p_strTag, Results p_objResults)
         {
-            Scope = p_strScope;
-            Filter = p_strFilter;
-            SearchSubFolders = p_bSearchSubFolders;
             Tag = p_strTag;
             Results = p_objResults;
         }
-
-        public string Scope { get; private set; }
-
-        public string Filter { get; private set; }
-
-        public bool SearchSubFolders { get; private set; }
 
         public string Tag { get; private set; }
 

@@ -25,8 +25,6 @@ namespace PropertyGridEx
     /// <summary>The rows of one grid; set it as a PropertyGrid's SelectedObject. Names are the row keys.</summary>
     public class CustomPropertyGridClass : CollectionBase, ICustomTypeDescriptor
     {
-        public CustomProperty this[int index] { get { return (CustomProperty)List[index]; } }
-
         public void Add(CustomProperty p_objProperty) { List.Add(p_objProperty); }
 
         /// <summary>True when a row of the same name and category is held already.</summary>
