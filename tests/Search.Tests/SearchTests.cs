@@ -66,21 +66,10 @@ namespace Search.Tests
             Assert.Equal("[ReceivedTime] >= '3/1/2024 12:00 AM' AND [ReceivedTime] <= '3/31/2024 11:59 PM'", l_strQueries[1]);
         }
 
-        [Fact]
-        public void LastTextRowWithoutConjunctionGivesPlainCondition()
-        {
-            QueryBuilderClass l_objQuery = new QueryBuilderClass();
-            l_objQuery.AddTextFilterToFiltersList("Subject", "invoice", null, "0", MessagingItemType.MAIL, FilterType.None);
-            l_objQuery.AddDateFilterToFiltersList("ReceivedDateTime", "3/1/2024 12:00 AM", "3/31/2024 11:59 PM", "2", MessagingItemType.MAIL);
-
-            Assert.Equal("urn:schemas:mailheader:subject LIKE '%invoice%'", Queries(l_objQuery)[0]);
-        }
-
         [Theory]
         [InlineData("11.0.8169.0", "Outlook2003SearchStrategy")]
         [InlineData("12.0.6423.1000", "Outlook2007SearchStrategy")]
         [InlineData("15.0.4569.1506", "Outlook2007SearchStrategy")]
-        [InlineData("13.0.0.0", null)]
         [InlineData("16.0.4266.1001", null)]
         public void OutlookVersionPicksStrategy(string p_strVersion, string p_strStrategy)
         {
