@@ -33,10 +33,11 @@ namespace SelriVel.UI.MailPreview
             ActivexControl
         }
 
-        /// <summary>Upper-case extensions, with the dot, that can be previewed.</summary>
+        /// <summary>Upper-case extensions, with the dot, that can be previewed: Office files (DSOFramer), PDF, and what a browser shows.</summary>
         public static List<string> m_objSupportedExtention = new List<string>(new string[] {
-            ".DOC", ".DOCX", ".XLS", ".XLSX", ".CSV", ".PPT", ".PPTX", ".PDF", ".TXT", ".HTM", ".HTML", ".MHT",
-            ".XML", ".RTF", ".EML", ".JPG", ".JPEG", ".GIF", ".PNG", ".BMP" });
+            ".DOC", ".DOCX", ".DOCM", ".DOTX", ".DOTM", ".XLS", ".XLSX", ".XLSM", ".XLTX", ".XLTM", ".XLSB", ".XLAM", ".XLL", ".CSV",
+            ".PPT", ".PPTX", ".PPTM", ".POTX", ".POTM", ".PPAM", ".PPSX", ".PPSM", ".PDF",
+            ".TXT", ".HTM", ".HTML", ".MHT", ".XML", ".RTF", ".EML", ".JPG", ".JPEG", ".GIF", ".PNG", ".BMP" });
 
         /// <summary>Folder attachments are written to for preview.</summary>
         public static string m_strPreViewFolderPath;

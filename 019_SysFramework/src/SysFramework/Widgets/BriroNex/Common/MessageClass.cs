@@ -28,13 +28,10 @@ namespace SysFramework.Widgets.BriroNex
         /// <summary>Upper-case extensions, with the dot, that the attachment view can show.</summary>
         internal static List<string> m_objSupportedPrevieFileExtention;
 
-        /// <summary>Fills the previewable extensions: Office files (DSOFramer), PDF, and what a browser shows.</summary>
+        /// <summary>Fills the previewable extensions: MailControl's list, shared with the attachment preview form.</summary>
         internal static void AddSupportedExtension()
         {
-            m_objSupportedPrevieFileExtention = new List<string>(new string[] {
-                ".DOC", ".DOCX", ".DOCM", ".DOTX", ".DOTM", ".XLS", ".XLSX", ".XLSM", ".XLTX", ".XLTM", ".XLSB", ".XLAM", ".XLL", ".CSV",
-                ".PPT", ".PPTX", ".PPTM", ".POTX", ".POTM", ".PPAM", ".PPSX", ".PPSM", ".PDF",
-                ".TXT", ".HTM", ".HTML", ".MHT", ".XML", ".RTF", ".EML", ".JPG", ".JPEG", ".GIF", ".PNG", ".BMP" });
+            m_objSupportedPrevieFileExtention = SelriVel.UI.MailPreview.MailControl.m_objSupportedExtention;
         }
 
         internal static class constants
