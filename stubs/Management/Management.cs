@@ -9,8 +9,6 @@ using System.Collections;
 using System.Collections.Generic;
 using System.Configuration;
 using System.IO;
-using System.Net;
-using System.Net.NetworkInformation;
 using System.Runtime.InteropServices;
 using System.Text.RegularExpressions;
 
@@ -66,23 +64,8 @@ namespace System.Management
 
         private static bool IsThisMachine(string p_strMachine)
         {
-            if (p_strMachine == "." || string.Equals(p_strMachine, "localhost", StringComparison.OrdinalIgnoreCase)
-                || string.Equals(p_strMachine, Environment.MachineName, StringComparison.OrdinalIgnoreCase))
-                return true;
-            var l_lstLocal = new List<IPAddress>();
-            foreach (NetworkInterface l_objNic in NetworkInterface.GetAllNetworkInterfaces())
-                foreach (UnicastIPAddressInformation l_objAddr in l_objNic.GetIPProperties().UnicastAddresses)
-                    l_lstLocal.Add(l_objAddr.Address);
-            try
-            {
-                foreach (IPAddress l_objAddr in Dns.GetHostAddresses(p_strMachine))
-                    if (IPAddress.IsLoopback(l_objAddr) || l_lstLocal.Contains(l_objAddr))
-                        return true;
-            }
-            catch (Exception)
-            {
-            }
-            return false;
+            return p_strMachine == "." || string.Equals(p_strMachine, "localhost", StringComparison.OrdinalIgnoreCase)
+                || string.Equals(p_strMachine, Environment.MachineName, StringComparison.OrdinalIgnoreCase);
         }
     }
 
