@@ -85,13 +85,21 @@ namespace MainWindow.Tests
         /// </summary>
         private void Scan(FileSystemUIComponent p_objForm, Driver p_objDriver)
         {
+            int intSeen = 0;
             p_objDriver.OnDialog = objDialog =>
             {
                 AddFileView objAdd = objDialog as AddFileView;
                 if (objAdd == null)
                     return;
+                // Seen again, the dialog refused the path (its alert is recorded): cancel it.
+                if (intSeen++ > 0)
+                {
+                    objAdd.sysButtonCancel.PerformClick();
+                    return;
+                }
                 objAdd.sysTextBoxPath.Text = m_strPath;
-                objAdd.sysButtonOK.PerformClick();
+                // Clicked once the timer tick has returned, so the timer can answer the alerts OK raises.
+                objAdd.BeginInvoke(new Action(objAdd.sysButtonOK.PerformClick));
             };
             Field<ToolStripButton>(p_objForm, "toolStripBtn_Scan").PerformClick();
             p_objDriver.OnDialog = null;
@@ -220,6 +228,9 @@ namespace MainWindow.Tests
                 Call(objForm, "f_ToolStrpMnuItm_Click", null, EventArgs.Empty);
                 Assert.DoesNotContain(m_strPath, objTree.Nodes.Cast<TreeNode>().Select(n => n.Text));
                 Assert.DoesNotContain(m_strPath, Field<TreeView>(objForm, "sysTreeViewSearch").Nodes.Cast<TreeNode>().Select(n => n.Text));
+                // A closed image can be scanned again.
+                Scan(objForm, objDriver);
+                Assert.Equal(new[] { "The scan completed successfully." }, objDriver.Alerts);
             });
         }
 

@@ -84,9 +84,9 @@ namespace TORTEZA.FileSystemUIComponent
 
         internal void FileClosed(string p_strFilePath)
         {
-           if (objAddFileView.ScannedFilesPath.Contains(p_strFilePath))
+           if (objAddFileView.ScannedFilesPath.Contains(p_strFilePath.ToLower()))
             {
-                objAddFileView.ScannedFilesPath.Remove(p_strFilePath);
+                objAddFileView.ScannedFilesPath.Remove(p_strFilePath.ToLower());
             }
            if (objAddFileView.SelectedFilesPath.Contains(p_strFilePath))
            {
@@ -300,7 +300,7 @@ namespace TORTEZA.FileSystemUIComponent
                     {
                         strFilePath = p_objSelected[intCnt];
 
-                        if (!string.IsNullOrEmpty(strFilePath) && p_objScanned.Contains(strFilePath))
+                        if (!string.IsNullOrEmpty(strFilePath) && p_objScanned.Contains(strFilePath.ToLower()))
                         {
                             if (objRemoveList == null)
                             {
