@@ -11,7 +11,7 @@ rm -rf "$results"; mkdir -p "$results"
 status=0
 for dll in bin/*.Tests.dll; do
   name=$(basename "$dll" .dll)
-  xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" "$dll" -noshadow -parallel none -xml "$results/$name.xml" || status=1
+  timeout 1200 xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" "$dll" -noshadow -parallel none -xml "$results/$name.xml" || status=1
 done
 python3 - "$results" $(ls bin/*.Tests.dll | xargs -n1 basename | sed 's/\.dll$//') <<'PY' || status=1
 import sys, os, xml.etree.ElementTree as ET
