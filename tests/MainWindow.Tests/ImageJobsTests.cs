@@ -167,9 +167,9 @@ namespace MainWindow.Tests
                     Thread.Sleep(100);
                 Assert.Equal("OutlookViewer asked to open MAIL.PST (Partition0\\MAIL.PST, 3000 bytes) of image " + m_strPath, File.ReadAllText(strLog).Trim());
             });
-            // The viewer's window stays open until closed; end it.
+            // The viewer's window stays open until closed; end this test's viewer (its argument names this image).
             foreach (string strProc in Directory.GetDirectories("/proc").Where(d => File.Exists(d + "/cmdline")))
-                try { if (File.ReadAllText(strProc + "/cmdline").Contains("OutlookViewer.exe")) System.Diagnostics.Process.GetProcessById(int.Parse(Path.GetFileName(strProc))).Kill(); } catch (Exception) { }
+                try { if (File.ReadAllText(strProc + "/cmdline").Contains(m_strPath)) System.Diagnostics.Process.GetProcessById(int.Parse(Path.GetFileName(strProc))).Kill(); } catch (Exception) { }
         }
 
         [Fact]
