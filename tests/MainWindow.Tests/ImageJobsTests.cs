@@ -81,23 +81,26 @@ namespace MainWindow.Tests
         }
 
         /// <summary>
-        /// Scan as the user does it: the Scan button, the image path typed into Add File, OK, the alert answered.
+        /// Scan as the user does it: the Scan button, the image path (or each given path in turn, while the
+        /// dialog refuses them) typed into Add File, OK, the alert answered.
         /// </summary>
-        private void Scan(FileSystemUIComponent p_objForm, Driver p_objDriver)
+        private void Scan(FileSystemUIComponent p_objForm, Driver p_objDriver, params string[] p_arrPaths)
         {
+            if (p_arrPaths.Length == 0)
+                p_arrPaths = new[] { m_strPath };
             int intSeen = 0;
             p_objDriver.OnDialog = objDialog =>
             {
                 AddFileView objAdd = objDialog as AddFileView;
                 if (objAdd == null)
                     return;
-                // Seen again, the dialog refused the path (its alert is recorded): cancel it.
-                if (intSeen++ > 0)
+                // Seen again after the last path, the dialog refused it (its alert is recorded): cancel it.
+                if (intSeen == p_arrPaths.Length)
                 {
                     objAdd.sysButtonCancel.PerformClick();
                     return;
                 }
-                objAdd.sysTextBoxPath.Text = m_strPath;
+                objAdd.sysTextBoxPath.Text = p_arrPaths[intSeen++];
                 // Clicked once the timer tick has returned, so the timer can answer the alerts OK raises.
                 objAdd.BeginInvoke(new Action(objAdd.sysButtonOK.PerformClick));
             };
@@ -115,6 +118,19 @@ namespace MainWindow.Tests
                     Assert.Equal(new[] { "The scan completed successfully." }, objDriver.Alerts);
                     objDriver.Alerts.Clear();
                     p_actTest(objForm, objDriver);
+                }
+            });
+        }
+
+        [Fact]
+        public void AddFileRefusesAnEmptyOrMissingPathWithItsAlert()
+        {
+            WithMainWindow(objForm =>
+            {
+                using (Driver objDriver = new Driver())
+                {
+                    Scan(objForm, objDriver, "", m_strPath + ".missing");
+                    Assert.Equal(new[] { "Please select an input type: File or Folder.", "The selected file path is not valid." }, objDriver.Alerts);
                 }
             });
         }
