@@ -602,7 +602,7 @@ namespace TORTEZA.E01Reader
         /// Function to close the image stream. Frees up memory resources.
         /// </summary>
         [MethodImpl(MethodImplOptions.NoInlining)]
-        private void CloseStream()
+        public void CloseStream()
         {
             // Each member is nulled after closing so InitializeStream can tell the chain must be
             // rebuilt and a second call does nothing.

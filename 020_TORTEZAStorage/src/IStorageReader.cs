@@ -47,6 +47,10 @@ namespace TORTEZA.Storage
         List<SysFolder> GetSubFolders(FolderID p_objFolderID);
         void Search(SearchReaderParams p_objSearchReaderParams);
         void GetRootDirectoryFiles();
+        /// <summary>
+        /// Closes the image's streams (segment files); called when the image is closed.
+        /// </summary>
+        void CloseStream();
     }
 
     /// <summary>

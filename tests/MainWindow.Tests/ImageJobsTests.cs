@@ -1,5 +1,6 @@
 using System;
 using System.Data;
+using System.Diagnostics;
 using System.IO;
 using System.Linq;
 using System.Reflection;
@@ -61,6 +62,16 @@ namespace MainWindow.Tests
         {
             TreeNode objNode = Node(p_objTree, p_strText);
             Call(p_objTree, "OnMouseClick", new MouseEventArgs(p_enumButton, 1, objNode.Bounds.X + 2, objNode.Bounds.Y + 2, 0));
+        }
+
+        /// <summary>
+        /// The files this process holds open (the links in /proc/PID/fd).
+        /// </summary>
+        private static string OpenFiles()
+        {
+            ProcessStartInfo objStart = new ProcessStartInfo("ls", "-l /proc/" + System.Diagnostics.Process.GetCurrentProcess().Id + "/fd") { UseShellExecute = false, RedirectStandardOutput = true };
+            using (System.Diagnostics.Process objProcess = System.Diagnostics.Process.Start(objStart))
+                return objProcess.StandardOutput.ReadToEnd();
         }
 
         private static DataGridView Grid(Control p_objView)
@@ -240,8 +251,11 @@ namespace MainWindow.Tests
             WithScannedImage((objForm, objDriver) =>
             {
                 TreeView objTree = Field<TreeView>(objForm, "sysTreeViewExplore");
+                Assert.Contains(m_strPath, OpenFiles());
                 ClickNode(objTree, m_strPath, MouseButtons.Right);
                 Call(objForm, "f_ToolStrpMnuItm_Click", null, EventArgs.Empty);
+                // The reader is closed: its segment file is no longer held open.
+                Assert.DoesNotContain(m_strPath, OpenFiles());
                 Assert.DoesNotContain(m_strPath, objTree.Nodes.Cast<TreeNode>().Select(n => n.Text));
                 Assert.DoesNotContain(m_strPath, Field<TreeView>(objForm, "sysTreeViewSearch").Nodes.Cast<TreeNode>().Select(n => n.Text));
                 // A closed image can be scanned again.

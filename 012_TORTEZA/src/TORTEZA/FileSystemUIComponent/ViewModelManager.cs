@@ -233,6 +233,7 @@ namespace TORTEZA.FileSystemUIComponent
                 // Presenter is told before the entry is removed, because the reader's FilePath is
                 // needed for the notice.
                 objAddFileViewPresenter.FileClosed(objReader.FilePath);
+                objReader.CloseStream();
                 //After the file is closed, remove the object from the dictionary
                 m_dictReaderIDToReaderObjMap.Remove(p_strReaderID);
             }
