@@ -142,6 +142,14 @@ namespace MainWindow.Tests
                 {
                     Scan(objForm, objDriver, "", m_strPath + ".missing");
                     Assert.Equal(new[] { "Please select an input type: File or Folder.", "The selected file path is not valid." }, objDriver.Alerts);
+                    // A path typed after an earlier scan is scanned alone: the earlier image gets no second node.
+                    string strSecond = m_strPath.Replace(".E01", "b.E01");
+                    File.Copy(m_strPath, strSecond);
+                    Scan(objForm, objDriver);
+                    Scan(objForm, objDriver, strSecond);
+                    TreeNodeCollection colRoots = Field<TreeView>(objForm, "sysTreeViewExplore").Nodes;
+                    Assert.Equal(1, colRoots.Cast<TreeNode>().Count(n => n.Text == m_strPath));
+                    Assert.Equal(1, colRoots.Cast<TreeNode>().Count(n => n.Text == strSecond));
                 }
             });
         }

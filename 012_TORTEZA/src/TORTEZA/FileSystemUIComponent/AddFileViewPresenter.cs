@@ -144,6 +144,7 @@ namespace TORTEZA.FileSystemUIComponent
                         objAddFileView.sysTextBoxPath.Text = string.Empty;
                         return blnResult;
                     }
+                    objAddFileView.SelectedFilesPath.Clear();
                     objAddFileView.SelectedFilesPath.Add(objAddFileView.sysTextBoxPath.Text);
                     objAddFileView.ScannedFilesPath.Add(objAddFileView.sysTextBoxPath.Text.ToLower());
                 }
