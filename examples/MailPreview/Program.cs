@@ -1,6 +1,7 @@
 // Example: the mail program's part of the preview library. It makes a mail (internet headers with two
-// Received lines, a body, two attachments) and a contact, and shows them in the mail, attachment and
-// contact tab controls. With --tour it steps through every tab (printing "SHOW <control>/<tab>") and,
+// Received lines, a body, three attachments) and a contact, and shows them in the mail, attachment and
+// contact tab controls; the mail control is given the search hits ("report" in the subject and the body)
+// and the attachments it asks for, so a double-click on an attachment name in the Mail tab previews it. With --tour it steps through every tab (printing "SHOW <control>/<tab>") and,
 // on the attachment control, previews the PDF attachment, which writes it into the preview folder.
 using System;
 using System.Collections;
@@ -8,6 +9,7 @@ using System.Collections.Generic;
 using System.IO;
 using System.Text;
 using System.Windows.Forms;
+using SelriVel.UI.MailPreview;
 using SysFramework.Widgets.BriroNex;
 using SysFramework.Widgets.BriroNex.TabControls;
 using TORTEZA.SysMessagingItems;
@@ -54,6 +56,10 @@ namespace MailPreviewExample
 
             m_mailControl.OnRequestItem += RequestItem;
             m_attachmentControl.OnRequestItem += RequestItem;
+            m_mailControl.OnGetHighlightTokens += delegate {
+                return new Dictionary<string, HighlightTokens[]> {
+                    { "Subject", new[] { new HighlightTokens("report") } }, { "Body", new[] { new HighlightTokens("report") } } };
+            };
             m_mailControl.TabsVisibility = new SysPreviewTabControl.TabsVisibilityDetails {
                 NormalMailView = true, MailPropertiesView = true, MessageHeaderView = true, HexView = true,
                 EmailHopView = true, HierarchicalView = true, AttachmentView = true };
@@ -176,6 +182,7 @@ namespace MailPreviewExample
             l_objMail.Attachments.Add(MakeAttachment("report.pdf", ".pdf", Encoding.ASCII.GetBytes(
                 "%PDF-1.4\n1 0 obj << /Type /Catalog /Pages 2 0 R >> endobj\n2 0 obj << /Type /Pages /Kids [3 0 R] /Count 1 >> endobj\n" +
                 "3 0 obj << /Type /Page /Parent 2 0 R /MediaBox [0 0 200 200] >> endobj\ntrailer << /Root 1 0 R >>\n%%EOF\n"), 2));
+            l_objMail.Attachments.Add(MakeAttachment("setup.exe", ".exe", new byte[] { 0x4D, 0x5A, 0x90, 0x00 }, 3));
             l_objMail.AttachmentCount = l_objMail.Attachments.Count;
             return l_objMail;
         }

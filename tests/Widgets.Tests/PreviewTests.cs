@@ -1,10 +1,15 @@
 using System;
 using System.Collections;
+using System.Collections.Generic;
+using System.Drawing;
 using System.IO;
 using System.Linq;
 using System.Text;
+using System.Reflection;
 using System.Windows.Forms;
 using PropertyGridEx;
+using SelriVel.UI.MailPreview;
+using SelriVel.UI.MailPreview.Forms;
 using SysFramework.Tools.SysDataGridView;
 using SysFramework.Widgets.BriroNex;
 using SysFramework.Widgets.BriroNex.TabControls;
@@ -108,6 +113,43 @@ namespace Widgets.Tests
             finally
             {
                 Directory.Delete(folder, true);
+            }
+        }
+
+        static T Field<T>(object owner, string name)
+        {
+            return (T)owner.GetType().GetField(name, BindingFlags.NonPublic | BindingFlags.Instance).GetValue(owner);
+        }
+
+        [Fact]
+        public void MailTabMarksTheSubjectHitAndHandsAChosenAttachmentToAttachmentPreview()
+        {
+            Mail mail = MakeMail();
+            using (Form form = new Form())
+            {
+                SysMailPreviewTabControl control = new SysMailPreviewTabControl();
+                form.Controls.Add(control);
+                control.OnGetHighlightTokens += () => new Dictionary<string, HighlightTokens[]> { { "Subject", new[] { new HighlightTokens("report") } } };
+                control.OnRequestItem += id => mail.Attachments.Cast<Attachment>().First(a => a.Attachment_ID == id);
+                form.Show();
+                control.SetObjectToView(mail);
+                Application.DoEvents();
+
+                // "Subject: Report": the one hit marked is the subject's value, not the field's label.
+                string headers = Field<Weldazo.Windows.Forms.RichTextBox>(control.m_normalMailView, "m_rtbHeaders").Text;
+                Weldazo.Windows.Forms.SelectionIndex hit = Field<List<Weldazo.Windows.Forms.SelectionIndex>>(control.m_normalMailView, "m_lstHeaderHits").Single();
+                Assert.Equal(headers.IndexOf("Subject: Report") + 9, hit.m_start);
+                Assert.Equal(6, hit.m_length);
+                Assert.Equal(Color.Yellow, hit.m_highlightColor);
+
+                ListBox attachments = Field<ListBox>(control.m_normalMailView, "m_listAttachments");
+                attachments.SelectedIndex = 0;
+                typeof(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(attachments, new object[] { EventArgs.Empty });
+                using (AttachmentPreview preview = Application.OpenForms.OfType<AttachmentPreview>().Single())
+                {
+                    Assert.Equal("Attachment Preview(notes.txt)", preview.Text);
+                    Assert.Equal(Encoding.ASCII.GetBytes("notes"), preview.m_objAttachmentByteArray);
+                }
             }
         }
 

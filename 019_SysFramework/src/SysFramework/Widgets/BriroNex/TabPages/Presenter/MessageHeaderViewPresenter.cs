@@ -9,15 +9,13 @@ namespace SysFramework.Widgets.BriroNex.TabPages.Presenter
     /// <summary>Presenter of the message header tab: the mail's internet headers as text.</summary>
     internal class MessageHeaderViewPresenter : ViewPresenter
     {
-        /// <summary>The header text of a Mail; a string is passed through; anything else gives null.</summary>
+        /// <summary>The header text of a Mail; anything else gives null.</summary>
         internal override object InitViewDetails(object p_objectToView)
         {
             try
             {
                 if (p_objectToView is Mail)
                     return GetHeaderText((Mail)p_objectToView);
-                if (p_objectToView is string)
-                    return p_objectToView;
             }
             catch (Exception ex)
             {
@@ -28,7 +26,7 @@ namespace SysFramework.Widgets.BriroNex.TabPages.Presenter
 
         /// <summary>
         /// One "Name: value" line per internet header value, in the order held (Received lines newest
-        /// first, as they arrived); a mail without internet headers gives its From, To, CC, Subject and Date.
+        /// first, as they arrived); a mail without internet headers gives an empty text.
         /// </summary>
         internal static string GetHeaderText(Mail p_objMail)
         {
@@ -40,16 +38,6 @@ namespace SysFramework.Widgets.BriroNex.TabPages.Presenter
                         foreach (object l_objValue in l_kvpHeader.Value)
                             if (l_objValue != null)
                                 l_sbHeader.Append(l_kvpHeader.Key).Append(": ").Append(l_objValue).Append("\r\n");
-            }
-            else
-            {
-                l_sbHeader.Append("From: ").Append(string.IsNullOrEmpty(p_objMail.SenderName) ? p_objMail.SenderEmailAddress
-                                                   : p_objMail.SenderName + " <" + p_objMail.SenderEmailAddress + ">").Append("\r\n");
-                l_sbHeader.Append("To: ").Append(p_objMail.To).Append("\r\n");
-                if (!string.IsNullOrEmpty(p_objMail.CC))
-                    l_sbHeader.Append("CC: ").Append(p_objMail.CC).Append("\r\n");
-                l_sbHeader.Append("Subject: ").Append(p_objMail.Subject).Append("\r\n");
-                l_sbHeader.Append("Date: ").Append(p_objMail.SentOn.ToString("r")).Append("\r\n");
             }
             return l_sbHeader.ToString();
         }

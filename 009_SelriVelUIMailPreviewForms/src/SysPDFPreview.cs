@@ -1,3 +1,5 @@
+// Stand-in for the PDF preview control (MailExaminer.UserControls.SysPDFPreview), whose PDF renderer is not
+// rebuilt here: it writes the PDF into the preview folder and counts its pages; it draws no page.
 using System;
 using System.IO;
 using System.Text;
@@ -9,7 +11,7 @@ namespace MailExaminer.UserControls
     /// <summary>
     /// PDF preview panel: given the bytes of a PDF (FileByteArray, set last), it writes them into the
     /// preview folder (PreviewFilePath), counts the pages and shows the file, its page count and the
-    /// page in view. It has no PDF renderer: the page itself is not drawn.
+    /// page in view.
     /// </summary>
     public class SysPDFPreview : UserControl
     {
