@@ -1,8 +1,9 @@
 // Example: the mail program's part of the preview library. It makes a mail (internet headers with two
 // Received lines, a body, three attachments) and a contact, and shows them in the mail, attachment and
 // contact tab controls; the mail control is given the search hits ("report" in the subject and the body)
-// and the attachments it asks for, so a double-click on an attachment name in the Mail tab previews it. With --tour it steps through every tab (printing "SHOW <control>/<tab>") and,
-// on the attachment control, previews the PDF attachment, which writes it into the preview folder.
+// and the attachments it asks for, so a double-click on an attachment name in the Mail tab previews it.
+// With --tour it steps through every tab (printing "SHOW <control>/<tab>") and, on the attachment control,
+// previews the PDF attachment, which writes it into the preview folder.
 using System;
 using System.Collections;
 using System.Collections.Generic;

@@ -57,8 +57,8 @@ namespace SysFramework.Widgets.BriroNex
         }
 
         /// <summary>
-        /// Writes the mail as an .eml file (its internet headers, then the plain body) into the preview folder and keeps the path in m_strEMLFilePath;
-        /// a mail whose .eml exists already is left as it is.
+        /// Writes the mail as an .eml file (its internet headers, then the plain body) into the preview folder
+        /// and keeps the path in m_strEMLFilePath; a mail whose .eml exists already is left as it is.
         /// </summary>
         internal void ConvertEmailItemToEml(Mail p_objMail)
         {

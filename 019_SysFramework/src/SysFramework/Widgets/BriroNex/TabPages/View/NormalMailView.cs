@@ -69,7 +69,7 @@ namespace SysFramework.Widgets.BriroNex.TabPages.View
                     if (!string.IsNullOrEmpty(l_objHeader.Value))
                     {
                         l_strHeaders += (l_objHeader.Name == MailControl.AttributeName.SentOn ? "Date" : l_objHeader.Name.ToString()) + ": ";
-                        foreach (HighlightTokens l_objToken in l_objHeader.Tokens ?? new HighlightTokens[0])
+                        foreach (HighlightTokens l_objToken in l_objHeader.Tokens)
                         {
                             string l_strToken = TokenText(l_objToken);
                             for (int l_intAt = l_strToken.Length == 0 ? -1 : l_objHeader.Value.IndexOf(l_strToken, StringComparison.OrdinalIgnoreCase); l_intAt >= 0;
