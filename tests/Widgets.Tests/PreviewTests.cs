@@ -125,6 +125,8 @@ namespace Widgets.Tests
         public void MailTabMarksTheSubjectHitAndHandsAChosenAttachmentToAttachmentPreview()
         {
             Mail mail = MakeMail();
+            string folder = Path.Combine(Path.GetTempPath(), "WidgetsTests_" + Guid.NewGuid().ToString("N"));
+            SysPreviewTabControl.PreviewFolderPath = folder;
             using (Form form = new Form())
             {
                 SysMailPreviewTabControl control = new SysMailPreviewTabControl();
@@ -149,8 +151,10 @@ namespace Widgets.Tests
                 {
                     Assert.Equal("Attachment Preview(notes.txt)", preview.Text);
                     Assert.Equal(Encoding.ASCII.GetBytes("notes"), preview.m_objAttachmentByteArray);
+                    Assert.Equal(Encoding.ASCII.GetBytes("notes"), File.ReadAllBytes(Path.Combine(folder, "notes.txt")));
                 }
             }
+            Directory.Delete(folder, true);
         }
 
         [Fact]

@@ -138,8 +138,13 @@ namespace SysFramework.Widgets.BriroNex.TabPages.View
                     return;
                 NormalMailViewDetails.AttachmentDetails l_objAttachment = m_objDetails.Attachments[m_listAttachments.SelectedIndex];
                 byte[] l_arrBytes = ((NormalMailViewPresenter)ObjViewPresenter).MailControl_EventGetSelectedAttachmentData(l_objAttachment.ID);
-                new AttachmentPreview(l_objAttachment.Name, Path.Combine(MailControl.m_strPreViewFolderPath ?? string.Empty, l_objAttachment.Name),
-                                      MailControl.PreviewAttachmentInControl.ActivexControl, l_arrBytes).Show();
+                string l_strPath = Path.Combine(MailControl.m_strPreViewFolderPath ?? string.Empty, l_objAttachment.Name);
+                if (l_arrBytes != null)
+                {
+                    Directory.CreateDirectory(Path.GetDirectoryName(Path.GetFullPath(l_strPath)));
+                    File.WriteAllBytes(l_strPath, l_arrBytes);
+                }
+                new AttachmentPreview(l_objAttachment.Name, l_strPath, MailControl.PreviewAttachmentInControl.ActivexControl, l_arrBytes).Show();
             }
             catch (Exception ex)
             {
