@@ -46,6 +46,7 @@ Public Class RichTextBoxTests
             Assert.Equal(0, hits(0).m_start)
             Assert.Equal(8, hits(0).m_length)
             Assert.Equal(11, hits(1).m_start)
+            Assert.Equal(Color.Red.ToArgb(), BackColorAt(box, 11, 6).ToArgb())
 
             Dim caseHits As New List(Of SelectionIndex)
             box.Highlight("Foo", Color.Red, True, False, caseHits)

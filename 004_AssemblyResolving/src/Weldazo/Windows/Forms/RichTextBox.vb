@@ -296,6 +296,7 @@ Public Class RichTextBox
                     If size > -1 AndAlso Text.Length <> currentIndex Then
 
                         p_ListselectionIndexList.Add(New SelectionIndex(Me.SelectionStart, s_longstringToCheckAgainstwhatWeare_Searching.Length, Highlight))
+                        SelectionBackColor = Highlight
                         ' Searching resumes at the end of the match, so matches never overlap. A
                         ' match at 10 with length 6 resumes at 16.
                         currentIndex = Me.SelectionStart + SelectionLength
