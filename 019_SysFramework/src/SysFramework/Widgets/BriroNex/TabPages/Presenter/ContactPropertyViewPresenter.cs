@@ -8,7 +8,7 @@ using PropertyGridEx;
 namespace SysFramework.Widgets.BriroNex.TabPages.Presenter
 {
     /// <summary>
-    /// Subclass of <see cref="GalneVan.Widgets.MailPreview.ViewPresenter"/> class
+    /// Subclass of <see cref="SysFramework.Widgets.BriroNex.ViewPresenter"/> class
     /// that is responsible for retrieving all the properties of a ContactItem
     /// object to be displayed in the property viewer tab of the mail preview object.
     /// </summary>
