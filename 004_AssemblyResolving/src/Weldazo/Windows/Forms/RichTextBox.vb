@@ -154,7 +154,7 @@ Public Class RichTextBox
         Dim selectionCharFormat As New CharFormat2
         selectionCharFormat.crBackColor = CInt(&HFFFFFFFF)
         selectionCharFormat.dwMask = 67108864
-        selectionCharFormat.dwEffects = 67108864
+        selectionCharFormat.dwEffects = CFE_AUTOBACKCOLOR
         selectionCharFormat.cbSize = Runtime.InteropServices.Marshal.SizeOf(selectionCharFormat)
 
         SendMessage(Me.Handle, &H444, 1, selectionCharFormat)
@@ -389,8 +389,7 @@ __RestoreSelection:
         ' Without user32 (Mono on Linux) the caret is moved to the end and scrolled into view.
         If Not m_blnHasUser32 Then Me.Select(Me.TextLength, 0) : Me.ScrollToCaret() : Return
 
-        ' Bar 1 is SB_VERT.
-        GetScrollRange(Me.Handle, 1, l_Min, l_Max)
+        GetScrollRange(Me.Handle, ScrollBarTypes.SB_VERT, l_Min, l_Max)
 
         ' The target is the range maximum minus the control height. For example, a maximum of 2000
         ' with a height of 300 gives 1700.
@@ -405,7 +404,7 @@ __RestoreSelection:
         ' Without user32 (Mono on Linux) the caret is moved to the start and scrolled into view.
         If Not m_blnHasUser32 Then Me.Select(0, 0) : Me.ScrollToCaret() : Return
 
-        GetScrollRange(Me.Handle, 1, l_Min, l_Max)
+        GetScrollRange(Me.Handle, ScrollBarTypes.SB_VERT, l_Min, l_Max)
 
         SendMessage(Me.Handle, EMFlags.EM_SETSCROLLPOS, 0, New POINT(0, 0))
 
