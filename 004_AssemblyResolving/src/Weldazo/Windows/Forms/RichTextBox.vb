@@ -152,7 +152,7 @@ Public Class RichTextBox
         End If
 
         Dim selectionCharFormat As New CharFormat2
-        selectionCharFormat.crBackColor = CInt(&HFFFFFFFF)
+        selectionCharFormat.crBackColor = &HFFFFFFFF
         selectionCharFormat.dwMask = 67108864
         selectionCharFormat.dwEffects = CFE_AUTOBACKCOLOR
         selectionCharFormat.cbSize = Runtime.InteropServices.Marshal.SizeOf(selectionCharFormat)
@@ -252,10 +252,9 @@ Public Class RichTextBox
             GoTo __NormalStringCheck
         Else
 
-            Dim s_findString As String = FindWhat
             ' FindWhat must contain at least one non-space character here, since ls_wordArray(0)
             ' is read below.
-            ls_wordArray = s_findString.Split(New String() {" "}, StringSplitOptions.RemoveEmptyEntries)
+            ls_wordArray = FindWhat.Split(New String() {" "}, StringSplitOptions.RemoveEmptyEntries)
             fileContinue = False
 
         End If
@@ -267,7 +266,7 @@ Public Class RichTextBox
             ' NoHighlight keeps the selection unchanged. This call only locates a candidate start
             ' for the first word, without the case or whole-word options.
             indexToText = Find(ls_wordArray(0), currentIndex, RichTextBoxFinds.NoHighlight)
-            Dim size As Int32
+            Dim foundIndex As Int32
 
             If indexToText > -1 Then
                 ' For example, "foo bar" becomes "foobar".
@@ -292,8 +291,8 @@ Public Class RichTextBox
                 ' Find on the next line.
                 If String.Compare(s_tempFindWhat, s_findStringWithOutSpaces, True) = 0 Then
 
-                    size = Find(s_longstringToCheckAgainstwhatWeare_Searching, currentIndex, options)
-                    If size > -1 AndAlso Text.Length <> currentIndex Then
+                    foundIndex = Find(s_longstringToCheckAgainstwhatWeare_Searching, currentIndex, options)
+                    If foundIndex > -1 AndAlso Text.Length <> currentIndex Then
 
                         p_ListselectionIndexList.Add(New SelectionIndex(Me.SelectionStart, s_longstringToCheckAgainstwhatWeare_Searching.Length, Highlight))
                         SelectionBackColor = Highlight
@@ -322,12 +321,12 @@ Public Class RichTextBox
 __NormalStringCheck:
         While True
 
-            Dim size As Int32
+            Dim foundIndex As Int32
 
             ' Without NoHighlight, Find selects the match. SelectionStart and SelectionLength then
             ' describe it.
-            size = Find(FindWhat, currentIndex, options)
-            If size > -1 AndAlso Text.Length <> currentIndex Then
+            foundIndex = Find(FindWhat, currentIndex, options)
+            If foundIndex > -1 AndAlso Text.Length <> currentIndex Then
 
                 p_ListselectionIndexList.Add(New SelectionIndex(Me.SelectionStart, FindWhat.Length, Highlight))
                 SelectionBackColor = Highlight
