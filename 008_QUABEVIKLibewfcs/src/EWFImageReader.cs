@@ -112,9 +112,9 @@ namespace QUABEVIK.Libewfcs
                 }
                 else
                 {
-                    int localRead2 = ewfChunkReader.ReadChunk(currentChunkIndex, buffer, offset + bytesRead);
+                    int chunkRead = ewfChunkReader.ReadChunk(currentChunkIndex, buffer, offset + bytesRead);
                     // A chunk shorter than ChunkSize advances bytesRead by its real length.
-                    bytesRead += localRead2;
+                    bytesRead += chunkRead;
                 }
             }
             return bytesRead;

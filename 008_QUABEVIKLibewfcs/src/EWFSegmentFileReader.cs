@@ -170,8 +170,7 @@ namespace QUABEVIK.Libewfcs
             b %= adler32ModuloBase;
             // The result packs b into the high 16 bits and a into the low 16 bits; an empty range
             // gives 1.
-            uint adler32 = (b << 16) | a;
-            return adler32;
+            return (b << 16) | a;
         }
 
         /// <summary>
@@ -220,7 +219,7 @@ namespace QUABEVIK.Libewfcs
         [MethodImpl(MethodImplOptions.NoInlining)]
         internal static long BytesToLong(byte[] bytes, int arrayOffset)
         {
-            long value = ((long)bytes[arrayOffset]) |
+            return ((long)bytes[arrayOffset]) |
                             ((long)bytes[arrayOffset + 1] << 8) |
                             ((long)bytes[arrayOffset + 2] << 16) |
                             ((long)bytes[arrayOffset + 3] << 24) |
@@ -228,17 +227,15 @@ namespace QUABEVIK.Libewfcs
                             ((long)bytes[arrayOffset + 5] << 40) |
                             ((long)bytes[arrayOffset + 6] << 48) |
                             ((long)bytes[arrayOffset + 7] << 56);
-            return value;
         }
 
         [MethodImpl(MethodImplOptions.NoInlining)]
         internal static uint BytesToUInt(byte[] bytes, int arrayOffset)
         {
-            uint value = ((uint)bytes[arrayOffset]) |
+            return ((uint)bytes[arrayOffset]) |
                             ((uint)bytes[arrayOffset + 1] << 8) |
                             ((uint)bytes[arrayOffset + 2] << 16) |
                             ((uint)bytes[arrayOffset + 3] << 24);
-            return value;
         }
 
         [MethodImpl(MethodImplOptions.NoInlining)]

@@ -151,26 +151,20 @@ namespace TORTEZA.E01Reader
         [MethodImpl(MethodImplOptions.NoInlining)]
         public int Read(FileID p_objFileID, out byte[] p_btBuffer, long p_lngOffset, int p_intSize)
         {
-            int intReadBytes = 0;
             p_btBuffer = null;
 
             // No null check on FileSystemReader; a reader built with the default constructor
             // throws here.
-            intReadBytes = FileSystemReader.Read(p_objFileID, out p_btBuffer, p_lngOffset, p_intSize);
-
-            return intReadBytes;
+            return FileSystemReader.Read(p_objFileID, out p_btBuffer, p_lngOffset, p_intSize);
         }
 
         [MethodImpl(MethodImplOptions.NoInlining)]
         public int Read(out byte[] p_btBuffer, long p_lngOffset, int p_intSize)
         {
-            int intReadBytes = 0;
             p_btBuffer = null;
 
             // FileToPreview must be set before calling this overload, or the FileID access throws.
-            intReadBytes = FileSystemReader.Read(FileToPreview.FileID, out p_btBuffer, p_lngOffset, p_intSize);
-
-            return intReadBytes;
+            return FileSystemReader.Read(FileToPreview.FileID, out p_btBuffer, p_lngOffset, p_intSize);
         }
 
         /// <summary>
@@ -181,11 +175,7 @@ namespace TORTEZA.E01Reader
         [MethodImpl(MethodImplOptions.NoInlining)]
         public SysFile[] GetFiles(FileID[] p_objFileIDs)
         {
-            SysFile[] objFiles = null;
-
-            objFiles = FileSystemReader.ReadFileNodes(p_objFileIDs);
-
-            return objFiles;
+            return FileSystemReader.ReadFileNodes(p_objFileIDs);
         }
 
         /// <summary>
@@ -479,7 +469,7 @@ namespace TORTEZA.E01Reader
         {
             PartitionInfo[] objPartitions = null;
             PartitionInfo objPartition = null;
-            byte[] btRootSector = null;
+            byte[] btBootSector = null;
             long lngOrigPosition = 0;
             long lngCurSectorStartOffset = 0;
 
@@ -487,10 +477,10 @@ namespace TORTEZA.E01Reader
             // disturb a read in progress, such as during a scan.
             lngOrigPosition = this.ImageStream.Position;
             this.ImageStream.Seek(0, SeekOrigin.Begin);
-            btRootSector = GetBootSectorBlock(this.ImageStream);
+            btBootSector = GetBootSectorBlock(this.ImageStream);
             // The starting sector offset is always 0: the image is handled as one volume beginning
             // at its first byte.
-            objPartition = FileSystemReader.GetPartitionInfo(btRootSector, lngCurSectorStartOffset);
+            objPartition = FileSystemReader.GetPartitionInfo(btBootSector, lngCurSectorStartOffset);
             // since in E01 images there would only be a single partition
             // we fill the rest of the details
             objPartitions = new PartitionInfo[1];

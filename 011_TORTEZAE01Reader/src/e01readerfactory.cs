@@ -44,13 +44,9 @@ namespace TORTEZA.E01Reader
         [MethodImpl(MethodImplOptions.NoInlining)]
         internal E01Reader GenerateInstance(StorageParams p_objStorageParams)
         {
-            E01Reader objE01Reader  =   null;
-
             // Construction opens the segment files and reads the boot sector immediately, so an
             // unreadable path fails here rather than on first read.
-            objE01Reader    =   new E01Reader(p_objStorageParams.FileSystemReaderParams);
-
-            return objE01Reader;
+            return new E01Reader(p_objStorageParams.FileSystemReaderParams);
         }
     }
 }

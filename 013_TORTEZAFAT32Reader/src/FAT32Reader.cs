@@ -366,13 +366,13 @@ namespace TORTEZA.FAT32Reader
             int intTmpReadCount = 0;
             MemoryStream objTmpMemoryStr = null;
             BinaryReader objTmpBinary = null;
-            ushort us2 = 0;
-            ushort us1 = 0;
+            ushort usClusterHigh = 0;
+            ushort usClusterLow = 0;
             long lngTmpOffset = 0;
-            uint uiStartClustor = 0;
+            uint uiCurrentCluster = 0;
             uint uiCounter = 0;
             long lngOffset = 0;
-            uint ui = 0;
+            uint uiFirstCluster = 0;
             int intSize = 0;
             byte[] btInterBuffer = null;
 
@@ -390,23 +390,23 @@ namespace TORTEZA.FAT32Reader
                     objTmpMemoryStr = new MemoryStream(btTmpBuffer);
                     objTmpBinary = new BinaryReader(objTmpMemoryStr);
                     objTmpMemoryStr.Position = 20;
-                    us2 = objTmpBinary.ReadUInt16();
+                    usClusterHigh = objTmpBinary.ReadUInt16();
                     objTmpMemoryStr.Position += 4;
-                    us1 = objTmpBinary.ReadUInt16();
+                    usClusterLow = objTmpBinary.ReadUInt16();
 
-                    if (us2 == 0)
+                    if (usClusterHigh == 0)
                     {
-                        ui = us1;
-                        lngTmpOffset = ((us1 - 2) * BytesPerCluster) + RootDirOffset;
+                        uiFirstCluster = usClusterLow;
+                        lngTmpOffset = ((usClusterLow - 2) * BytesPerCluster) + RootDirOffset;
                     }
                     else
                     {
                         uint uiTmp = 0;
-                        uiTmp = us1;
-                        uint uiTmp1 = us2;
+                        uiTmp = usClusterLow;
+                        uint uiTmp1 = usClusterHigh;
                         uiTmp1 <<= 16;
                         uiTmp |= uiTmp1;
-                        ui = uiTmp;
+                        uiFirstCluster = uiTmp;
                         lngTmpOffset = ((uiTmp - 2) * BytesPerCluster) + RootDirOffset;
                     }
                     if (p_lngOffset >= BytesPerCluster)
@@ -414,19 +414,19 @@ namespace TORTEZA.FAT32Reader
                         uiCounter = (uint)BytesPerCluster;
                         for (; uiCounter <= p_lngOffset; uiCounter = uiCounter + (uint)BytesPerCluster)
                         {
-                            if (uiStartClustor == 0)
+                            if (uiCurrentCluster == 0)
                             {
-                                uiStartClustor = CalculateNextClusterNumberFromFAT(ref ui);
+                                uiCurrentCluster = CalculateNextClusterNumberFromFAT(ref uiFirstCluster);
                             }
                             else
-                                uiStartClustor = CalculateNextClusterNumberFromFAT(ref uiStartClustor);
+                                uiCurrentCluster = CalculateNextClusterNumberFromFAT(ref uiCurrentCluster);
 
-                            if (!IsValidDataCluster(uiStartClustor))
+                            if (!IsValidDataCluster(uiCurrentCluster))
                             {
                                 return intReadCount;
                             }
 
-                            lngOffset = RootDirOffset + (long)(uiStartClustor - 2) * BytesPerCluster;
+                            lngOffset = RootDirOffset + (long)(uiCurrentCluster - 2) * BytesPerCluster;
 
                         }
 
@@ -458,20 +458,20 @@ namespace TORTEZA.FAT32Reader
                             if (intReadCount != 0)
                             {
 
-                                if (uiStartClustor == 0)
+                                if (uiCurrentCluster == 0)
                                 {
-                                    uiStartClustor = CalculateNextClusterNumberFromFAT(ref ui);
+                                    uiCurrentCluster = CalculateNextClusterNumberFromFAT(ref uiFirstCluster);
                                 }
 
                                 else
-                                    uiStartClustor = CalculateNextClusterNumberFromFAT(ref uiStartClustor);
+                                    uiCurrentCluster = CalculateNextClusterNumberFromFAT(ref uiCurrentCluster);
 
-                                if (!IsValidDataCluster(uiStartClustor))
+                                if (!IsValidDataCluster(uiCurrentCluster))
                                 {
                                     break;
                                 }
 
-                                lngTmpOffset = RootDirOffset + (long)(uiStartClustor - 2) * BytesPerCluster;
+                                lngTmpOffset = RootDirOffset + (long)(uiCurrentCluster - 2) * BytesPerCluster;
                             }
                             if (eGetBufferEvent!=null)
                             {
@@ -557,8 +557,7 @@ namespace TORTEZA.FAT32Reader
         public bool FormattedScan(FSReaderScanParams p_objScanParams)
         {
 
-            bool isvalid = false;
-            return isvalid;
+            return false;
         }
 
         /// <summary>
@@ -693,9 +692,9 @@ namespace TORTEZA.FAT32Reader
         /// </summary>
         /// <param name="p_FATEntryBuffer">Buffer entry</param>
         /// <param name="p_uiStartIndexForClusterNumber">Start cluster index</param>
-        /// <param name="p_iCLUSTERSIZE">Cluster Size</param>
+        /// <param name="p_intBytesToRead">Size of one FAT entry in bytes</param>
         /// <returns></returns>
-        private bool ReadClusterEntryFromFATTable(out byte[] p_FATEntryBuffer, ref uint p_uiStartIndexForClusterNumber, int p_iCLUSTERSIZE)
+        private bool ReadClusterEntryFromFATTable(out byte[] p_FATEntryBuffer, ref uint p_uiStartIndexForClusterNumber, int p_intBytesToRead)
         {
             long lngFATSystemStartAddress = 0;
             bool blnRetValue = false;
@@ -705,7 +704,6 @@ namespace TORTEZA.FAT32Reader
                 //calculating FAT offset 
                 //Offset of the FAT Table
                 lngFATSystemStartAddress = ((long)NoOfReservedSectors * BytesPerSector);
-                int intNumberOfFats = Convert.ToInt32(SectorsPerFAT);
 
                 //The offset within FAT
                 lngFATSystemStartAddress += p_uiStartIndexForClusterNumber;
@@ -719,7 +717,7 @@ namespace TORTEZA.FAT32Reader
             //Reading Sectors for Cluster Entries in FAT
             if (eGetBufferEvent!=null)
             {
-                if (Convert.ToBoolean(eGetBufferEvent(out p_FATEntryBuffer, lngFATSystemStartAddress, p_iCLUSTERSIZE)))
+                if (Convert.ToBoolean(eGetBufferEvent(out p_FATEntryBuffer, lngFATSystemStartAddress, p_intBytesToRead)))
                 {
                     blnRetValue = true;
                 }
@@ -740,12 +738,12 @@ namespace TORTEZA.FAT32Reader
         private uint CalculateNextClusterNumberFromFAT(ref uint p_startClusterNumber)
         {
             byte[] btTmpBuffer = null;
-            uint CALCULATED_CLUSTERNO = p_startClusterNumber * 4;
+            uint uiFATEntryOffset = p_startClusterNumber * 4;
             byte[] btClusterNumber = new byte[4];
-            int CLUSTER_SIZE = btClusterNumber.Length;
+            int intFATEntrySize = btClusterNumber.Length;
             try
             {
-                if (ReadClusterEntryFromFATTable(out btTmpBuffer, ref CALCULATED_CLUSTERNO, CLUSTER_SIZE))
+                if (ReadClusterEntryFromFATTable(out btTmpBuffer, ref uiFATEntryOffset, intFATEntrySize))
                 {
                     btClusterNumber[0] = btTmpBuffer[0];
                     btClusterNumber[1] = btTmpBuffer[1];
@@ -802,7 +800,7 @@ namespace TORTEZA.FAT32Reader
             IntPtr ptrAdd;
 
             //used as a counter to count the bytes in a cluster
-            int ISTART = 0;
+            int intEntryOffset = 0;
 
             //Holds total bytes to be read
             int iTotalBytesToBeRead = 0;
@@ -824,7 +822,7 @@ namespace TORTEZA.FAT32Reader
 
             bool blIsLongNameEntry = p_strLongName != null;
             string strTmpFileName = p_strLongName, strFileName = null;
-            int tmpIntParentFolderOffset = (int)((p_lngOldParentID * BytesPerSector - RootDirOffset) / BytesPerCluster + 2);
+            int intParentFolderCluster = (int)((p_lngOldParentID * BytesPerSector - RootDirOffset) / BytesPerCluster + 2);
 
 
             try
@@ -886,14 +884,14 @@ namespace TORTEZA.FAT32Reader
                 {
                     return blIsValid;
                 }
-                while (ISTART < iTotalBytesToBeRead)//Reading each record in the cluster
+                while (intEntryOffset < iTotalBytesToBeRead)//Reading each record in the cluster
                 {
                     objSysFolder = null;
                     objSysFile = null;
                     hdlTmpHandle = GCHandle.Alloc(btReadBuffer, GCHandleType.Pinned);
                     shortEntry = new FATShortEntry();
                     ptrAdd = hdlTmpHandle.AddrOfPinnedObject();
-                    Marshal.Copy(btReadBuffer, ISTART, ptrAdd, 32);
+                    Marshal.Copy(btReadBuffer, intEntryOffset, ptrAdd, 32);
                     shortEntry = (FATShortEntry)Marshal.PtrToStructure(ptrAdd, typeof(FATShortEntry));
                     hdlTmpHandle.Free();
 
@@ -908,18 +906,18 @@ namespace TORTEZA.FAT32Reader
                     //chekcking of its a sub directory or root directory
                     if (shortEntry.FileName[0] == 0x2E && shortEntry.FileName[1] != 0x2E)
                     {
-                        if (CalculateFolderInfo(out objSysFolder, ISTART + 32, (int)p_lngOffsetForRootDirectory, shortEntry, ".", tmpIntParentFolderOffset))
+                        if (CalculateFolderInfo(out objSysFolder, intEntryOffset + 32, (int)p_lngOffsetForRootDirectory, shortEntry, ".", intParentFolderCluster))
                         {
                             this.AddObjectInCollection(objSysFolder);
                         }
                         objFolderID = (FAT32FolderID)objSysFolder.FolderID;
-                        tmpIntParentFolderOffset = objFolderID.ClusterNo;
-                        ISTART += 32;
+                        intParentFolderCluster = objFolderID.ClusterNo;
+                        intEntryOffset += 32;
                     }
 
                     else if (shortEntry.FileName[0] == 0x2E && shortEntry.FileName[1] == 0x2E)
                     {
-                        ISTART += 32;
+                        intEntryOffset += 32;
                     }
                     else
                     {
@@ -935,7 +933,7 @@ namespace TORTEZA.FAT32Reader
                             if (shortEntry.ModifyDate > 0)
                                 objSysFolder.Modified = DateTime.FromFileTime((long)shortEntry.ModifyDate);
 
-                            if (CalculateFolderInfo(out objSysFolder, ISTART + 32, (int)p_lngOffsetForRootDirectory, shortEntry, ".", tmpIntParentFolderOffset))
+                            if (CalculateFolderInfo(out objSysFolder, intEntryOffset + 32, (int)p_lngOffsetForRootDirectory, shortEntry, ".", intParentFolderCluster))
                             {
                                 this.AddObjectInCollection(objSysFolder);
                                 if (eFolderFoundEvent != null)
@@ -983,7 +981,7 @@ namespace TORTEZA.FAT32Reader
                                     strFileName += System.Text.Encoding.ASCII.GetString(StringToByteArray(System.BitConverter.ToString(shortEntry.FileExtension, 0, 3).Replace("-", "")));
                                 }
                             }
-                            if (CalculateFolderInfo(out objSysFolder, (int)(p_lngOffsetForRootDirectory + ISTART + 32), (int)p_lngOffsetForRootDirectory,
+                            if (CalculateFolderInfo(out objSysFolder, (int)(p_lngOffsetForRootDirectory + intEntryOffset + 32), (int)p_lngOffsetForRootDirectory,
                                 shortEntry, strFileName, p_lngOldParentID))
                             {
                                 this.AddObjectInCollection(objSysFolder);
@@ -1034,7 +1032,7 @@ namespace TORTEZA.FAT32Reader
 
                                     strFileName = strFileName.Trim();
                                     if (CalculateFileInfo(out objSysFile, shortEntry, p_lngOffsetForRootDirectory,
-                                        p_lngOffset + ISTART, strFileName, tmpIntParentFolderOffset))
+                                        p_lngOffset + intEntryOffset, strFileName, intParentFolderCluster))
                                     {
                                         if (objSysFile != null)
                                         {
@@ -1104,7 +1102,7 @@ namespace TORTEZA.FAT32Reader
                                 hdlTmpHandle = GCHandle.Alloc(btReadBuffer, GCHandleType.Pinned);
                                 ptrAdd = hdlTmpHandle.AddrOfPinnedObject();
                                 longEntry = new FATLongEntry();
-                                Marshal.Copy(btReadBuffer, ISTART, ptrAdd, 32);
+                                Marshal.Copy(btReadBuffer, intEntryOffset, ptrAdd, 32);
                                 longEntry = (FATLongEntry)Marshal.PtrToStructure(ptrAdd, typeof(FATLongEntry));
                                 hdlTmpHandle.Free();
                                 blIsLongNameEntry = true;
@@ -1121,8 +1119,8 @@ namespace TORTEZA.FAT32Reader
                                 strLongFileName = null;
                             }
                         }
-                        ISTART += 32;
-                        if (ISTART >= this.BytesPerCluster)
+                        intEntryOffset += 32;
+                        if (intEntryOffset >= this.BytesPerCluster)
                         {
                             uint uintClusterNumberStarCluster = (uint)((p_lngOffset - RootDirOffset) / BytesPerCluster + 2);
                             uint uintNewStartCluster = this.CalculateNextClusterNumberFromFAT(ref uintClusterNumberStarCluster);
@@ -1172,21 +1170,21 @@ namespace TORTEZA.FAT32Reader
             uint uiStartClusterValue = 0;
             try
             {
-                byte[] highBytes = BitConverter.GetBytes(p_StartCluster);
-                btCombinedValue = new byte[highBytes.Length + 2];
-                for (int i = 0; i < highBytes.Length; i++)
+                byte[] lowBytes = BitConverter.GetBytes(p_StartCluster);
+                btCombinedValue = new byte[lowBytes.Length + 2];
+                for (int i = 0; i < lowBytes.Length; i++)
                 {
-                    btCombinedValue[i] = highBytes[i];
+                    btCombinedValue[i] = lowBytes[i];
                 }
-                btCombinedValue[highBytes.Length] = p_HighByte[0];
+                btCombinedValue[lowBytes.Length] = p_HighByte[0];
                 //The second high byte is the top byte of the cluster number.
                 if (p_HighByte[1] != 0)
                 {
-                    btCombinedValue[highBytes.Length + 1] = p_HighByte[1];
+                    btCombinedValue[lowBytes.Length + 1] = p_HighByte[1];
                 }
                 else if (p_HighByte[0] != 0)
                 {
-                    btCombinedValue[highBytes.Length + 1] = 0;
+                    btCombinedValue[lowBytes.Length + 1] = 0;
                 }
 
                 uiStartClusterValue = BitConverter.ToUInt32(btCombinedValue, 0);
@@ -1212,7 +1210,7 @@ namespace TORTEZA.FAT32Reader
         /// <returns></returns>
         public bool CalculateFolderInfo(out SysFolder p_objFolder, int p_intOffset, int p_offsetforRootDirectory, FATShortEntry p_objShortFileEntry, string p_strFolderName, long p_lngParentClustorNo)
         {
-            string strFolderHighByte = string.Empty;//Holds Folder High byte
+            string strFolderStartCluster = string.Empty;//Holds the folder's start cluster
             FAT32FolderID objFolderId = null;//FolderId object
             bool blnRetValue = false;
             object objGenericFolderObj = null;//Holds generic folder object
@@ -1222,18 +1220,18 @@ namespace TORTEZA.FAT32Reader
                 p_objFolder = new SysFolder();
                 if (p_objShortFileEntry.HighBit[0] != 0 || p_objShortFileEntry.HighBit[1] != 0)
                 {
-                    strFolderHighByte = AddHigherByteToStartCluster(p_objShortFileEntry.HighBit, p_objShortFileEntry.Location).ToString();
+                    strFolderStartCluster = AddHigherByteToStartCluster(p_objShortFileEntry.HighBit, p_objShortFileEntry.Location).ToString();
                 }
                 else
                 {
-                    strFolderHighByte = Convert.ToUInt32(p_objShortFileEntry.Location).ToString();
+                    strFolderStartCluster = Convert.ToUInt32(p_objShortFileEntry.Location).ToString();
                 }
 
                 objFolderId = new FAT32FolderID();
-                objFolderId.ClusterNo = Convert.ToInt32(strFolderHighByte);
-                if (strFolderHighByte.Equals("0"))
+                objFolderId.ClusterNo = Convert.ToInt32(strFolderStartCluster);
+                if (strFolderStartCluster.Equals("0"))
                 {
-                    p_objFolder.ParentFolderID = Convert.ToInt32(p_offsetforRootDirectory / BytesPerSector);
+                    p_objFolder.ParentFolderID = p_offsetforRootDirectory / BytesPerSector;
                     objFolderId.FolderNodeNumber = Convert.ToUInt32(p_offsetforRootDirectory / BytesPerSector);
                 }
                 else
@@ -1246,14 +1244,14 @@ namespace TORTEZA.FAT32Reader
                         }
                         else
                         {
-                            p_objFolder.ParentFolderID = Convert.ToInt32(p_offsetforRootDirectory / BytesPerSector);
+                            p_objFolder.ParentFolderID = p_offsetforRootDirectory / BytesPerSector;
                         }
-                        objFolderId.FolderNodeNumber = Convert.ToUInt32(p_offsetforRootDirectory / BytesPerSector) + (Convert.ToUInt32(strFolderHighByte) - 2) * this.SectorsPerCluster;
+                        objFolderId.FolderNodeNumber = Convert.ToUInt32(p_offsetforRootDirectory / BytesPerSector) + (Convert.ToUInt32(strFolderStartCluster) - 2) * this.SectorsPerCluster;
                     }
                     else
                     {
                         p_objFolder.ParentFolderID = p_lngParentClustorNo;
-                        objFolderId.FolderNodeNumber = Convert.ToUInt32(p_offsetforRootDirectory / BytesPerSector) + (Convert.ToUInt32(strFolderHighByte) - 2) * this.SectorsPerCluster;
+                        objFolderId.FolderNodeNumber = Convert.ToUInt32(p_offsetforRootDirectory / BytesPerSector) + (Convert.ToUInt32(strFolderStartCluster) - 2) * this.SectorsPerCluster;
                     }
                 }
 
@@ -1355,7 +1353,7 @@ namespace TORTEZA.FAT32Reader
         /// <returns></returns>
         private bool CalculateFileInfo(out SysFile p_objFile, FATShortEntry p_objShrotFileEntry, long p_lngOffsetForRootDirectory, long p_lngOffset, string p_strFileName, int p_intParentClusterNo)
         {
-            uint uiFileHighByte = 0;
+            uint uiFileStartCluster = 0;
             FileID objFileId = null;//File Id Object
             FolderID objFolderID = null;//Folder ID Object
             bool blnRetValue = false;
@@ -1369,11 +1367,11 @@ namespace TORTEZA.FAT32Reader
 
                 if (p_objShrotFileEntry.HighBit[0] != 0 || p_objShrotFileEntry.HighBit[1] != 0)
                 {
-                    uiFileHighByte = AddHigherByteToStartCluster(p_objShrotFileEntry.HighBit, p_objShrotFileEntry.Location);
+                    uiFileStartCluster = AddHigherByteToStartCluster(p_objShrotFileEntry.HighBit, p_objShrotFileEntry.Location);
                 }
                 else
                 {
-                    uiFileHighByte = Convert.ToUInt32(p_objShrotFileEntry.Location);
+                    uiFileStartCluster = Convert.ToUInt32(p_objShrotFileEntry.Location);
                 }
 
                 p_strFileName = RemoveInvalidChars(p_strFileName);
@@ -1421,7 +1419,7 @@ namespace TORTEZA.FAT32Reader
                 }
                 p_objFile.IsDataResident = false;
 
-                p_objFile.Offsets.Add(Convert.ToInt64(((uiFileHighByte - 2) * BytesPerCluster) + RootDirOffset));
+                p_objFile.Offsets.Add(((uiFileStartCluster - 2) * BytesPerCluster) + RootDirOffset);
                 p_objFile.Sizes.Add((long)p_objShrotFileEntry.SizeOfFile);
                 p_objFile.FileID = objFileId;
                 p_objFile.FileID.ParentFolderID = objFolderID;
@@ -1477,7 +1475,7 @@ namespace TORTEZA.FAT32Reader
                 return blIsValid;
             }
             objFolderIDTemp = (FAT32FolderID)objTmpSubDirectory.FolderID;
-            lngOffset = Convert.ToInt64(objFolderIDTemp.FolderNodeNumber * BytesPerSector);
+            lngOffset = objFolderIDTemp.FolderNodeNumber * BytesPerSector;
             ReadDirEntry(lngOffset);
             blIsValid = true;
             return blIsValid;
@@ -1552,7 +1550,7 @@ namespace TORTEZA.FAT32Reader
                 {
                     this.FolderToSubObjectsMap = new Dictionary<long, List<object>>();
                 }
-                if (((object)p_objReadObject).GetType().ToString().ToLower().Equals("torteza.filesystemitems.sysfolder"))
+                if (p_objReadObject.GetType().ToString().ToLower().Equals("torteza.filesystemitems.sysfolder"))
                 {
                     objTmpFolder = (SysFolder)p_objReadObject;
 
@@ -1731,23 +1729,23 @@ namespace TORTEZA.FAT32Reader
         /// data is actually stored .
         /// </summary>
         /// <param name="p_bytDataRunInfo">p_bytDataRunInfo</param>
-        /// <param name="p_allocClusterBytes"> defines number of bytes</param>
-        /// <param name="p_dataClustersBytes">defines byte length</param>
+        /// <param name="p_lengthFieldBytes"> defines number of bytes</param>
+        /// <param name="p_offsetFieldBytes">defines byte length</param>
         /// <returns></returns>
-        private bool DecodeDataRunByte(byte p_bytDataRunInfo, out int p_allocClusterBytes, out int p_dataClustersBytes)
+        private bool DecodeDataRunByte(byte p_bytDataRunInfo, out int p_lengthFieldBytes, out int p_offsetFieldBytes)
         {
             bool blIsValid = false;
-            p_allocClusterBytes = 0;
-            p_dataClustersBytes = 0;
+            p_lengthFieldBytes = 0;
+            p_offsetFieldBytes = 0;
             try
             {
                 //Fetches 1st nibble(rightmost 4 bits)
-                p_allocClusterBytes = ((int)(p_bytDataRunInfo & (0x0f)));
+                p_lengthFieldBytes = ((int)(p_bytDataRunInfo & (0x0f)));
                 //Fetches 2nd nibel(leftmost 4 bits) 
-                p_dataClustersBytes = p_bytDataRunInfo & 0xf0;
-                p_dataClustersBytes = (p_dataClustersBytes >> 4);
+                p_offsetFieldBytes = p_bytDataRunInfo & 0xf0;
+                p_offsetFieldBytes = (p_offsetFieldBytes >> 4);
 
-                if (p_allocClusterBytes > 0)
+                if (p_lengthFieldBytes > 0)
                 {
                     blIsValid = true;
                 }
@@ -1774,7 +1772,7 @@ namespace TORTEZA.FAT32Reader
             {
                 byte[] newbyt = new byte[8];
                 byte[] dataClusters = binRead.ReadBytes(p_ibytesToRead);
-                this.copyBytesReverse(newbyt, dataClusters);
+                this.CopyBytesInPlace(newbyt, dataClusters);
                 p_dataClustersBytes = BitConverter.ToUInt64(newbyt, 0);
                 //here we multiply with cluster size which is 4096 bytes
                 p_dataClustersBytes = p_dataClustersBytes * 4096;
@@ -1793,7 +1791,7 @@ namespace TORTEZA.FAT32Reader
         /// </summary>
         /// <param name="dest">byte[] array destination</param>
         /// <param name="source">byte[] array source</param>
-        private void copyBytesReverse(byte[] dest, byte[] source)
+        private void CopyBytesInPlace(byte[] dest, byte[] source)
         {
             for (int i = source.Length - 1; i >= 0; i--)
             {
@@ -1825,8 +1823,8 @@ namespace TORTEZA.FAT32Reader
         {
             try
             {
-                char[] val1 = Path.GetInvalidPathChars();
-                foreach (char ch in val1)
+                char[] chInvalidChars = Path.GetInvalidPathChars();
+                foreach (char ch in chInvalidChars)
                 {
                     p_inputStr = p_inputStr.Replace(ch, '_');
                 }
@@ -1843,8 +1841,8 @@ namespace TORTEZA.FAT32Reader
             try
             {
                 //These are the invalid chars,given by microsoft for naming file.
-                char[] val1 = Path.GetInvalidFileNameChars();
-                foreach (char ch in val1)
+                char[] chInvalidChars = Path.GetInvalidFileNameChars();
+                foreach (char ch in chInvalidChars)
                 {
                     p_inputStr = p_inputStr.Replace(ch, '_');
                 }

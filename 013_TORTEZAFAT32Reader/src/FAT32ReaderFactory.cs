@@ -13,13 +13,9 @@ namespace TORTEZA.FAT32Reader
         [MethodImpl(MethodImplOptions.NoInlining)]
         public override IFileSystemReader CreateInstance(FileSystemReaderParams p_objFileSystemReaderParams)
         {
-            IFileSystemReader objects = null;
-            FAT32Reader reader = null;
             // Each call builds a new reader from the given settings; no instance is cached or
             // shared.
-            reader = new FAT32Reader(p_objFileSystemReaderParams);
-            objects = reader;
-            return objects;
+            return new FAT32Reader(p_objFileSystemReaderParams);
         }
 
     }

@@ -190,12 +190,12 @@ namespace TORTEZA.FileSystemReaderManager
             }//try
 
 
-            Type[] listOffiles = assembly.GetTypes();
-            foreach (Type type in listOffiles)
+            Type[] arrTypes = assembly.GetTypes();
+            foreach (Type type in arrTypes)
             {
                 try
                 {
-                    if (type.Name.ToString().Equals(strFactoryName) &&
+                    if (type.Name.Equals(strFactoryName) &&
                        type.IsInterface == false &&
                        type.IsClass == true &&
                         true == CheckBaseType(type))
@@ -207,8 +207,7 @@ namespace TORTEZA.FileSystemReaderManager
                                 object[] parameterForTheMethod = new object[1];
                                 parameterForTheMethod[0] = p_objFSReaderParams;
 
-                                object objIs = Process(type, type.Name, "CreateInstance", parameterForTheMethod);
-                                objIFSReader = (IFileSystemReader)objIs;
+                                objIFSReader = (IFileSystemReader)Process(type, type.Name, "CreateInstance", parameterForTheMethod);
                                 parameterForTheMethod = null;
                             }
                         }

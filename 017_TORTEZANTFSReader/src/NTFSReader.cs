@@ -164,7 +164,7 @@ namespace TORTEZA.NTFSReader
             byte[] rBuffer = null;
             uint currentFileOffset = 0;
 
-            uint offsetMFT1_bmd = 0;
+            uint mftRecordOffset = 0;
             try
             {
                 if (eGetBufferEvent != null)
@@ -181,10 +181,10 @@ namespace TORTEZA.NTFSReader
 
                     //offset of mft file0 from bootsector.
                     currentFileOffset = objSBReader.ReadUInt32();
-                    offsetMFT1_bmd = currentFileOffset;
+                    mftRecordOffset = currentFileOffset;
                     //offset in bytes of mft
                     currentFileOffset *= (uint)BytesPerCluster;
-                    offsetMFT1_bmd = currentFileOffset;
+                    mftRecordOffset = currentFileOffset;
 
                     //Store this currentFileOffset as the start of MFT offset.
                     MFTStartOffset = currentFileOffset;
@@ -202,11 +202,11 @@ namespace TORTEZA.NTFSReader
                         //MFT Size / 1024.
                         for (int cnt = 1; cnt < TotalMFTEntries; cnt++)
                         {
-                            offsetMFT1_bmd += 1024;
+                            mftRecordOffset += 1024;
 
-                            eGetBufferEvent(out rBuffer, offsetMFT1_bmd, 1024);
+                            eGetBufferEvent(out rBuffer, mftRecordOffset, 1024);
                             UpdateSequenceBytes(ref rBuffer);
-                            ReadFileNode(rBuffer, offsetMFT1_bmd);
+                            ReadFileNode(rBuffer, mftRecordOffset);
                         }
                     }
                 }
@@ -293,9 +293,9 @@ namespace TORTEZA.NTFSReader
             int readBytes = 0;
             long startingOffsetOfDataRun = 0;
             object tmpObj = null;
-            byte[] files__0blk = null;
-            MemoryStream m_file0 = null;
-            BinaryReader m_br__1 = null;
+            byte[] btBlock = null;
+            MemoryStream objRecordStream = null;
+            BinaryReader objRecordReader = null;
             SysFile tmpFile = null;
             EDBFile tmpEDBFile = null;
             long actualOffsetTillFound = 0;
@@ -331,11 +331,11 @@ namespace TORTEZA.NTFSReader
                                 // The record is read from its 1024-aligned start so the fix-up can
                                 // be applied; the data is then copied from the offset inside the
                                 // record.
-                                readBytes = eGetBufferEvent(out files__0blk, tmpFile.Offsets[0] - (tmpFile.Offsets[0] % 1024), 1024);
+                                readBytes = eGetBufferEvent(out btBlock, tmpFile.Offsets[0] - (tmpFile.Offsets[0] % 1024), 1024);
                             }
-                            UpdateSequenceBytes(ref files__0blk);
+                            UpdateSequenceBytes(ref btBlock);
                             p_btBuffer = new byte[p_intSize];
-                            Array.Copy(files__0blk, (tmpFile.Offsets[0] % 1024) + p_lngOffset, p_btBuffer, 0, p_intSize);
+                            Array.Copy(btBlock, (tmpFile.Offsets[0] % 1024) + p_lngOffset, p_btBuffer, 0, p_intSize);
                             readBytes = p_intSize;
                         }
                         else
@@ -355,7 +355,7 @@ namespace TORTEZA.NTFSReader
                                     // A request that fits in one run is read straight into the
                                     // output buffer; otherwise pieces are copied into a new buffer
                                     // at bytesReadSoFar.
-                                    if (p_lngOffset + p_intSize <= actualOffsetTillFound + tmpFile.Sizes[blockIndex] && files__0blk == null)
+                                    if (p_lngOffset + p_intSize <= actualOffsetTillFound + tmpFile.Sizes[blockIndex] && btBlock == null)
                                     {
                                         if (eGetBufferEvent != null)
                                         {
@@ -373,17 +373,17 @@ namespace TORTEZA.NTFSReader
                                         {
                                             if (eGetBufferEvent != null)
                                             {
-                                                readBytes = eGetBufferEvent(out files__0blk, startingOffsetOfDataRun, actualOffsetTillFound + tmpFile.Sizes[blockIndex] - p_lngOffset);
+                                                readBytes = eGetBufferEvent(out btBlock, startingOffsetOfDataRun, actualOffsetTillFound + tmpFile.Sizes[blockIndex] - p_lngOffset);
                                             }
                                         }
                                         else
                                         {
                                             if (eGetBufferEvent != null)
                                             {
-                                                readBytes = eGetBufferEvent(out files__0blk, startingOffsetOfDataRun, (long)(p_intSize - bytesReadSoFar));
+                                                readBytes = eGetBufferEvent(out btBlock, startingOffsetOfDataRun, (long)(p_intSize - bytesReadSoFar));
                                             }
                                         }
-                                        Array.Copy(files__0blk, 0, p_btBuffer, bytesReadSoFar, files__0blk.Length);
+                                        Array.Copy(btBlock, 0, p_btBuffer, bytesReadSoFar, btBlock.Length);
                                     }
                                 }
                                 actualOffsetTillFound += tmpFile.Sizes[blockIndex];
@@ -409,11 +409,11 @@ namespace TORTEZA.NTFSReader
                         {
                             if (eGetBufferEvent != null)
                             {
-                                readBytes = eGetBufferEvent(out files__0blk, tmpEDBFile.Offsets[0] - (tmpEDBFile.Offsets[0] % 1024), 1024);
+                                readBytes = eGetBufferEvent(out btBlock, tmpEDBFile.Offsets[0] - (tmpEDBFile.Offsets[0] % 1024), 1024);
                             }
-                            UpdateSequenceBytes(ref files__0blk);
+                            UpdateSequenceBytes(ref btBlock);
                             p_btBuffer = new byte[p_intSize];
-                            Array.Copy(files__0blk, (tmpEDBFile.Offsets[0] % 1024) + p_lngOffset, p_btBuffer, 0, p_intSize);
+                            Array.Copy(btBlock, (tmpEDBFile.Offsets[0] % 1024) + p_lngOffset, p_btBuffer, 0, p_intSize);
                             readBytes = p_intSize;
                         }
                         else
@@ -427,7 +427,7 @@ namespace TORTEZA.NTFSReader
                                     else
                                         startingOffsetOfDataRun = tmpEDBFile.Offsets[blockIndex] + (p_lngOffset - actualOffsetTillFound);
 
-                                    if (p_lngOffset + p_intSize <= actualOffsetTillFound + tmpEDBFile.Sizes[blockIndex] && files__0blk == null)
+                                    if (p_lngOffset + p_intSize <= actualOffsetTillFound + tmpEDBFile.Sizes[blockIndex] && btBlock == null)
                                     {
                                         if (eGetBufferEvent != null)
                                         {
@@ -445,17 +445,17 @@ namespace TORTEZA.NTFSReader
                                         {
                                             if (eGetBufferEvent != null)
                                             {
-                                                readBytes = eGetBufferEvent(out files__0blk, startingOffsetOfDataRun, actualOffsetTillFound + tmpEDBFile.Sizes[blockIndex] - p_lngOffset);
+                                                readBytes = eGetBufferEvent(out btBlock, startingOffsetOfDataRun, actualOffsetTillFound + tmpEDBFile.Sizes[blockIndex] - p_lngOffset);
                                             }
                                         }
                                         else
                                         {
                                             if (eGetBufferEvent != null)
                                             {
-                                                readBytes = eGetBufferEvent(out files__0blk, startingOffsetOfDataRun, (long)(p_intSize - bytesReadSoFar));
+                                                readBytes = eGetBufferEvent(out btBlock, startingOffsetOfDataRun, (long)(p_intSize - bytesReadSoFar));
                                             }
                                         }
-                                        Array.Copy(files__0blk, 0, p_btBuffer, bytesReadSoFar, files__0blk.Length);
+                                        Array.Copy(btBlock, 0, p_btBuffer, bytesReadSoFar, btBlock.Length);
                                     }
                                 }
                                 actualOffsetTillFound += tmpEDBFile.Sizes[blockIndex];
@@ -478,16 +478,16 @@ namespace TORTEZA.NTFSReader
             {
                 tmpFile = null;
 
-                if (m_br__1 != null)
+                if (objRecordReader != null)
                 {
-                    m_br__1.Close();
-                    m_br__1 = null;
+                    objRecordReader.Close();
+                    objRecordReader = null;
                 }
 
-                if (m_file0 != null)
+                if (objRecordStream != null)
                 {
-                    m_file0.Close();
-                    m_file0 = null;
+                    objRecordStream.Close();
+                    objRecordStream = null;
                 }
             }
             return readBytes;
@@ -499,23 +499,22 @@ namespace TORTEZA.NTFSReader
         /// <param name="p_objScanParams"></param>
         public bool FormattedScan(FSReaderScanParams p_objScanParams)
         {
-            bool bStatus = false;
-            return bStatus;
+            return false;
         }
 
         public PartitionInfo GetPartitionInfo(byte[] p_btBootSector, long p_lngRelativeOffset)
         {
             PartitionInfo partInfo = null;
-            MemoryStream budStreamBootSector = null;
-            BinaryReader visReadBootSector = null;
+            MemoryStream objBootSectorStream = null;
+            BinaryReader objBootSectorReader = null;
             ulong totalSectorsInPartition = 0;
-            budStreamBootSector = new MemoryStream(p_btBootSector);
-            visReadBootSector = new BinaryReader(budStreamBootSector);
+            objBootSectorStream = new MemoryStream(p_btBootSector);
+            objBootSectorReader = new BinaryReader(objBootSectorStream);
             partInfo = new PartitionInfo();
             partInfo.FileSystemType = FileSystemType.NTFS;
             partInfo.PartitionLabel = "Partition0";
-            budStreamBootSector.Position = 40;
-            totalSectorsInPartition = visReadBootSector.ReadUInt64();
+            objBootSectorStream.Position = 40;
+            totalSectorsInPartition = objBootSectorReader.ReadUInt64();
             // Offset 40 holds the total sector count; it is multiplied by the sector size read
             // from the reader's own boot sector, not by one from this buffer.
             partInfo.TotalSpace = (long)totalSectorsInPartition * BytesPerSector;
@@ -610,10 +609,10 @@ namespace TORTEZA.NTFSReader
             try
             {
                 //bytes to pad
-                byte[] temp = new byte[8];
+                byte[] maskBytes = new byte[8];
                 for (int i = 0; i < 8; i++)
                 {
-                    temp[i] = 0x0;
+                    maskBytes[i] = 0x0;
                 }
 
                 // The two's complement of the value gives its size when it is read as negative;
@@ -622,11 +621,11 @@ namespace TORTEZA.NTFSReader
 
                 for (int i = 0; i < p_bOffset.Length; i++)
                 {
-                    temp[i] = 0xFF;
+                    maskBytes[i] = 0xFF;
                 }
                 // With a 2-byte field the mask is 0xFFFF, so only the low 16 bits of the
                 // complemented value are kept.
-                p_ulOffset = (p_ulOffset & BitConverter.ToUInt64(temp, 0));
+                p_ulOffset = (p_ulOffset & BitConverter.ToUInt64(maskBytes, 0));
             }
             catch (Exception exc)
             {
@@ -644,25 +643,25 @@ namespace TORTEZA.NTFSReader
       /// </summary>
       private void ReadMetaData()
       {
-         MemoryStream m_file0 = null;
-         BinaryReader m_br__1 = null;
+         MemoryStream objRecordStream = null;
+         BinaryReader objRecordReader = null;
 
          try
          {
             if (BootSectorBlock != null && BootSectorBlock.Length > 0)
             {
-               m_file0 = new MemoryStream(BootSectorBlock);
-               m_br__1 = new BinaryReader(m_file0);
+               objRecordStream = new MemoryStream(BootSectorBlock);
+               objRecordReader = new BinaryReader(objRecordStream);
 
-               if (m_br__1 != null && m_file0 != null)
+               if (objRecordReader != null && objRecordStream != null)
                {
                   // The boot sector stores bytes per sector at offset 0x0B as 2 bytes, followed by
                   // sectors per cluster.
-                  m_file0.Position = 0x0B;
+                  objRecordStream.Position = 0x0B;
 
-                  BytesPerSector = m_br__1.ReadInt16();
+                  BytesPerSector = objRecordReader.ReadInt16();
 
-                  SectorsPerCluster = m_br__1.ReadInt64();
+                  SectorsPerCluster = objRecordReader.ReadInt64();
 
                   BytesPerCluster = (int)(BytesPerSector * SectorsPerCluster);
                }
@@ -675,15 +674,15 @@ namespace TORTEZA.NTFSReader
          }
          finally
          {
-            if (m_br__1 != null)
+            if (objRecordReader != null)
             {
-               m_br__1.Close();
-               m_br__1 = null;
+               objRecordReader.Close();
+               objRecordReader = null;
             }
-            if (m_file0 != null)
+            if (objRecordStream != null)
             {
-               m_file0.Close();
-               m_file0 = null;
+               objRecordStream.Close();
+               objRecordStream = null;
             }
          }
       }
@@ -697,15 +696,15 @@ namespace TORTEZA.NTFSReader
       /// <param name="p_lngCurrentFileOffset"></param>
       private void ReadFileNode(byte[] p_btBuffer, long p_lngCurrentFileOffset)
       {
-         MemoryStream m_file0 = null;
-         BinaryReader m_br__1 = null;
-         SysFile recordOfString = null;
+         MemoryStream objRecordStream = null;
+         BinaryReader objRecordReader = null;
+         SysFile recordOfFile = null;
          FileID tmpFileID = null;
          SysFolder recordOfFolder = null;
          FolderID tmpFolderID = null;
 
          ushort ATTR_OffsetOfFirstATTR = 0;
-         bool bSysFile = false;
+         bool bIsFolder = false;
          int nextAttribute = 0,
              nextAttributeSize = 0;
          uint bFlags = 0;
@@ -715,19 +714,19 @@ namespace TORTEZA.NTFSReader
 
          try
          {
-            m_file0 = new MemoryStream(p_btBuffer);
-            m_br__1 = new BinaryReader(m_file0);
+            objRecordStream = new MemoryStream(p_btBuffer);
+            objRecordReader = new BinaryReader(objRecordStream);
 
             //offset to the attribute headers.
-            m_file0.Position = (long)(0x14);
+            objRecordStream.Position = (long)(0x14);
 
             //2 bytes
-            ATTR_OffsetOfFirstATTR = m_br__1.ReadUInt16();
+            ATTR_OffsetOfFirstATTR = objRecordReader.ReadUInt16();
 
             //seek to the start off first attribute.                  
-            if ((long)ATTR_OffsetOfFirstATTR < m_file0.Length)
+            if ((long)ATTR_OffsetOfFirstATTR < objRecordStream.Length)
             {
-               m_file0.Position = (long)ATTR_OffsetOfFirstATTR;
+               objRecordStream.Position = (long)ATTR_OffsetOfFirstATTR;
             }
             else
             {
@@ -736,14 +735,14 @@ namespace TORTEZA.NTFSReader
 
             // The loop skips attributes until type 48, the file name, whose flags decide below
             // whether the record is a file or a folder.
-            if (m_file0.Position + 4 < m_file0.Length)
-               while ((nextAttribute = m_br__1.ReadInt32()) != 48)
+            if (objRecordStream.Position + 4 < objRecordStream.Length)
+               while ((nextAttribute = objRecordReader.ReadInt32()) != (int)ATTRIBUTES.FILE_NAME)
                {
                   if (-1 == nextAttribute || 0 == nextAttribute)
                      break;
 
-                  if (m_file0.Position + 4 < m_file0.Length)
-                     nextAttributeSize = m_br__1.ReadInt32();
+                  if (objRecordStream.Position + 4 < objRecordStream.Length)
+                     nextAttributeSize = objRecordReader.ReadInt32();
                   else
                   {
                      return;
@@ -751,10 +750,10 @@ namespace TORTEZA.NTFSReader
 
                   // Type and length were read; going back 8 bytes and seeking by the length lands
                   // on the next attribute header.
-                  m_file0.Position -= 8;
+                  objRecordStream.Position -= 8;
 
-                  if (nextAttributeSize > 0 && nextAttributeSize < m_file0.Length)
-                     m_file0.Seek(nextAttributeSize, SeekOrigin.Current);
+                  if (nextAttributeSize > 0 && nextAttributeSize < objRecordStream.Length)
+                     objRecordStream.Seek(nextAttributeSize, SeekOrigin.Current);
                   else
                   {
                      return;
@@ -765,55 +764,55 @@ namespace TORTEZA.NTFSReader
                return;
 
 
-            m_file0.Position -= 4;
-            long orgOffset = m_file0.Position;
+            objRecordStream.Position -= 4;
+            long orgOffset = objRecordStream.Position;
 
             // From the file-name attribute start, 80 bytes on sits that attribute's flags field.
-            m_file0.Seek(80, SeekOrigin.Current);
-            bFlags = m_br__1.ReadUInt32();
+            objRecordStream.Seek(80, SeekOrigin.Current);
+            bFlags = objRecordReader.ReadUInt32();
 
 
-            //check if this is system file.
+            //check if this is a folder.
             if ((bFlags & 268435456) == 268435456)
             {
-               bSysFile = true;
+               bIsFolder = true;
             }
             else if ((bFlags & 32) == 32)
             {
-               bSysFile = false;
+               bIsFolder = false;
             }
 
             // Offset 44 in the record header holds the record's own node number.
-            m_file0.Seek(44, SeekOrigin.Begin);
+            objRecordStream.Seek(44, SeekOrigin.Begin);
 
-            if (!bSysFile)
+            if (!bIsFolder)
             {
-               recordOfString = new SysFile();
+               recordOfFile = new SysFile();
                tmpFileID = new FileID();
-               tmpFileID.FileNodeNumber = m_br__1.ReadInt32();
-               recordOfString.FileID = tmpFileID;
-               m_file0.Position = (long)ATTR_OffsetOfFirstATTR;
+               tmpFileID.FileNodeNumber = objRecordReader.ReadInt32();
+               recordOfFile.FileID = tmpFileID;
+               objRecordStream.Position = (long)ATTR_OffsetOfFirstATTR;
             }
             else
             {
                recordOfFolder = new SysFolder();
                tmpFolderID = new FolderID();
-               tmpFolderID.FolderNodeNumber = m_br__1.ReadInt32();
+               tmpFolderID.FolderNodeNumber = objRecordReader.ReadInt32();
                tmpFolderID.ReaderID = ReaderID;
                recordOfFolder.FolderID = tmpFolderID;
-               m_file0.Position = (long)ATTR_OffsetOfFirstATTR;
+               objRecordStream.Position = (long)ATTR_OffsetOfFirstATTR;
             }
 
-            if (!bSysFile)
+            if (!bIsFolder)
             {
-               r_objInfo = recordOfString;
+               r_objInfo = recordOfFile;
             }
             else
             {
                r_objInfo = recordOfFolder;
             }
 
-            ReadRecords(m_br__1, ref r_objInfo, p_lngCurrentFileOffset);
+            ReadRecords(objRecordReader, ref r_objInfo, p_lngCurrentFileOffset);
          }
          catch (Exception exc)
          {
@@ -822,17 +821,17 @@ namespace TORTEZA.NTFSReader
          }
          finally
          {
-            if (m_br__1 != null)
+            if (objRecordReader != null)
             {
-               m_br__1.Close();
-               m_br__1 = null;
+               objRecordReader.Close();
+               objRecordReader = null;
             }
-            if (m_file0 != null)
+            if (objRecordStream != null)
             {
-               m_file0.Close();
-               m_file0 = null;
+               objRecordStream.Close();
+               objRecordStream = null;
             }
-            recordOfString = null;
+            recordOfFile = null;
             tmpFileID = null;
             recordOfFolder = null;
             tmpFolderID = null;
@@ -856,7 +855,6 @@ namespace TORTEZA.NTFSReader
             headerOrgSize = 0;
 
          byte[] buf = null;
-         BinaryReader br1 = null;
          SysFile tmpSysFile = null;
          EDBFile tmpEDBFile = null;
          SysFolder tmpSysFolder = null;
@@ -864,7 +862,7 @@ namespace TORTEZA.NTFSReader
          //Length of the unicode file name.
          short nameLen = 0;
          short fileNameTyp = 0;
-         long offsetAfterRecord = 0;
+         long offsetAfterAttribute = 0;
          Encoding unicode = null;
          string unicodeStr = null;
          long orgOffset = 0;
@@ -874,21 +872,19 @@ namespace TORTEZA.NTFSReader
          ulong dataRunCumulativeOffset = 0;
          ulong dataRunOffset = 0;
          byte dataRunInfo = 0x00;
-         int allocClusterBytes = 0x00;
-         int dataClustersBytes = 0x00;
-         ulong offsetToRun = 0;
+         int lengthFieldBytes = 0x00;
+         int offsetFieldBytes = 0x00;
+         ulong runLength = 0;
          ulong offsetTmp = 0;
          byte[] offsetBuf = null;
-         byte nonResTermChar = 0x00;
-         int resDataZeroPos = 0;
+         byte dataRunsOffset = 0x00;
+         int nonResidentFlag = 0;
          FolderID tmpFolderID = null;
       
          if (p_objReader != null && p_objGeneric != null)
          {
             try
             {
-               br1 = p_objReader;
-
                if (p_objGeneric.GetType().ToString().ToLower().Equals("torteza.filesystemitems.sysfile"))
                {
                   tmpSysFile = (SysFile)p_objGeneric;
@@ -905,7 +901,7 @@ namespace TORTEZA.NTFSReader
                      tmpSysFile.Deleted = true;
 
                   p_objReader.BaseStream.Position = orgOffset;
-                  while ((headerType = br1.ReadInt32()) != -1)
+                  while ((headerType = p_objReader.ReadInt32()) != -1)
                   {
                      headerOrgSize = p_objReader.ReadInt32();
 
@@ -915,35 +911,35 @@ namespace TORTEZA.NTFSReader
                         break;
                      // The end of the attribute is fixed now, so each case can read any part of it
                      // and the seek below still reaches the next header.
-                     offsetAfterRecord = br1.BaseStream.Position - 8 + headerOrgSize;
+                     offsetAfterAttribute = p_objReader.BaseStream.Position - 8 + headerOrgSize;
 
                      switch (headerType)
                      {
                         case (int)ATTRIBUTES.STANDARD_INFO: //standard info attributes
-                           br1.BaseStream.Position += 0x10;
+                           p_objReader.BaseStream.Position += 0x10;
 
                            //time when file was created.
-                           tmpSysFile.Created = DateTime.FromFileTime(br1.ReadInt64());
+                           tmpSysFile.Created = DateTime.FromFileTime(p_objReader.ReadInt64());
 
                            //time when file record is last modified.
-                           tmpSysFile.Modified = DateTime.FromFileTime(br1.ReadInt64());
+                           tmpSysFile.Modified = DateTime.FromFileTime(p_objReader.ReadInt64());
 
-                           br1.BaseStream.Position += 0x8;
+                           p_objReader.BaseStream.Position += 0x8;
 
                            //time when this file was last accessed.
-                           tmpSysFile.LastAccess = DateTime.FromFileTime(br1.ReadInt64());
+                           tmpSysFile.LastAccess = DateTime.FromFileTime(p_objReader.ReadInt64());
 
                            break;
 
                         case (int)ATTRIBUTES.FILE_NAME:
 
-                           br1.BaseStream.Position += 0x10;
+                           p_objReader.BaseStream.Position += 0x10;
 
                            if (tmpSysFile.ParentFolderIDs == null)
                               tmpSysFile.ParentFolderIDs = new List<FolderID>();
 
                            tmpFolderID = new FolderID();
-                           tmpFolderID.FolderNodeNumber = br1.ReadInt32();
+                           tmpFolderID.FolderNodeNumber = p_objReader.ReadInt32();
                            tmpFolderID.ReaderID = ReaderID;
                            tmpSysFile.FileID.ParentFolderID = tmpFolderID;
 
@@ -954,10 +950,10 @@ namespace TORTEZA.NTFSReader
                               tmpSysFile.ParentFolderIDs.Add(tmpFolderID);
                            }
 
-                           br1.BaseStream.Position += 0x3C;
-                           nameLen = br1.ReadByte();
+                           p_objReader.BaseStream.Position += 0x3C;
+                           nameLen = p_objReader.ReadByte();
 
-                           fileNameTyp = br1.ReadByte();
+                           fileNameTyp = p_objReader.ReadByte();
                            // The name length counts UTF-16 characters, two bytes each.
                            nameLen *= 2;
                            unicode = Encoding.Unicode;
@@ -967,13 +963,13 @@ namespace TORTEZA.NTFSReader
                               case 0: //long name
                               case 1: //long name
                               case 3: //long name
-                                 buf = br1.ReadBytes(nameLen);
+                                 buf = p_objReader.ReadBytes(nameLen);
                                  tmpSysFile.Name = unicode.GetString(buf).Replace("\0", " ");
                                  tmpSysFile.Name = removeInvalidPathChars(tmpSysFile.Name);
                                  break;
 
                               case 2: //short name
-                                 buf = br1.ReadBytes(nameLen);
+                                 buf = p_objReader.ReadBytes(nameLen);
                                  tmpSysFile.ShortName = unicode.GetString(buf).Replace("\0", " ");
                                  tmpSysFile.ShortName = removeInvalidPathChars(tmpSysFile.ShortName);
                                  break;
@@ -986,43 +982,43 @@ namespace TORTEZA.NTFSReader
                            if ((tmpSysFile.SizeOnDisk == 0) && (tmpSysFile.ActualSize == 0))
                            {
 
-                              resDataZeroPos = br1.ReadByte();
+                              nonResidentFlag = p_objReader.ReadByte();
 
-                              if (1 == resDataZeroPos)
+                              if (1 == nonResidentFlag)
                               {
                                  tmpSysFile.IsDataResident = false;
 
-                                 br1.BaseStream.Seek(23, SeekOrigin.Current);
-                                 nonResTermChar = br1.ReadByte();
+                                 p_objReader.BaseStream.Seek(23, SeekOrigin.Current);
+                                 dataRunsOffset = p_objReader.ReadByte();
                                  // The byte read here is used as an offset from the attribute
                                  // start; 57 bytes have been consumed since then, so the seek
                                  // lands on that offset. Its value must be at least 57, or the
                                  // seek goes backward.
-                                 br1.BaseStream.Seek(nonResTermChar - 57, SeekOrigin.Current);
+                                 p_objReader.BaseStream.Seek(dataRunsOffset - 57, SeekOrigin.Current);
 
-                                 tmpSysFile.SizeOnDisk = br1.ReadInt64();
-                                 tmpSysFile.ActualSize = br1.ReadInt64();
+                                 tmpSysFile.SizeOnDisk = p_objReader.ReadInt64();
+                                 tmpSysFile.ActualSize = p_objReader.ReadInt64();
 
-                                 br1.BaseStream.Seek(8, SeekOrigin.Current);
+                                 p_objReader.BaseStream.Seek(8, SeekOrigin.Current);
 
                                  tmpSysFile.Offsets = new List<long>();
                                  tmpSysFile.Sizes = new List<long>();
 
-                                 dataRunInfo = br1.ReadByte();
+                                 dataRunInfo = p_objReader.ReadByte();
 
-                                 allocClusterBytes = dataRunInfo & 0xf;
-                                 dataClustersBytes = dataRunInfo & 0xf0;
-                                 dataClustersBytes = dataClustersBytes >> 4;
+                                 lengthFieldBytes = dataRunInfo & 0xf;
+                                 offsetFieldBytes = dataRunInfo & 0xf0;
+                                 offsetFieldBytes = offsetFieldBytes >> 4;
 
                                 
                                  dataRunCumulativeOffset = 0;
 
                                  // Decoding ends on a header whose low half is zero; the header
                                  // byte split just above is recomputed by this call on each pass.
-                                 while (DecodeDataRunByte(dataRunInfo, out allocClusterBytes, out dataClustersBytes))
+                                 while (DecodeDataRunByte(dataRunInfo, out lengthFieldBytes, out offsetFieldBytes))
                                  {
-                                    offsetToRun = ConvertToUlong(br1, allocClusterBytes);
-                                    dataRunOffset = ConvertToUlong(br1, dataClustersBytes, ref offsetBuf);
+                                    runLength = ConvertToUlong(p_objReader, lengthFieldBytes);
+                                    dataRunOffset = ConvertToUlong(p_objReader, offsetFieldBytes, ref offsetBuf);
 
                                     // A set top bit in the last byte read means the run offset is
                                     // negative, so it moves the running cluster position backward
@@ -1048,9 +1044,9 @@ namespace TORTEZA.NTFSReader
                                     tmpSysFile.Offsets.Add((long)dataRunCumulativeOffset * BytesPerCluster);
                                     // The run length was already multiplied by the cluster size in
                                     // ConvertToUlong, so Sizes holds bytes.
-                                    tmpSysFile.Sizes.Add((long)offsetToRun);
+                                    tmpSysFile.Sizes.Add((long)runLength);
 
-                                    dataRunInfo = br1.ReadByte();
+                                    dataRunInfo = p_objReader.ReadByte();
 
                                     if (dataRunInfo == 0)
                                        break;
@@ -1060,7 +1056,7 @@ namespace TORTEZA.NTFSReader
                               {
                                  tmpSysFile.IsDataResident = true;
 
-                                 br1.BaseStream.Seek(7, SeekOrigin.Current);
+                                 p_objReader.BaseStream.Seek(7, SeekOrigin.Current);
 
                                  //define the variable each time.
                                  if (tmpSysFile.Sizes == null)
@@ -1070,7 +1066,7 @@ namespace TORTEZA.NTFSReader
                                  if (tmpSysFile.Offsets == null)
                                     tmpSysFile.Offsets = new List<long>();
 
-                                 lengthWritten = br1.ReadInt32();
+                                 lengthWritten = p_objReader.ReadInt32();
 
                                  tmpSysFile.Sizes.Add(lengthWritten);
                                  tmpSysFile.ActualSize = lengthWritten;
@@ -1079,7 +1075,7 @@ namespace TORTEZA.NTFSReader
                                  tmpSysFile.SizeOnDisk = 4096;
 
                                  //get the offset where this resident file starts.
-                                 tmpSysFile.Offsets.Add(p_lngCurrentFileOffset + br1.BaseStream.Position + 4);
+                                 tmpSysFile.Offsets.Add(p_lngCurrentFileOffset + p_objReader.BaseStream.Position + 4);
                               }
                            }
                            break;
@@ -1087,7 +1083,7 @@ namespace TORTEZA.NTFSReader
 
                      //*** moving on, I don't interpret any of the following attributes
 
-                     br1.BaseStream.Seek(offsetAfterRecord, SeekOrigin.Begin);
+                     p_objReader.BaseStream.Seek(offsetAfterAttribute, SeekOrigin.Begin);
                   }
 
                   //calculate the total no of MFT entries.
@@ -1134,7 +1130,7 @@ namespace TORTEZA.NTFSReader
                                  //add this file to the collections.
                                  AddObjectInCollection(tmpEDBFile);
                                  if (eFileFoundEvent != null)
-                                    eFileFoundEvent((SysFile)tmpEDBFile);
+                                    eFileFoundEvent(tmpEDBFile);
                               }
                               else
                               {
@@ -1156,7 +1152,7 @@ namespace TORTEZA.NTFSReader
                            //add this file to the collections.
                            AddObjectInCollection(tmpEDBFile);
                            if (eFileFoundEvent != null)
-                              eFileFoundEvent((SysFile)tmpEDBFile);
+                              eFileFoundEvent(tmpEDBFile);
                         }
                         else
                         {
@@ -1186,40 +1182,40 @@ namespace TORTEZA.NTFSReader
                      tmpSysFolder.Deleted = true;
 
                   p_objReader.BaseStream.Position = orgOffset;
-                  while ((headerType = br1.ReadInt32()) != -1)
+                  while ((headerType = p_objReader.ReadInt32()) != -1)
                   {
                      headerOrgSize = p_objReader.ReadInt32();
 
                      if (headerOrgSize > 1024 || headerOrgSize <= 0)
                         break;
-                     offsetAfterRecord = br1.BaseStream.Position - 8 + headerOrgSize;
+                     offsetAfterAttribute = p_objReader.BaseStream.Position - 8 + headerOrgSize;
 
                      switch (headerType)
                      {
                         case (int)ATTRIBUTES.STANDARD_INFO: //standard info attributes
-                           br1.BaseStream.Position += 0x10;
+                           p_objReader.BaseStream.Position += 0x10;
 
                            //time when folder was created.
-                           tmpSysFolder.Created = DateTime.FromFileTime(br1.ReadInt64());
+                           tmpSysFolder.Created = DateTime.FromFileTime(p_objReader.ReadInt64());
 
                            //time when file record is last modified.
-                           tmpSysFolder.Modified = DateTime.FromFileTime(br1.ReadInt64());
+                           tmpSysFolder.Modified = DateTime.FromFileTime(p_objReader.ReadInt64());
 
-                           br1.BaseStream.Position += 0x8;
+                           p_objReader.BaseStream.Position += 0x8;
 
                            //time when this file was last accessed.
-                           tmpSysFolder.LastAccess = DateTime.FromFileTime(br1.ReadInt64());
+                           tmpSysFolder.LastAccess = DateTime.FromFileTime(p_objReader.ReadInt64());
                            break;
 
                         case (int)ATTRIBUTES.FILE_NAME:
-                           br1.BaseStream.Position += 0x10;
+                           p_objReader.BaseStream.Position += 0x10;
 
-                           tmpSysFolder.ParentFolderID = br1.ReadInt32();
+                           tmpSysFolder.ParentFolderID = p_objReader.ReadInt32();
 
-                           br1.BaseStream.Position += 0x3C;
-                           nameLen = br1.ReadByte();
+                           p_objReader.BaseStream.Position += 0x3C;
+                           nameLen = p_objReader.ReadByte();
 
-                           fileNameTyp = br1.ReadByte();
+                           fileNameTyp = p_objReader.ReadByte();
                            nameLen *= 2;
                            unicode = Encoding.Unicode;
 
@@ -1228,13 +1224,13 @@ namespace TORTEZA.NTFSReader
                               case 0: //long name
                               case 1: //long name
                               case 3: //long name
-                                 buf = br1.ReadBytes(nameLen);
+                                 buf = p_objReader.ReadBytes(nameLen);
                                  tmpSysFolder.Name = unicode.GetString(buf).Replace("\0", " ");
                                  tmpSysFolder.Name = removeInvalidPathChars(tmpSysFolder.Name);
                                  break;
 
                               case 2: //short name
-                                 buf = br1.ReadBytes(nameLen);
+                                 buf = p_objReader.ReadBytes(nameLen);
                                  tmpSysFolder.ShortName = unicode.GetString(buf).Replace("\0", " ");
                                  tmpSysFolder.ShortName = removeInvalidPathChars(tmpSysFolder.ShortName);
                                  break;
@@ -1244,7 +1240,7 @@ namespace TORTEZA.NTFSReader
 
                      //*** moving on, I don't interpret any of the following attributes
 
-                     br1.BaseStream.Seek(offsetAfterRecord, SeekOrigin.Begin);
+                     p_objReader.BaseStream.Seek(offsetAfterAttribute, SeekOrigin.Begin);
                   }
 
                   //once the file name and the run is found out we will search for the parent.
@@ -1387,26 +1383,26 @@ namespace TORTEZA.NTFSReader
 			{
 			   tmpEDBFileObj = (EDBFile)p_objGenericFileObj;
 
-			   if (!FileIDToFileObjMap.ContainsKey(((SysFile)tmpEDBFileObj).FileID.FileNodeNumber.ToString()))
-				  FileIDToFileObjMap.Add(((SysFile)tmpEDBFileObj).FileID.FileNodeNumber.ToString(), tmpEDBFileObj);
+			   if (!FileIDToFileObjMap.ContainsKey(tmpEDBFileObj.FileID.FileNodeNumber.ToString()))
+				  FileIDToFileObjMap.Add(tmpEDBFileObj.FileID.FileNodeNumber.ToString(), tmpEDBFileObj);
 
-				   if (((SysFile)tmpEDBFileObj).ParentFolderIDs != null)
+				   if (tmpEDBFileObj.ParentFolderIDs != null)
 				   {
 
-						for (int index = 0; index < ((SysFile)tmpEDBFileObj).ParentFolderIDs.Count; index++)
+						for (int index = 0; index < tmpEDBFileObj.ParentFolderIDs.Count; index++)
 						{
-							if (FolderToSubObjectsMap.ContainsKey(((SysFile)tmpEDBFileObj).ParentFolderIDs[index].FolderNodeNumber))
+							if (FolderToSubObjectsMap.ContainsKey(tmpEDBFileObj.ParentFolderIDs[index].FolderNodeNumber))
 							{
 								p_objList = null;
 								//SubFolderAndFilesList is a cache here.
-								p_objList = FolderToSubObjectsMap[((SysFile)tmpEDBFileObj).ParentFolderIDs[index].FolderNodeNumber];
+								p_objList = FolderToSubObjectsMap[tmpEDBFileObj.ParentFolderIDs[index].FolderNodeNumber];
 								p_objList.Add(tmpEDBFileObj);
-								FolderToSubObjectsMap[((SysFile)tmpEDBFileObj).ParentFolderIDs[index].FolderNodeNumber] = p_objList;
+								FolderToSubObjectsMap[tmpEDBFileObj.ParentFolderIDs[index].FolderNodeNumber] = p_objList;
 							}
 							else
 							{
 								p_objList.Add(tmpEDBFileObj);
-								FolderToSubObjectsMap.Add(((SysFile)tmpEDBFileObj).ParentFolderIDs[index].FolderNodeNumber, p_objList);
+								FolderToSubObjectsMap.Add(tmpEDBFileObj.ParentFolderIDs[index].FolderNodeNumber, p_objList);
 							}
 						}
 				   }
@@ -1529,12 +1525,11 @@ namespace TORTEZA.NTFSReader
             int bytesread = 0;
             byte[] buff = null;
             bool bStatus = false;
-            MemoryStream m_file0 = null;
-            BinaryReader m_br__1 = null;
+            MemoryStream objRecordStream = null;
+            BinaryReader objRecordReader = null;
             int nextAttribute = 0,
                nextAttributeSize = 0;
             short nameLen, fileNameTyp;
-            Encoding unicode = null;
             string unicodeStr = null;
 
             int parentFolderNo = 0;
@@ -1556,16 +1551,16 @@ namespace TORTEZA.NTFSReader
 
                 if (bytesread > 0)
                 {
-                    m_file0 = new MemoryStream(buff);
-                    m_br__1 = new BinaryReader(m_file0);
+                    objRecordStream = new MemoryStream(buff);
+                    objRecordReader = new BinaryReader(objRecordStream);
 
-                    m_file0.Position = 44;
-                    int thisfileId = m_br__1.ReadInt32();
+                    objRecordStream.Position = 44;
+                    int thisfileId = objRecordReader.ReadInt32();
 
                     if (thisfileId < 0)
                         return bStatus;
 
-                    m_file0.Position += 8;
+                    objRecordStream.Position += 8;
 
                     while (true)
                     {
@@ -1574,12 +1569,12 @@ namespace TORTEZA.NTFSReader
                             //if the attribute offset in the memorystream
                             //has reached the memory stream length
                             //we stop.
-                            if (m_file0.Position >= m_file0.Length)
+                            if (objRecordStream.Position >= objRecordStream.Length)
                             {
                                 break;
                             }
 
-                            nextAttribute = m_br__1.ReadInt32();
+                            nextAttribute = objRecordReader.ReadInt32();
 
                             //Check for the loop termination.
                             if (nextAttribute == -1)
@@ -1587,24 +1582,24 @@ namespace TORTEZA.NTFSReader
                                 break;
                             }
 
-                            nextAttributeSize = m_br__1.ReadInt32();
+                            nextAttributeSize = objRecordReader.ReadInt32();
 
                             if (nextAttribute == (int)ATTRIBUTES.FILE_NAME)
                             {
-                                m_file0.Position += 16;
-                                parentFolderNo = m_br__1.ReadInt32();
-                                m_file0.Position += 52;
-                                fileFlags = m_br__1.ReadInt32();
+                                objRecordStream.Position += 16;
+                                parentFolderNo = objRecordReader.ReadInt32();
+                                objRecordStream.Position += 52;
+                                fileFlags = objRecordReader.ReadInt32();
 
                                 if ((fileFlags & 0x10000000) == 0x10000000)
                                 {
-                                    m_file0.Position += 4;
+                                    objRecordStream.Position += 4;
 
                                     //0x40 is the number of character in the filename.
-                                    nameLen = m_br__1.ReadByte();
+                                    nameLen = objRecordReader.ReadByte();
 
                                     //0x41 is type of filename.
-                                    fileNameTyp = m_br__1.ReadByte();
+                                    fileNameTyp = objRecordReader.ReadByte();
 
                                     //skip the short name and move on to the next attribute.
                                     if(fileNameTyp != 0 &&
@@ -1614,7 +1609,7 @@ namespace TORTEZA.NTFSReader
                                             // A short-name entry is skipped by moving to the end
                                             // of this attribute; 90 is the number of bytes already
                                             // read past the attribute start at this point.
-                                            m_file0.Seek(nextAttributeSize - 90, SeekOrigin.Current);
+                                            objRecordStream.Seek(nextAttributeSize - 90, SeekOrigin.Current);
                                             continue;
                                         }
 
@@ -1622,9 +1617,8 @@ namespace TORTEZA.NTFSReader
                                         fileNameTyp == 1 ||
                                         fileNameTyp == 3) //long name
                                     {
-                                        unicode = Encoding.Unicode;
                                         nameLen *= 2;
-                                        unicodeStr = unicode.GetString(m_br__1.ReadBytes(nameLen));
+                                        unicodeStr = Encoding.Unicode.GetString(objRecordReader.ReadBytes(nameLen));
 
                                         p_strName = unicodeStr + '\\' + p_strName;
                                         bStatus = true;
@@ -1649,7 +1643,7 @@ namespace TORTEZA.NTFSReader
                                     // When the flag test fails, 84 bytes of this attribute have
                                     // been read, so seeking by the attribute size minus 84 lands
                                     // on the next attribute.
-                                    m_file0.Seek(nextAttributeSize - 84, SeekOrigin.Current);
+                                    objRecordStream.Seek(nextAttributeSize - 84, SeekOrigin.Current);
                                 }
                             }
                             else
@@ -1657,10 +1651,10 @@ namespace TORTEZA.NTFSReader
                                 // The type and size were already read; stepping back 8 bytes
                                 // returns to the attribute start so the seek by its size lands on
                                 // the next attribute.
-                                m_file0.Position -= 8;
+                                objRecordStream.Position -= 8;
 
-                                if (nextAttributeSize > 0 && nextAttributeSize < m_file0.Length)
-                                    m_file0.Seek(nextAttributeSize, SeekOrigin.Current);
+                                if (nextAttributeSize > 0 && nextAttributeSize < objRecordStream.Length)
+                                    objRecordStream.Seek(nextAttributeSize, SeekOrigin.Current);
                                 else
                                 {
                                     return bStatus;
@@ -1689,25 +1683,25 @@ namespace TORTEZA.NTFSReader
         /// the byte counts of the run length and the run offset.</para>
         /// </summary>
         /// <param name="p_bytDataRunInfo"></param>
-        /// <param name="p_allocClusterBytes"></param>
-        /// <param name="p_dataClustersBytes"></param>
+        /// <param name="p_lengthFieldBytes"></param>
+        /// <param name="p_offsetFieldBytes"></param>
         /// <returns></returns>
-        private bool DecodeDataRunByte(byte p_bytDataRunInfo, out int p_allocClusterBytes, out int p_dataClustersBytes)
+        private bool DecodeDataRunByte(byte p_bytDataRunInfo, out int p_lengthFieldBytes, out int p_offsetFieldBytes)
         {
             bool bStatus = false;
 
-            p_allocClusterBytes = 0;
-            p_dataClustersBytes = 0;
+            p_lengthFieldBytes = 0;
+            p_offsetFieldBytes = 0;
             try
             {
                 // The low half of the header is the byte count of the run length and the high half
                 // the byte count of the run offset; 0x31, for example, gives 1 and 3.
-                p_allocClusterBytes = p_bytDataRunInfo & 0xf;
-                p_dataClustersBytes = p_bytDataRunInfo & 0xf0;
-                p_dataClustersBytes = p_dataClustersBytes >> 4;
+                p_lengthFieldBytes = p_bytDataRunInfo & 0xf;
+                p_offsetFieldBytes = p_bytDataRunInfo & 0xf0;
+                p_offsetFieldBytes = p_offsetFieldBytes >> 4;
 
                // A zero length count marks the end of the run list.
-               if(p_allocClusterBytes >0)
+               if(p_lengthFieldBytes >0)
                 bStatus = true;
             }
             catch (Exception exc)
@@ -1728,11 +1722,11 @@ namespace TORTEZA.NTFSReader
             ulong convertedValue = 0;
             try
             {
-                byte[] size = new byte[8];
-                byte[] offset = binRead.ReadBytes(p_ibytesToRead);
+                byte[] paddedBytes = new byte[8];
+                byte[] fieldBytes = binRead.ReadBytes(p_ibytesToRead);
 
-                copyBytesReverse(size, offset);
-                convertedValue = BitConverter.ToUInt64(size, 0);
+                CopyBytesInPlace(paddedBytes, fieldBytes);
+                convertedValue = BitConverter.ToUInt64(paddedBytes, 0);
                 // The field is scaled by the cluster size here, so callers get bytes.
                 convertedValue = convertedValue * (ulong)BytesPerCluster;
             }
@@ -1754,13 +1748,13 @@ namespace TORTEZA.NTFSReader
             ulong convertedValue = 0;
             try
             {
-                byte[] size = new byte[8];
-                byte[] offset = binRead.ReadBytes(p_ibytesToRead);
+                byte[] paddedBytes = new byte[8];
+                byte[] fieldBytes = binRead.ReadBytes(p_ibytesToRead);
 
-                copyBytesReverse(size, offset);
-                convertedValue = BitConverter.ToUInt64(size, 0);
+                CopyBytesInPlace(paddedBytes, fieldBytes);
+                convertedValue = BitConverter.ToUInt64(paddedBytes, 0);
                 convertedValue = (convertedValue * (ulong)BytesPerCluster);
-                p_btOffsetBytes = offset;
+                p_btOffsetBytes = fieldBytes;
             }
             catch (Exception exc)
             {
@@ -1776,7 +1770,7 @@ namespace TORTEZA.NTFSReader
         /// </summary>
         /// <param name="dest"></param>
         /// <param name="source"></param>
-        private void copyBytesReverse(byte[] dest, byte[] source)
+        private void CopyBytesInPlace(byte[] dest, byte[] source)
         {
             try
             {
@@ -1805,8 +1799,8 @@ namespace TORTEZA.NTFSReader
         /// <param name="p_btFile0Blk"></param>
         private void UpdateSequenceBytes(ref byte[] p_btFile0Blk)
         {
-            BinaryReader m_BinReader = null;
-            MemoryStream m_MemBlk = null;
+            BinaryReader objBinReader = null;
+            MemoryStream objMemBlock = null;
             short usSeqNumOffset = 0;
             short usSeqNumCount = 0;
             byte seq_1 = 0x00, seq_2 = 0x00;
@@ -1818,12 +1812,12 @@ namespace TORTEZA.NTFSReader
 
             try
             {
-                m_MemBlk = new MemoryStream(p_btFile0Blk);
-                m_BinReader = new BinaryReader(m_MemBlk);
+                objMemBlock = new MemoryStream(p_btFile0Blk);
+                objBinReader = new BinaryReader(objMemBlock);
 
-                m_MemBlk.Seek(4, SeekOrigin.Begin);
-                usSeqNumOffset = m_BinReader.ReadInt16();
-                usSeqNumCount = m_BinReader.ReadInt16();
+                objMemBlock.Seek(4, SeekOrigin.Begin);
+                usSeqNumOffset = objBinReader.ReadInt16();
+                usSeqNumCount = objBinReader.ReadInt16();
 
                 if (usSeqNumOffset <= 0 || usSeqNumOffset > p_btFile0Blk.Length ||
                     usSeqNumCount <= 0 || usSeqNumCount > p_btFile0Blk.Length)
@@ -1834,11 +1828,11 @@ namespace TORTEZA.NTFSReader
 
                 // The sequence number itself comes first in the array; +2 skips it and lands on
                 // the saved bytes for sector one.
-                m_MemBlk.Seek(usSeqNumOffset + 2, SeekOrigin.Begin);
+                objMemBlock.Seek(usSeqNumOffset + 2, SeekOrigin.Begin);
 
                 //1st long. 
-                seq_1 = m_BinReader.ReadByte();
-                seq_2 = m_BinReader.ReadByte();
+                seq_1 = objBinReader.ReadByte();
+                seq_2 = objBinReader.ReadByte();
 
                 // The first two update-sequence entries go back to the ends of the two 512-byte
                 // sectors; only 1024-byte records are handled.
@@ -1846,8 +1840,8 @@ namespace TORTEZA.NTFSReader
                 p_btFile0Blk[511] = seq_2;
 
                 //2nd long.
-                seq_1 = m_BinReader.ReadByte();
-                seq_2 = m_BinReader.ReadByte();
+                seq_1 = objBinReader.ReadByte();
+                seq_2 = objBinReader.ReadByte();
 
                // The second sector is only restored when its saved pair is not zero.
                if (seq_1 != 0 || seq_2 != 0)

@@ -12,11 +12,8 @@ namespace TORTEZA.NTFSReader
     [MethodImpl(MethodImplOptions.NoInlining)]
     public override IFileSystemReader CreateInstance(FileSystemReaderParams p_objFileSystemReaderParams)
     {
-      IFileSystemReader fileSystemReader = null;
       // Passes the caller's settings unchanged; each call builds a new reader.
-      NTFSReader ntfsReader = new NTFSReader(p_objFileSystemReaderParams);
-      fileSystemReader = ntfsReader;
-      return fileSystemReader;
+      return new NTFSReader(p_objFileSystemReaderParams);
     }
   }
 }

@@ -39,7 +39,7 @@ namespace TORTEZA.StorageReaderManager
  
         public IStorageReader GetStorageReader(StorageReaderParams p_objStorageParams)
         {
-            IStorageReader objAssemblyReturn = null;
+            IStorageReader objStorageReader = null;
             System.Reflection.Assembly assembly = null;
     
             // Load in assembly
@@ -52,7 +52,7 @@ namespace TORTEZA.StorageReaderManager
             catch(Exception ex)
             {
                 LogFile.Error(ex.Message);
-                return objAssemblyReturn;
+                return objStorageReader;
             }
 
             //Get all Types from assembly
@@ -67,7 +67,7 @@ namespace TORTEZA.StorageReaderManager
 
                     // The name comparison is ordinal and case-sensitive against the short type
                     // name, so types with the same name in different namespaces all match.
-                    if( (t.Name.ToString().Equals(p_objStorageParams.FactoryClassName)) &&  
+                    if( (t.Name.Equals(p_objStorageParams.FactoryClassName)) &&  
                         (t.IsInterface == false) && 
                         (t.IsClass) && 
                         (CheckBaseType(t)) &&
@@ -75,11 +75,10 @@ namespace TORTEZA.StorageReaderManager
                         t.BaseType.IsAbstract)
                     {                    
                         //Create the reader through the factory's CreateInstance method
-                        object objRetVal = Process(t, t.Name,"CreateInstance", (object[])p_objStorageParams.Parameters);
                         // Every type that passes the filter overwrites the result, so if several
                         // match, the last one in GetTypes order is returned. A failed Process call
                         // also returns null here, which wipes out any earlier match.
-                        objAssemblyReturn = (IStorageReader)(objRetVal);
+                        objStorageReader = (IStorageReader)Process(t, t.Name,"CreateInstance", p_objStorageParams.Parameters);
                     }
 
                 }
@@ -92,7 +91,7 @@ namespace TORTEZA.StorageReaderManager
       
             // Null means no matching factory was found or creation failed; the cause is only in
             // the log.
-            return objAssemblyReturn;
+            return objStorageReader;
         }
 
         /// <summary>
@@ -138,7 +137,7 @@ namespace TORTEZA.StorageReaderManager
             object objReturn = null;
             System.Reflection.MethodInfo miMethodCall = null;
             System.Reflection.ConstructorInfo ciClassConstructor = null;
-            object objReturnedValue = null;
+            object objFactoryInstance = null;
             Type t = p_type;
             Type[] types;
             int counter = 0;
@@ -169,12 +168,12 @@ namespace TORTEZA.StorageReaderManager
                 ciClassConstructor = t.GetConstructor(Type.EmptyTypes);
 
                 //Execute the contructor of the class
-                objReturnedValue = ciClassConstructor.Invoke(null);
+                objFactoryInstance = ciClassConstructor.Invoke(null);
 
                 //Execute method from class we want to 
-                //execute but pass objReturnedValue as 
+                //execute but pass objFactoryInstance as 
                 //instance parameter
-                objReturn = miMethodCall.Invoke(objReturnedValue, parameterForTheMethod);
+                objReturn = miMethodCall.Invoke(objFactoryInstance, parameterForTheMethod);
                 
             }
             catch(Exception e)
@@ -191,7 +190,7 @@ namespace TORTEZA.StorageReaderManager
             {
                 miMethodCall = null;
                 ciClassConstructor = null;
-                objReturnedValue = null;
+                objFactoryInstance = null;
                 t = null;
                 types = null;
             }
