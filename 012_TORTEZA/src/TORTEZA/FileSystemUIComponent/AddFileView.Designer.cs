@@ -39,7 +39,7 @@ namespace TORTEZA.FileSystemUIComponent
             this.sysLabelSelectionModeInfo = new SysFramework.Tools.SysButton.SysLabel();
             this.sysPanelFileOption = new SysFramework.Tools.SysPanel.SysPanel();
             this.sysRadioButtonFile = new SysFramework.Tools.SysRadioButton.SysRadioButton();
-            this.SelectMode = new SysFramework.Tools.SysPanel.SysPanel();
+            this.sysPanelSelectionMode = new SysFramework.Tools.SysPanel.SysPanel();
             this.sysLabelSelectionMode = new SysFramework.Tools.SysButton.SysLabel();
             this.sysTableLayoutPanelBottomMiddle = new SysFramework.Tools.SysTableLayout.SysTableLayoutPanel();
             this.sysPanelBrowse = new SysFramework.Tools.SysPanel.SysPanel();
@@ -70,7 +70,7 @@ namespace TORTEZA.FileSystemUIComponent
             this.sysTableLayoutPanelBottomTopMiddle.SuspendLayout();
             this.sysPanelOptionDesc.SuspendLayout();
             this.sysPanelFileOption.SuspendLayout();
-            this.SelectMode.SuspendLayout();
+            this.sysPanelSelectionMode.SuspendLayout();
             this.sysTableLayoutPanelBottomMiddle.SuspendLayout();
             this.sysPanelBrowse.SuspendLayout();
             this.sysPanelTextbox.SuspendLayout();
@@ -276,7 +276,7 @@ namespace TORTEZA.FileSystemUIComponent
             this.sysTableLayoutPanelBottomTop.ColumnStyles.Add(new System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 33.33333F));
             this.sysTableLayoutPanelBottomTop.Controls.Add(this.sysPanelFolderOption, 2, 0);
             this.sysTableLayoutPanelBottomTop.Controls.Add(this.sysTableLayoutPanelBottomTopMiddle, 1, 0);
-            this.sysTableLayoutPanelBottomTop.Controls.Add(this.SelectMode, 0, 0);
+            this.sysTableLayoutPanelBottomTop.Controls.Add(this.sysPanelSelectionMode, 0, 0);
             this.sysTableLayoutPanelBottomTop.Dock = System.Windows.Forms.DockStyle.Fill;
             this.sysTableLayoutPanelBottomTop.Location = new System.Drawing.Point(0, 0);
             this.sysTableLayoutPanelBottomTop.Margin = new System.Windows.Forms.Padding(0);
@@ -386,19 +386,19 @@ namespace TORTEZA.FileSystemUIComponent
             this.sysRadioButtonFile.UseVisualStyleBackColor = true;
             this.sysRadioButtonFile.CheckedChanged += new System.EventHandler(this.sysRadioButtonFile_CheckedChanged);
             // 
-            // SelectMode
+            // sysPanelSelectionMode
             // 
-            this.SelectMode.Controls.Add(this.sysLabelSelectionMode);
-            this.SelectMode.Dock = System.Windows.Forms.DockStyle.Fill;
-            this.SelectMode.DoubleBuffer = false;
-            this.SelectMode.IsCurledEdge = false;
-            this.SelectMode.Location = new System.Drawing.Point(0, 0);
-            this.SelectMode.Margin = new System.Windows.Forms.Padding(0);
-            this.SelectMode.Movable = false;
-            this.SelectMode.Name = "SelectMode";
-            this.SelectMode.PanelBorderColor = SysFramework.Tools.SysPanel.SysPanel.MyEnum.Default;
-            this.SelectMode.Size = new System.Drawing.Size(123, 59);
-            this.SelectMode.TabIndex = 1;
+            this.sysPanelSelectionMode.Controls.Add(this.sysLabelSelectionMode);
+            this.sysPanelSelectionMode.Dock = System.Windows.Forms.DockStyle.Fill;
+            this.sysPanelSelectionMode.DoubleBuffer = false;
+            this.sysPanelSelectionMode.IsCurledEdge = false;
+            this.sysPanelSelectionMode.Location = new System.Drawing.Point(0, 0);
+            this.sysPanelSelectionMode.Margin = new System.Windows.Forms.Padding(0);
+            this.sysPanelSelectionMode.Movable = false;
+            this.sysPanelSelectionMode.Name = "sysPanelSelectionMode";
+            this.sysPanelSelectionMode.PanelBorderColor = SysFramework.Tools.SysPanel.SysPanel.MyEnum.Default;
+            this.sysPanelSelectionMode.Size = new System.Drawing.Size(123, 59);
+            this.sysPanelSelectionMode.TabIndex = 1;
             // 
             // sysLabelSelectionMode
             // 
@@ -691,7 +691,7 @@ namespace TORTEZA.FileSystemUIComponent
             this.sysTableLayoutPanelBottomTopMiddle.ResumeLayout(false);
             this.sysPanelOptionDesc.ResumeLayout(false);
             this.sysPanelFileOption.ResumeLayout(false);
-            this.SelectMode.ResumeLayout(false);
+            this.sysPanelSelectionMode.ResumeLayout(false);
             this.sysTableLayoutPanelBottomMiddle.ResumeLayout(false);
             this.sysPanelBrowse.ResumeLayout(false);
             this.sysPanelTextbox.ResumeLayout(false);
@@ -730,7 +730,7 @@ namespace TORTEZA.FileSystemUIComponent
         private SysFramework.Tools.SysTableLayout.SysTableLayoutPanel sysTableLayoutPanelBottom;
         private SysFramework.Tools.SysTableLayout.SysTableLayoutPanel sysTableLayoutPanelBottomTop;
         private SysFramework.Tools.SysTableLayout.SysTableLayoutPanel sysTableLayoutPanelBottomTopMiddle;
-        private SysFramework.Tools.SysPanel.SysPanel SelectMode;
+        private SysFramework.Tools.SysPanel.SysPanel sysPanelSelectionMode;
         private SysFramework.Tools.SysPanel.SysPanel sysPanelFileOption;
         private SysFramework.Tools.SysPanel.SysPanel sysPanelFolderOption;
         private SysFramework.Tools.SysPanel.SysPanel sysPanelOptionDesc;

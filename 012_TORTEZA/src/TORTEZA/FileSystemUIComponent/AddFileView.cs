@@ -309,22 +309,22 @@ namespace TORTEZA.FileSystemUIComponent
         /// or "PST". Rows with other names, including ALL and MBOX, set nothing. The cast fails if
         /// a check cell holds null.
         /// </summary>
-        private void AssignFilters(ref bool val, ref string Name)
+        private void AssignFilters(ref bool blnChecked, ref string strFilterName)
         {
             for (int iIndex = 0; iIndex < sysDataGridViewFilters.Rows.Count; iIndex++)
             {
-                val = (bool)sysDataGridViewFilters.Rows[iIndex].Cells[0].Value;
-                Name = (string)sysDataGridViewFilters.Rows[iIndex].Cells[1].Value;
-                switch (Name)
+                blnChecked = (bool)sysDataGridViewFilters.Rows[iIndex].Cells[0].Value;
+                strFilterName = (string)sysDataGridViewFilters.Rows[iIndex].Cells[1].Value;
+                switch (strFilterName)
                 {
                     case "EDB":
-                        objAddFileViewPresenter.objScanFilter.EDB = val;
+                        objAddFileViewPresenter.objScanFilter.EDB = blnChecked;
                         break;
                     case "OST":
-                        objAddFileViewPresenter.objScanFilter.OST = val;
+                        objAddFileViewPresenter.objScanFilter.OST = blnChecked;
                         break;
                     case "PST":
-                        objAddFileViewPresenter.objScanFilter.PST = val;
+                        objAddFileViewPresenter.objScanFilter.PST = blnChecked;
                         break;
                 }
             }
@@ -443,8 +443,8 @@ namespace TORTEZA.FileSystemUIComponent
 
         private void sysButtonOK_Click(object sender, EventArgs e)
         {
-            bool val = false;
-            string Name = null;
+            bool blnChecked = false;
+            string strFilterName = null;
             try
             {
                 // Nothing is stored and the dialog stays open unless the presenter accepts the
@@ -454,7 +454,7 @@ namespace TORTEZA.FileSystemUIComponent
                     // ALL is set from the radio button, apart from the per-row flags. The rows are
                     // all checked in that mode anyway.
                     objAddFileViewPresenter.objScanFilter.ALL = sysRadioButtonAll.Checked;
-                    AssignFilters(ref val, ref Name);
+                    AssignFilters(ref blnChecked, ref strFilterName);
                     // The modal dialog ends but is not disposed, so this instance and its path
                     // lists stay alive for the caller.
                     DialogResult = DialogResult.OK;

@@ -427,13 +427,11 @@ namespace TORTEZA.FileSystemUIComponent
             {
                 if (p_strInputType.Equals("File"))
                 {
-                    OpenFileDialog objOpenFileDialog = new OpenFileDialog() { Filter = AppSettings.ReaderName +" files (*"+ AppSettings.ScanFileExt +")|*"+ AppSettings.ScanFileExt };
-                    objBrowse = objOpenFileDialog;
+                    objBrowse = new OpenFileDialog() { Filter = AppSettings.ReaderName +" files (*"+ AppSettings.ScanFileExt +")|*"+ AppSettings.ScanFileExt };
                 }
                 else if (p_strInputType.Equals("Folder"))
                 {
-                    FolderBrowserDialog objFolderBrowser = new FolderBrowserDialog();
-                    objBrowse = objFolderBrowser;
+                    objBrowse = new FolderBrowserDialog();
                 }
                 else
                 {

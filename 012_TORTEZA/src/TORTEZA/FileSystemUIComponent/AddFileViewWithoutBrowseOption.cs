@@ -6,10 +6,10 @@ namespace TORTEZA.FileSystemUIComponent
 {
     public partial class AddFileViewWithoutBrowseOption : Form
     {
-        #region METHOD: Constructor for AddFileView Form
+        #region METHOD: Constructor for AddFileViewWithoutBrowseOption Form
         /****************************************************************************************
-        * NAME: AddFileView
-        * DESCRIPTION: This constructor will initialize the AddFileView window.
+        * NAME: AddFileViewWithoutBrowseOption
+        * DESCRIPTION: This constructor will initialize the AddFileViewWithoutBrowseOption window.
         *****************************************************************************************/
         public AddFileViewWithoutBrowseOption()
         {
@@ -138,9 +138,9 @@ namespace TORTEZA.FileSystemUIComponent
         }
         #endregion
 
-        #region FUNCTION: AddFileView_Load
+        #region FUNCTION: AddFileViewWithoutBrowseOption_Load
         /****************************************************************************************
-        * NAME: AddFileView_Load
+        * NAME: AddFileViewWithoutBrowseOption_Load
         * DESCRIPTION: This event will be called while loading the form.
         * INPUT: sender,e
         * OUTPUT: NONE

@@ -409,11 +409,11 @@ namespace TORTEZA.FileSystemUIComponent
         {
             try
             {
-                String strFileName = (String)e.Row.Cells["File_ID"].Value;
+                String strFileID = (String)e.Row.Cells["File_ID"].Value;
 
                 TORTEZA.FileSystemItems.FileID objFileID = new TORTEZA.FileSystemItems.FileID();
                 string strImagePath = null;
-                objFileID.FileNodeNumber = Convert.ToInt64(strFileName);
+                objFileID.FileNodeNumber = Convert.ToInt64(strFileID);
 
                 if (m_objFSUIComponentPresenter.IsEMailFile(m_objFSUIComponentPresenter.GetFileNameFromID(objFileID, m_strReaderID)))
                 {
@@ -451,11 +451,11 @@ namespace TORTEZA.FileSystemUIComponent
         {
             try
             {
-                String strFileName = (String)p_Row.Cells["File_ID"].Value;
+                String strFileID = (String)p_Row.Cells["File_ID"].Value;
 
                 TORTEZA.FileSystemItems.FileID objFileID = new TORTEZA.FileSystemItems.FileID();
                 string strImagePath = null;
-                objFileID.FileNodeNumber = Convert.ToInt64(strFileName);
+                objFileID.FileNodeNumber = Convert.ToInt64(strFileID);
 
                 if (m_objFSUIComponentPresenter.IsEMailFile(m_objFSUIComponentPresenter.GetFileNameFromID(objFileID, m_strReaderID)))
                 {

@@ -42,7 +42,7 @@ namespace TORTEZA.FileSystemUIComponent
         /// with SHGFI_USEFILEATTRIBUTES, so the shell picks an icon from the attribute alone and
         /// never looks for the path on disk.
         /// </summary>
-        private uint FILE_ATTRIBUTE_DIRECTORY = SHGFI_USEFILEATTRIBUTES;
+        private uint FILE_ATTRIBUTE_DIRECTORY = 0x00000010;
         //Set Mailbox node to checked by default
         private bool DEFAULT_NODE_STATE = true;
         #region Member Functions
@@ -352,7 +352,7 @@ namespace TORTEZA.FileSystemUIComponent
         #region Event handling Functions
 
         [Obfuscation]
-        private void OutlookStyleUI_Load(object sender, System.EventArgs e)
+        private void FileSystemUIComponent_Load(object sender, System.EventArgs e)
         {
             string strPath = null;
 
@@ -492,19 +492,19 @@ namespace TORTEZA.FileSystemUIComponent
             try
             {
                 string[] folderPath = null;
-                string rdrId = "";
-                // rdrId starts empty, so this branch always runs. The node text is the last
+                string strFolderName = "";
+                // strFolderName starts empty, so this branch always runs. The node text is the last
                 // non-empty path component, so for example "C:\img\" gives "img".
-                if (string.IsNullOrEmpty(rdrId))
+                if (string.IsNullOrEmpty(strFolderName))
                 {
                     {
                         folderPath = p_VMFolderPath.Split("\\".ToCharArray(), StringSplitOptions.RemoveEmptyEntries);
-                        rdrId = folderPath[folderPath.Length - 1].Replace("\\", "");
+                        strFolderName = folderPath[folderPath.Length - 1].Replace("\\", "");
                     }
                 }
                
                 TreeNode nodeToAdd = null;
-                nodeToAdd = setMachineNodeProps(p_ReaderId, p_VMFolderPath, rdrId);
+                nodeToAdd = setMachineNodeProps(p_ReaderId, p_VMFolderPath, strFolderName);
                 // A node without a tag, or with a reader id that is already listed, is not added
                 // again. The tree's image list is switched to m_imgList only when a node is added.
                 if (nodeToAdd.Tag != null && !this.NodeExists((string)nodeToAdd.Tag, p_treeView))
@@ -1523,7 +1523,7 @@ namespace TORTEZA.FileSystemUIComponent
         }
 
         [Obfuscation]
-        private void OutlookStyleUI_FormClosing(object sender, System.Windows.Forms.FormClosingEventArgs e)
+        private void FileSystemUIComponent_FormClosing(object sender, System.Windows.Forms.FormClosingEventArgs e)
         {
             try
             {
@@ -2522,10 +2522,10 @@ namespace TORTEZA.FileSystemUIComponent
             this.MaximizeBox = false;
             this.Name = "FileSystemUIComponent";
             this.StartPosition = System.Windows.Forms.FormStartPosition.Manual;
-            this.Load += new System.EventHandler(this.OutlookStyleUI_Load);
+            this.Load += new System.EventHandler(this.FileSystemUIComponent_Load);
             this.SizeChanged += new System.EventHandler(this.FileSystemUIComponent_SizeChanged);
             this.Shown += new System.EventHandler(this.FileSystemUIComponent_Shown);
-            this.FormClosing += new System.Windows.Forms.FormClosingEventHandler(this.OutlookStyleUI_FormClosing);
+            this.FormClosing += new System.Windows.Forms.FormClosingEventHandler(this.FileSystemUIComponent_FormClosing);
             this.tableLayoutPanel_Main.ResumeLayout(false);
             this.panel_Body.ResumeLayout(false);
             this.nonFlickerSplitContainer_Navigate.Panel1.ResumeLayout(false);

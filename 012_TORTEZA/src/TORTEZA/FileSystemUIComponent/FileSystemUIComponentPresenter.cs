@@ -352,7 +352,7 @@ namespace TORTEZA.FileSystemUIComponent
             TreeNode objRootNode = null;
             TagProperies tagRootNode = null;
             TagProperies tagSelectedNode = null;
-            string strTag = null;
+            string strReaderID = null;
             List<Object> result = null;
 
             if (p_objCheckedNode == null)
@@ -365,12 +365,12 @@ namespace TORTEZA.FileSystemUIComponent
                 // The root node's tag holds the reader ID string. Every checked node is grouped
                 // under the root of its own tree.
                 tagRootNode = (TagProperies)objRootNode.Tag;
-                strTag = (string)(tagRootNode.objTag);
+                strReaderID = (string)(tagRootNode.objTag);
                 tagSelectedNode = (TagProperies)(p_objCheckedNode.Tag);
 
                 if (p_objCheckedNode.Checked)
                 {
-                    if (!(ReaderIDToSelectedFoldersMap.ContainsKey(strTag.ToString())))
+                    if (!(ReaderIDToSelectedFoldersMap.ContainsKey(strReaderID)))
                     {
                         result = new List<Object>();
                         // The type is matched by its full name, lower-cased, so only objects whose
@@ -380,17 +380,17 @@ namespace TORTEZA.FileSystemUIComponent
                             ("torteza.filesystemitems.sysfolder"))
                         {
                             result.Add(tagSelectedNode.objTag);
-                            ReaderIDToSelectedFoldersMap.Add(strTag.ToString(), result);
+                            ReaderIDToSelectedFoldersMap.Add(strReaderID, result);
                         }
                     }
                     else
                     {
-                        result = ReaderIDToSelectedFoldersMap[strTag.ToString()];
+                        result = ReaderIDToSelectedFoldersMap[strReaderID];
                         if (tagSelectedNode.objTag.GetType().ToString().ToLower().Equals
                             ("torteza.filesystemitems.sysfolder"))
                         {
                             result.Add(tagSelectedNode.objTag);
-                            ReaderIDToSelectedFoldersMap[strTag.ToString()] = result;
+                            ReaderIDToSelectedFoldersMap[strReaderID] = result;
                         }
                     }
                 }
@@ -398,12 +398,12 @@ namespace TORTEZA.FileSystemUIComponent
                 {
                     // Unticking drops only this node's object. The map key goes only when the last
                     // folder for that reader is unticked.
-                    result = ReaderIDToSelectedFoldersMap[strTag.ToString()];
+                    result = ReaderIDToSelectedFoldersMap[strReaderID];
                     result.Remove(tagSelectedNode.objTag);
-                    ReaderIDToSelectedFoldersMap[strTag.ToString()] = result;
+                    ReaderIDToSelectedFoldersMap[strReaderID] = result;
                     if (result.Count == 0)
                     {
-                        ReaderIDToSelectedFoldersMap.Remove(strTag.ToString());
+                        ReaderIDToSelectedFoldersMap.Remove(strReaderID);
                     }
                 }
             }

@@ -281,7 +281,7 @@ namespace TORTEZA.FileSystemUIComponent
         /// </summary>
         internal void AddRow(ref DataTable filesTable, SysFile p_objFile, bool p_bSelNodeStatus,string p_strReaderID)
         {
-            long iSizeInKB = 0;
+            long iSizeInMB = 0;
             try
             {
                 DataRow row = filesTable.NewRow();
@@ -290,15 +290,15 @@ namespace TORTEZA.FileSystemUIComponent
                 row["Created Date"] = p_objFile.Created;
                 row["Modified Date"] = p_objFile.Modified;
                 row["Last Access Date"] = p_objFile.LastAccess;
-                // The name says KB, but the value is whole megabytes, rounded down. 5,000,000
+                // The value is whole megabytes, rounded down. 5,000,000
                 // bytes gives 4.
-                iSizeInKB = p_objFile.ActualSize / 1024 / 1024;
+                iSizeInMB = p_objFile.ActualSize / 1024 / 1024;
 
                 // Files under 1 MB, including empty ones, are shown as 1 rather than 0.
-                if (iSizeInKB == 0)
+                if (iSizeInMB == 0)
                     row["Size (MB)"] = 1;
                 else
-                    row["Size (MB)"] = iSizeInKB;
+                    row["Size (MB)"] = iSizeInMB;
 
                 row["Deleted"] = p_objFile.Deleted;
                 row[" "] = p_bSelNodeStatus;
@@ -418,7 +418,7 @@ namespace TORTEZA.FileSystemUIComponent
         /// </summary>
         internal void AddRow(ref DataTable filesTable, SysFile p_objFile, bool p_bSelNodeStatus)
         {
-            long iSizeInKB = 0;
+            long iSizeInMB = 0;
             try
             {
                 DataRow row = filesTable.NewRow();
@@ -428,12 +428,12 @@ namespace TORTEZA.FileSystemUIComponent
                 row["Created Date"] = p_objFile.Created;
                 row["Modified Date"] = p_objFile.Modified;
                 row["Last Access Date"] = p_objFile.LastAccess;
-                iSizeInKB = p_objFile.ActualSize / 1024 / 1024;
+                iSizeInMB = p_objFile.ActualSize / 1024 / 1024;
 
-                if (iSizeInKB == 0)
+                if (iSizeInMB == 0)
                     row["Size (MB)"] = 1;
                 else
-                    row["Size (MB)"] = iSizeInKB;
+                    row["Size (MB)"] = iSizeInMB;
 
                 row["Deleted"] = p_objFile.Deleted;
                 row[" "] = p_bSelNodeStatus;
@@ -459,7 +459,7 @@ namespace TORTEZA.FileSystemUIComponent
             {
                 foreach (DataGridViewRow row in dataGridView.Rows)
                 {
-                    string filename =(string)row.Cells["File_ID"].Value;
+                    string strFileID =(string)row.Cells["File_ID"].Value;
                     bool bChecked=(bool) row.Cells[" "].Value;
                     if (bChecked)
                     {
@@ -507,7 +507,6 @@ namespace TORTEZA.FileSystemUIComponent
         internal bool IsPreviewSupported(string FileName)
         {
             bool bSupported = false;
-            ArrayList supportedArray = null;
 
             try
             {
@@ -528,10 +527,8 @@ namespace TORTEZA.FileSystemUIComponent
                     arrExtensions.Add(".bmp");
                     arrExtensions.Add(".png");
 
-                    supportedArray = arrExtensions;
-                    
                     // Verify whether the file extension is supported
-                    if (supportedArray.Contains(sExtension))
+                    if (arrExtensions.Contains(sExtension))
                     {
                         bSupported = true;
                     }
@@ -860,8 +857,7 @@ namespace TORTEZA.FileSystemUIComponent
 
         internal string getValueFrmVMX(string p_VMFolderPath, string p_Key)
         {
-            string p_Value = string.Empty;
-            return p_Value;
+            return string.Empty;
         }
 
         /// <summary>

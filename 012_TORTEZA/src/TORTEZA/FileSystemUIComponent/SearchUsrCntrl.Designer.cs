@@ -42,7 +42,7 @@ namespace TORTEZA.FileSystemUIComponent
             this.dateTimePickerFrom = new System.Windows.Forms.DateTimePicker();
             this.sysPanelFrom = new SysFramework.Tools.SysPanel.SysPanel();
             this.lblFrom = new SysFramework.Tools.SysButton.SysLabel();
-            this.sysPanelListBx = new SysFramework.Tools.SysPanel.SysPanel();
+            this.sysPanelFilterType = new SysFramework.Tools.SysPanel.SysPanel();
             this.comboBxFilterType = new System.Windows.Forms.ComboBox();
             this.sysPanelDate = new SysFramework.Tools.SysPanel.SysPanel();
             this.lblDate = new SysFramework.Tools.SysButton.SysLabel();
@@ -64,7 +64,7 @@ namespace TORTEZA.FileSystemUIComponent
             this.sysPanelTo.SuspendLayout();
             this.sysPanelFromDate.SuspendLayout();
             this.sysPanelFrom.SuspendLayout();
-            this.sysPanelListBx.SuspendLayout();
+            this.sysPanelFilterType.SuspendLayout();
             this.sysPanelDate.SuspendLayout();
             ((System.ComponentModel.ISupportInitialize)(this.dataGridView)).BeginInit();
             this.sysTableLayoutPanelMiddleTop.SuspendLayout();
@@ -153,7 +153,7 @@ namespace TORTEZA.FileSystemUIComponent
             this.sysTableLayoutPanelGroupbx.Controls.Add(this.sysPanelTo, 4, 0);
             this.sysTableLayoutPanelGroupbx.Controls.Add(this.sysPanelFromDate, 3, 0);
             this.sysTableLayoutPanelGroupbx.Controls.Add(this.sysPanelFrom, 2, 0);
-            this.sysTableLayoutPanelGroupbx.Controls.Add(this.sysPanelListBx, 1, 0);
+            this.sysTableLayoutPanelGroupbx.Controls.Add(this.sysPanelFilterType, 1, 0);
             this.sysTableLayoutPanelGroupbx.Controls.Add(this.sysPanelDate, 0, 0);
             this.sysTableLayoutPanelGroupbx.Dock = System.Windows.Forms.DockStyle.Fill;
             this.sysTableLayoutPanelGroupbx.Location = new System.Drawing.Point(2, 15);
@@ -272,19 +272,19 @@ namespace TORTEZA.FileSystemUIComponent
             this.lblFrom.TextAlign = System.Drawing.ContentAlignment.BottomCenter;
             this.lblFrom.UseCompatibleTextRendering = true;
             // 
-            // sysPanelListBx
+            // sysPanelFilterType
             // 
-            this.sysPanelListBx.Controls.Add(this.comboBxFilterType);
-            this.sysPanelListBx.Dock = System.Windows.Forms.DockStyle.Fill;
-            this.sysPanelListBx.DoubleBuffer = false;
-            this.sysPanelListBx.IsCurledEdge = false;
-            this.sysPanelListBx.Location = new System.Drawing.Point(71, 0);
-            this.sysPanelListBx.Margin = new System.Windows.Forms.Padding(0);
-            this.sysPanelListBx.Movable = false;
-            this.sysPanelListBx.Name = "sysPanelListBx";
-            this.sysPanelListBx.PanelBorderColor = SysFramework.Tools.SysPanel.SysPanel.MyEnum.Default;
-            this.sysPanelListBx.Size = new System.Drawing.Size(169, 72);
-            this.sysPanelListBx.TabIndex = 1;
+            this.sysPanelFilterType.Controls.Add(this.comboBxFilterType);
+            this.sysPanelFilterType.Dock = System.Windows.Forms.DockStyle.Fill;
+            this.sysPanelFilterType.DoubleBuffer = false;
+            this.sysPanelFilterType.IsCurledEdge = false;
+            this.sysPanelFilterType.Location = new System.Drawing.Point(71, 0);
+            this.sysPanelFilterType.Margin = new System.Windows.Forms.Padding(0);
+            this.sysPanelFilterType.Movable = false;
+            this.sysPanelFilterType.Name = "sysPanelFilterType";
+            this.sysPanelFilterType.PanelBorderColor = SysFramework.Tools.SysPanel.SysPanel.MyEnum.Default;
+            this.sysPanelFilterType.Size = new System.Drawing.Size(169, 72);
+            this.sysPanelFilterType.TabIndex = 1;
             // 
             // comboBxFilterType
             // 
@@ -473,7 +473,7 @@ namespace TORTEZA.FileSystemUIComponent
             this.sysPanelTo.ResumeLayout(false);
             this.sysPanelFromDate.ResumeLayout(false);
             this.sysPanelFrom.ResumeLayout(false);
-            this.sysPanelListBx.ResumeLayout(false);
+            this.sysPanelFilterType.ResumeLayout(false);
             this.sysPanelDate.ResumeLayout(false);
             ((System.ComponentModel.ISupportInitialize)(this.dataGridView)).EndInit();
             this.sysTableLayoutPanelMiddleTop.ResumeLayout(false);
@@ -498,7 +498,7 @@ namespace TORTEZA.FileSystemUIComponent
         private System.Windows.Forms.DateTimePicker dateTimePickerFrom;
         private System.Windows.Forms.ComboBox comboBxFilterType;
         private SysFramework.Tools.SysPanel.SysPanel sysPanelDate;
-        private SysFramework.Tools.SysPanel.SysPanel sysPanelListBx;
+        private SysFramework.Tools.SysPanel.SysPanel sysPanelFilterType;
         private SysFramework.Tools.SysPanel.SysPanel sysPanelToDate;
         private SysFramework.Tools.SysPanel.SysPanel sysPanelTo;
         private SysFramework.Tools.SysPanel.SysPanel sysPanelFromDate;

@@ -85,7 +85,7 @@ namespace TORTEZA.FileSystemUIComponent
 
             comboBxFilterType.SelectedIndex = 0;
 
-            #region PST Changes
+            #region PST
 
             dataGridView.m_dtCacheSource = new DataTable();
 
@@ -557,7 +557,7 @@ namespace TORTEZA.FileSystemUIComponent
                 registerChkBxEvent();
 
                 #region PST 
-                //Changes for clearing all the data in the grid
+                //Clears all the data in the grid
 
                 if (dataGridView.m_dtCacheSource != null)
                 {

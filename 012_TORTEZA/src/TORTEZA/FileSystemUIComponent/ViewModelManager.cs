@@ -179,9 +179,9 @@ namespace TORTEZA.FileSystemUIComponent
                 // That order is not guaranteed, and the path stays null when no reader is open.
                 if (m_dictReaderIDToReaderObjMap != null && m_dictReaderIDToReaderObjMap.Count > 0)
                 {
-                    foreach (string key in m_dictReaderIDToReaderObjMap.Keys)
+                    foreach (string strReaderID in m_dictReaderIDToReaderObjMap.Keys)
                     {
-                        IStorageReader objReader = m_dictReaderIDToReaderObjMap[key];
+                        IStorageReader objReader = m_dictReaderIDToReaderObjMap[strReaderID];
 
                         if (objReader != null)
                         {
@@ -591,7 +591,7 @@ namespace TORTEZA.FileSystemUIComponent
             XmlDocument objXmlDocument = null;
             XmlNodeList objResultNodeList = null;
             string filePath = null;
-            bool zipFlg = false;
+            bool blnUseBrowsePresenter = false;
             List<string> filePaths = null;
             try
             {
@@ -620,14 +620,14 @@ namespace TORTEZA.FileSystemUIComponent
                             {
                                 // "File" or "Folder" input selects the browse presenter; any other
                                 // input uses the presenter without browse.
-                                zipFlg = true;
+                                blnUseBrowsePresenter = true;
                                 break;
                             }
                         }
                     }
                 }
                 {
-                    if (zipFlg)
+                    if (blnUseBrowsePresenter)
                     {
                         //initialize the presenter obj
                         if (objAddFileViewPresenter == null)
@@ -696,12 +696,12 @@ namespace TORTEZA.FileSystemUIComponent
             IStorageReader objStorageReader = null;
             FSReaderScanParams objFSReaderScanParams = null;
             bool flag = true;
-            List<string> strFilepath = null;
+            List<string> lstScannedPaths = null;
             try
             {
                 if (p_strPath != null)
                 {
-                    strFilepath = new List<string>();
+                    lstScannedPaths = new List<string>();
                     foreach (string filePath in p_strPath)
                     {
                         try
@@ -746,7 +746,7 @@ namespace TORTEZA.FileSystemUIComponent
                             objFileSystemCompPresenter.ShowPartitions(objPartitions);
                             // A ReaderID already in the map makes Add throw. The path is then
                             // marked failed, though its tree nodes were already added.
-                            m_dictReaderIDToReaderObjMap.Add(objStorageReader.ReaderID.ToString(), objStorageReader);
+                            m_dictReaderIDToReaderObjMap.Add(objStorageReader.ReaderID, objStorageReader);
 
                             // Registering reader events so that the events raised by reader could be notified
                             // that it has completed the "file found" operation
@@ -758,7 +758,7 @@ namespace TORTEZA.FileSystemUIComponent
                             }
                             else
                             {
-                                strFilepath.Add(filePath);
+                                lstScannedPaths.Add(filePath);
                             }
                         }
                         catch (Exception ex)
@@ -774,7 +774,7 @@ namespace TORTEZA.FileSystemUIComponent
 
                 // Successful paths are removed after the loop, since the list cannot change while
                 // it is being enumerated.
-                foreach(string str in strFilepath)
+                foreach(string str in lstScannedPaths)
                 {
                     if(p_strPath.Contains(str))
                     {

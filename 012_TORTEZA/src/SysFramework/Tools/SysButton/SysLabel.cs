@@ -13,7 +13,7 @@ namespace SysFramework.Tools.SysButton
         /// <summary>
         /// Cursor position in label coordinates when the left button went down.
         /// </summary>
-        Point PanelMouseDownLocation;
+        Point m_objMouseDownLocation;
         internal bool m_movable;
 
 		public bool Movable {
@@ -32,8 +32,8 @@ namespace SysFramework.Tools.SysButton
 			// stays small. Clicking at X=10 and dragging to X=15 shifts the parent 5 pixels right.
 			if (e.Button == MouseButtons.Left && m_parent != null && m_movable)
             {
-                m_parent.Left += e.X - PanelMouseDownLocation.X;
-                m_parent.Top += e.Y - PanelMouseDownLocation.Y;
+                m_parent.Left += e.X - m_objMouseDownLocation.X;
+                m_parent.Top += e.Y - m_objMouseDownLocation.Y;
             }
 		}
 
@@ -71,7 +71,7 @@ namespace SysFramework.Tools.SysButton
                 // checks.
                 if (e.Button == MouseButtons.Left)
                 {
-                    PanelMouseDownLocation = e.Location;
+                    m_objMouseDownLocation = e.Location;
                 }
             }
         }		

@@ -181,14 +181,10 @@ namespace SysFramework.Tools.SysDataGridView
         {            
             try
             {
-                int up;                
-                
-                up = e.Delta;
-               
                 if (this.DataSource != null)
                 {
                     DataTable _dtSource = (DataTable)this.DataSource;                  
-                    if (up < 0 )
+                    if (e.Delta < 0 )
                     {
                         m_RecordCount = _dtSource.Rows.Count;
                         if (m_RecordCount % m_PagingSize == 0)

@@ -32,8 +32,8 @@ namespace TORTEZA.FileSystemUIComponent.View
         /// <param name="e"></param>
         private void sysButtonOK_Click(object sender, System.EventArgs e)
         {
-            ScanType mscantype;
-            SCAN_FILTER mscanfilter = new SCAN_FILTER();
+            ScanType objScanType;
+            SCAN_FILTER objScanFilter = new SCAN_FILTER();
 
             if (objScanOptViewP == null)
             {
@@ -44,23 +44,23 @@ namespace TORTEZA.FileSystemUIComponent.View
             // silently map to Advance.
             if (sysRadioButtonNormal.Checked == true)
             {
-                mscantype = ScanType.Quick;
+                objScanType = ScanType.Quick;
             }
             else
             {
-                mscantype = ScanType.Advance;
+                objScanType = ScanType.Advance;
             }
             // The five filter buttons share one panel, so exactly one flag ends up true; All is
             // checked by default.
-            mscanfilter.ALL = sysRadioButtonAll.Checked;
-            mscanfilter.EDB = sysRadioButtonEDB.Checked;
-            mscanfilter.OST = sysRadioButtonOST.Checked;
-            mscanfilter.PST = sysRadioButtonPST.Checked;
-            mscanfilter.MBOX = sysRadioButtonMBOX.Checked;
+            objScanFilter.ALL = sysRadioButtonAll.Checked;
+            objScanFilter.EDB = sysRadioButtonEDB.Checked;
+            objScanFilter.OST = sysRadioButtonOST.Checked;
+            objScanFilter.PST = sysRadioButtonPST.Checked;
+            objScanFilter.MBOX = sysRadioButtonMBOX.Checked;
 
             // Filter and type are stored on the shared presenter, which outlives this dialog.
-            objScanOptViewP.m_ScanFilter = mscanfilter;
-            objScanOptViewP.m_ScanType = mscantype;
+            objScanOptViewP.m_ScanFilter = objScanFilter;
+            objScanOptViewP.m_ScanType = objScanType;
 
             // Hidden rather than closed, so the form and its selections survive for reuse.
             this.Visible = false;

@@ -66,9 +66,9 @@ namespace TORTEZA.FileSystemUIComponent.View
                 // At 0.02 per 60 ms tick, fading in from 0.5 takes about 25 ticks (1.5 s) and
                 // fading out from 1.0 takes about 50 ticks (3 s).
                 m_objTimer.Interval = 60;
-                // Windows Forms timers tick on the UI thread, so t_Tick can change Opacity and
+                // Windows Forms timers tick on the UI thread, so m_objTimer_Tick can change Opacity and
                 // close the form without marshalling.
-                m_objTimer.Tick += new System.EventHandler(this.t_Tick);
+                m_objTimer.Tick += new System.EventHandler(this.m_objTimer_Tick);
                 m_objTimer.Start();
             }
             catch (Exception p_objExc)
@@ -78,15 +78,15 @@ namespace TORTEZA.FileSystemUIComponent.View
         }
         #endregion
 
-        #region FUNCTION: t_Tick
+        #region FUNCTION: m_objTimer_Tick
         /*********************************************************************************************
-         * NAME: t_Tick
+         * NAME: m_objTimer_Tick
          * DESCRIPTION: This function will be called each 60ms Tick for
          * fading in and then fading out the view of Splash form.
          * INPUT: sender, e
          * OUTPUT: NONE
          **********************************************************************************************/
-        private void t_Tick(object sender, EventArgs e)
+        private void m_objTimer_Tick(object sender, EventArgs e)
         {
             try
             {
