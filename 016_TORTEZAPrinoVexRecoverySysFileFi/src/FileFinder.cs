@@ -265,7 +265,6 @@ namespace TORTEZA.PrinoVex.Recovery.SysFileFinder.FileFinderEngine
             ConnectionOptions l_objConOpt = null;
             ObjectQuery l_objQuery = null;
             String l_strDomain = string.Empty;
-            string l_strDrive = string.Empty;
             try
             {
                 if(m_blStopFlag)
@@ -373,8 +372,7 @@ namespace TORTEZA.PrinoVex.Recovery.SysFileFinder.FileFinderEngine
                         l_objCollection.Dispose();
                         return l_lstDrivesList;
                     }
-                    l_strDrive = l_objMngDrive["Name"].ToString();
-                    l_lstDrivesList.Add(l_strDrive);
+                    l_lstDrivesList.Add(l_objMngDrive["Name"].ToString());
                 }
             }//End of try
             catch (System.Runtime.InteropServices.COMException comEx)
@@ -449,7 +447,7 @@ namespace TORTEZA.PrinoVex.Recovery.SysFileFinder.FileFinderEngine
         {
             bool l_blRetVal = false;
             ManagementScope l_objManagementScope = null;
-            ObjectQuery l_objObString = null;
+            ObjectQuery l_objQuery = null;
             double l_dbFileSize = 0;
             try
             {
@@ -474,8 +472,8 @@ namespace TORTEZA.PrinoVex.Recovery.SysFileFinder.FileFinderEngine
                         // The extension is lower-cased and the drive upper-cased before they go
                         // into the WQL literal. A drive entry of "c:" becomes 'C:', the form
                         // Win32_LogicalDisk reports.
-                        l_objObString = new ObjectQuery( "Select * From CIM_DataFile WHERE Drive = '" + EscapeWql(l_strDrive.ToUpper()) + "' AND Extension = '" + EscapeWql(p_strExtension.ToLower()) + "' ");
-                        ManagementObjectSearcher l_objSearchQuery = new ManagementObjectSearcher(l_objManagementScope, l_objObString);
+                        l_objQuery = new ObjectQuery( "Select * From CIM_DataFile WHERE Drive = '" + EscapeWql(l_strDrive.ToUpper()) + "' AND Extension = '" + EscapeWql(p_strExtension.ToLower()) + "' ");
+                        ManagementObjectSearcher l_objSearchQuery = new ManagementObjectSearcher(l_objManagementScope, l_objQuery);
                         ManagementObjectCollection l_objFileObjCollections = l_objSearchQuery.Get();
                         if (m_blStopFlag)
                         {

@@ -142,7 +142,7 @@ namespace SelriVel.Search.FastSearch
         {
             string METHOD_NAME = "CreateFilterCriteriaDictionary";
            
-            Dictionary<string, FilterCriteria> p_FilterCriteriaDictionary = null;
+            Dictionary<string, FilterCriteria> l_objFilterCriteriaDictionary = null;
             
             XmlDocument l_XmlDocument = null;
             XmlNodeList l_XmlNodeList = null;
@@ -180,7 +180,7 @@ namespace SelriVel.Search.FastSearch
 
                     // Created only after the tag is found, so a failure before this point always
                     // yields null rather than an empty dictionary.
-                    p_FilterCriteriaDictionary = new Dictionary<string, FilterCriteria>();
+                    l_objFilterCriteriaDictionary = new Dictionary<string, FilterCriteria>();
                   
                     foreach (XmlNode l_objXmlNode in l_XmlNodeList)
                     {
@@ -209,9 +209,9 @@ namespace SelriVel.Search.FastSearch
 
                                 // On a duplicate Name the first element wins and later ones are
                                 // dropped.
-                                if (!p_FilterCriteriaDictionary.ContainsKey(objFilterCriteria.Name))
+                                if (!l_objFilterCriteriaDictionary.ContainsKey(objFilterCriteria.Name))
                                 {
-                                    p_FilterCriteriaDictionary.Add(objFilterCriteria.Name, objFilterCriteria);
+                                    l_objFilterCriteriaDictionary.Add(objFilterCriteria.Name, objFilterCriteria);
                                 }
                             }
                         }
@@ -238,7 +238,7 @@ namespace SelriVel.Search.FastSearch
                 l_strXmlData = null;
                 l_strPath = null;
             }
-            return p_FilterCriteriaDictionary;
+            return l_objFilterCriteriaDictionary;
         }
 
         private void SetResorcesToControl()
@@ -416,15 +416,15 @@ namespace SelriVel.Search.FastSearch
                             }
                             else if (m_objQueryBuilder.isBooleanFilter(objCurrentControl.Name, l_objItemType))
                             {
-                                string strTo = null;
+                                string l_strBooleanValue = null;
                                 string l_strConjValue = null;
                                 // Boolean rows have no SearchWord control (their combo is named
-                                // "comboBox_" plus the field), so this normally leaves strTo null
+                                // "comboBox_" plus the field), so this normally leaves l_strBooleanValue null
                                 // and the value comes from GetBooleanString below.
                                 if (objCurrentControl.Controls.ContainsKey(ControlNames.SearchWord.ToString()))
                                 {
-                                    strTo = ((ComboBox)objCurrentControl.Controls[ControlNames.SearchWord.ToString()]).Text;
-                                    strTo = Convert.ToString(strTo.Equals(bool.TrueString) ? "true" : "false");
+                                    l_strBooleanValue = ((ComboBox)objCurrentControl.Controls[ControlNames.SearchWord.ToString()]).Text;
+                                    l_strBooleanValue = Convert.ToString(l_strBooleanValue.Equals(bool.TrueString) ? "true" : "false");
                                 }
 
                                 if (objCurrentControl.Controls.ContainsKey(ControlNames.Conjunction.ToString()))
@@ -442,12 +442,12 @@ namespace SelriVel.Search.FastSearch
                                         ComboBox objField = (ComboBox)objCurrentControl.Controls["comboBox_" + objCurrentControl.Name];
                                         ComboBoxItem objItemField = (ComboBoxItem)objField.SelectedItem;
 
-                                        strTo = GetBooleanString(objItemField, objField.Name);
+                                        l_strBooleanValue = GetBooleanString(objItemField, objField.Name);
                                     }
                                 }
                                 // An empty result means no filter is added for this row.
-                                if(!string.IsNullOrEmpty(strTo))
-                                m_objQueryBuilder.AddTextFilterToFiltersList(objCurrentControl.Name, strTo, null, l_strConjValue, l_objItemType, FilterType.None);
+                                if(!string.IsNullOrEmpty(l_strBooleanValue))
+                                m_objQueryBuilder.AddTextFilterToFiltersList(objCurrentControl.Name, l_strBooleanValue, null, l_strConjValue, l_objItemType, FilterType.None);
                             }
                             else
                             {
@@ -634,9 +634,9 @@ namespace SelriVel.Search.FastSearch
         /// Adds default rows for each item type in turn. Each inner call counts from the rows
         /// already on the panel, so the four-row limit spans all item types together.
         /// </summary>
-        private void AddDefaultFilterControls(Dictionary<MessagingItemType, Dictionary<string, FilterCriteria>> p_FilterCriteriaArrayList)
+        private void AddDefaultFilterControls(Dictionary<MessagingItemType, Dictionary<string, FilterCriteria>> p_objFilterCriteriaMainDictionary)
         {
-            foreach (Dictionary<string, FilterCriteria> Value in p_FilterCriteriaArrayList.Values)
+            foreach (Dictionary<string, FilterCriteria> Value in p_objFilterCriteriaMainDictionary.Values)
             {
                 try
                 {
@@ -748,7 +748,7 @@ namespace SelriVel.Search.FastSearch
 
             try
             {
-                bool l_IsNone = false;
+                bool l_bConjunctionEnabled = false;
                 FlowLayoutPanel l_dynamicPanel = new FlowLayoutPanel();
                 l_dynamicPanel.Dock = DockStyle.Fill;
 
@@ -776,7 +776,7 @@ namespace SelriVel.Search.FastSearch
                     else
                         addDateFilterControls(ref l_dynamicPanel, string.Empty, string.Empty);
 
-                    l_IsNone = false;
+                    l_bConjunctionEnabled = false;
                 }
 
                 else if (m_objQueryBuilder.isBooleanFilter(p_criteria))
@@ -788,7 +788,7 @@ namespace SelriVel.Search.FastSearch
                     {
                         addComboBoxFilterForField(p_criteria, new Size(l_intComboBoxFilterWidth, 21), ref l_dynamicPanel);
                     }
-                    l_IsNone = true;
+                    l_bConjunctionEnabled = true;
                 }
                 else
                 {
@@ -798,24 +798,24 @@ namespace SelriVel.Search.FastSearch
                     else
                         addStringFilterControls(ref l_dynamicPanel, string.Empty);
 
-                    l_IsNone = false;
+                    l_bConjunctionEnabled = false;
                 }
 
                 // Same three entries, in the same order, as m_ConjunctionList, so SelectedIndex
                 // lines up with the numeric codes used in StartQueryBuilding.
                 List<string> l_ConjunctionList = GetConjunctionList();
 
-                ComboBox objConjunctionCombo = CreateComboBox(ControlNames.Conjunction.ToString(), l_ConjunctionList, new Size(60, 21));
+                ComboBox objConjunctionCombo = CreateComboBox(ControlNames.Conjunction.ToString(), l_ConjunctionList, m_ConjunctionBoxSize);
                 if (objConjunctionCombo != null)
                 {
-                    l_intConjunctionBoxWidth = 60;
+                    l_intConjunctionBoxWidth = m_ConjunctionBoxSize.Width;
                 }
                 // Added before the delete button, so the button stays last in the row.
                 l_dynamicPanel.Controls.Add(objConjunctionCombo);
                 // Only boolean rows start with the conjunction enabled; text rows enable it later
                 // through txtSearchString_TextChanged once they hold text, and date rows keep it
                 // disabled.
-                objConjunctionCombo.Enabled = l_IsNone;
+                objConjunctionCombo.Enabled = l_bConjunctionEnabled;
 
                 if (p_iSearchFilter != null)
                     objConjunctionCombo.SelectedIndex = m_ConjunctionList.IndexOf(p_iSearchFilter.Conjuntion.ToString().ToUpper());
@@ -1027,25 +1027,25 @@ namespace SelriVel.Search.FastSearch
             Width = 0;
             try
             {
-                ButtonX cancelButton = new ButtonX();                
-                cancelButton.Image = SelriVel.Search.FastSearch.Properties.Resources.DELETE;
-                cancelButton.ColorTable = eButtonColor.BlueWithBackground;
+                ButtonX l_objCrossButton = new ButtonX();                
+                l_objCrossButton.Image = SelriVel.Search.FastSearch.Properties.Resources.DELETE;
+                l_objCrossButton.ColorTable = eButtonColor.BlueWithBackground;
 
 
-                cancelButton.Anchor = AnchorStyles.Right;
-                cancelButton.Size = m_crossButtonSize;
-                cancelButton.Width= 21;
-                cancelButton.Height= 21;
+                l_objCrossButton.Anchor = AnchorStyles.Right;
+                l_objCrossButton.Size = m_crossButtonSize;
+                l_objCrossButton.Width= m_crossButtonSize.Width;
+                l_objCrossButton.Height= m_crossButtonSize.Height;
                 
                 // The field-name suffix gives each row's button a distinct name.
-                cancelButton.Name = ControlNames.CrossBtn.ToString() + p_name;
-                m_objToolTip.SetToolTip(cancelButton, Common.m_objResorceReader.GetString("TOOL_TIP_DELETEFILTER", Common.m_objFastSearchInputParams.m_strSelectedResourceLang));
+                l_objCrossButton.Name = ControlNames.CrossBtn.ToString() + p_name;
+                m_objToolTip.SetToolTip(l_objCrossButton, Common.m_objResorceReader.GetString("TOOL_TIP_DELETEFILTER", Common.m_objFastSearchInputParams.m_strSelectedResourceLang));
 
-                cancelButton.Click += new EventHandler(crossBtn_Click);
+                l_objCrossButton.Click += new EventHandler(crossBtn_Click);
 
                 Width = m_crossButtonSize.Width;
 
-                p_dynamicPanel.Controls.Add(cancelButton);
+                p_dynamicPanel.Controls.Add(l_objCrossButton);
             }
             catch (Exception e)
             {
@@ -1272,14 +1272,14 @@ namespace SelriVel.Search.FastSearch
             {
 
 
-                ComboBox _ItemType = null;
+                ComboBox l_objComboBox = null;
 
-                _ItemType = CreateComboBox(p_ComboBoxName, ItemNameAndDispName, SelectedIndex, p_size);
+                l_objComboBox = CreateComboBox(p_ComboBoxName, ItemNameAndDispName, SelectedIndex, p_size);
 
-                _ItemType.Anchor = AnchorStyles.Top | AnchorStyles.Left | AnchorStyles.Right;
+                l_objComboBox.Anchor = AnchorStyles.Top | AnchorStyles.Left | AnchorStyles.Right;
 
 
-                p_dynamicPanel.Controls.Add(_ItemType);
+                p_dynamicPanel.Controls.Add(l_objComboBox);
 
 
             }
@@ -1644,12 +1644,12 @@ namespace SelriVel.Search.FastSearch
             try
             {
 
-                FilterCriteria l_objTemp;
+                FilterCriteria l_objFilterCriteria;
                 foreach (Dictionary<string,FilterCriteria> Value in m_FilterCriteriaMainDictionary.Values)
                 {
-                    if ( Value.TryGetValue(p_name, out l_objTemp))
+                    if ( Value.TryGetValue(p_name, out l_objFilterCriteria))
                     {
-                        addFilterControlsToPanel(l_objTemp, null);
+                        addFilterControlsToPanel(l_objFilterCriteria, null);
                         break;
                     }
                 }

@@ -217,7 +217,7 @@ namespace SelriVel.Search.FastSearch
             }
         }
 
-        private void m_objListViewContainerConntrol_eOnSearchFinishes(ExplorationFinishEventArgs p_objExplorationProgress)
+        private void m_objListViewContainerConntrol_eOnSearchFinishes(ExplorationFinishEventArgs p_objExplorationFinish)
         {
             try
             {
@@ -225,7 +225,7 @@ namespace SelriVel.Search.FastSearch
                 // the strategy Finish handled by UpdateDisplay.
                 if (null != eOnSearchFinishes)
                 {
-                    eOnSearchFinishes(p_objExplorationProgress);
+                    eOnSearchFinishes(p_objExplorationFinish);
                 }
             }
             catch (Exception e)

@@ -148,7 +148,7 @@ namespace SelriVel.Search.FastSearch
             }
             catch (Exception p_objException)
             {
-                m_objLoggerException.LogError("MailPreviewControlAdapter".ToString(), "m_objMailPreviewTabControl_OnGetHighlightTokens", p_objException.Message + p_objException.StackTrace);
+                m_objLoggerException.LogError("MailPreviewControlAdapter", "m_objMailPreviewTabControl_OnGetHighlightTokens", p_objException.Message + p_objException.StackTrace);
             }
             return HightlightTokenDictionary;
         }
@@ -173,7 +173,7 @@ namespace SelriVel.Search.FastSearch
             }
             catch (Exception ex)
             {
-                m_objLoggerException.LogError("MailPreviewControlAdapter".ToString(), "getTokenArray()", ex.Message + ex.StackTrace);
+                m_objLoggerException.LogError("MailPreviewControlAdapter", "getTokenArray()", ex.Message + ex.StackTrace);
             }
             return null;
         }
@@ -202,11 +202,9 @@ namespace SelriVel.Search.FastSearch
                     {
                         if (Common.m_highlightingTokensDictionary[MessagingItemType.NONE].ObjMultimapDictionary.TryGetValue(String.Empty, out objTokenList))
                         {
-                            SelriVel.UI.MailPreview.HighlightTokens tempHighlightTokens;
                             foreach (object oTokens in objTokenList)
                             {
-                                tempHighlightTokens = (SelriVel.UI.MailPreview.HighlightTokens)oTokens;
-                                objMultKeyTokenList.Add(tempHighlightTokens);
+                                objMultKeyTokenList.Add((SelriVel.UI.MailPreview.HighlightTokens)oTokens);
                             }
                         }
                         // The shared tokens from the NONE entry are stored under the empty key
@@ -234,8 +232,7 @@ namespace SelriVel.Search.FastSearch
                         {
                             foreach (object oTokens in entry.Value)
                             {
-                                SelriVel.UI.MailPreview.HighlightTokens tempHighlightTokens = (SelriVel.UI.MailPreview.HighlightTokens)oTokens;
-                                objMultTokenList.Add(tempHighlightTokens);
+                                objMultTokenList.Add((SelriVel.UI.MailPreview.HighlightTokens)oTokens);
                             }
                         }
                         // If the empty key is already taken by the shared tokens, Add throws here.
@@ -256,11 +253,11 @@ namespace SelriVel.Search.FastSearch
             }
             catch (NullReferenceException p_objNullRefernceException)
             {
-                m_objLoggerException.LogError("MailPreviewControlAdapter".ToString(), "GetHighlightTokens", p_objNullRefernceException.Message + p_objNullRefernceException.StackTrace);
+                m_objLoggerException.LogError("MailPreviewControlAdapter", "GetHighlightTokens", p_objNullRefernceException.Message + p_objNullRefernceException.StackTrace);
             }
             catch (Exception p_objException)
             {
-                m_objLoggerException.LogError("MailPreviewControlAdapter".ToString(), "GetHighlightTokens", p_objException.Message + p_objException.StackTrace);
+                m_objLoggerException.LogError("MailPreviewControlAdapter", "GetHighlightTokens", p_objException.Message + p_objException.StackTrace);
             }
             finally
             {
@@ -281,13 +278,13 @@ namespace SelriVel.Search.FastSearch
         /// <returns></returns>
         private string m_objMailPreviewTabControl_OnGetHighlightedHtmlBody(string p_bodyContent)
         {
-            SelriVel.UI.MailPreview.HighlightTokens[] HighlightTokens = null;
-            string p_searchString = "";
-            string p_body = "";
+            SelriVel.UI.MailPreview.HighlightTokens[] l_objHighlightTokens = null;
+            string l_strSearchPattern = "";
+            string l_strBody = "";
             try
             {
-                HighlightTokens = getTokenArray("Body", MessagingItemType.MAIL);
-                if (HighlightTokens == null)
+                l_objHighlightTokens = getTokenArray("Body", MessagingItemType.MAIL);
+                if (l_objHighlightTokens == null)
                 {
                     // With no tokens at all, the content is returned exactly as received.
                     return p_bodyContent;
@@ -303,24 +300,24 @@ namespace SelriVel.Search.FastSearch
                     // string whenever there are tokens.
                     if (!String.IsNullOrEmpty(p_bodyContent))
                     {
-                        p_body = p_bodyContent;
+                        l_strBody = p_bodyContent;
                         int indexVal = 0;
 
                         if (indexVal != -1)
-                            p_body = p_body.Substring(indexVal, p_body.Length - indexVal);
+                            l_strBody = l_strBody.Substring(indexVal, l_strBody.Length - indexVal);
 
                         // Line breaks are removed so each hit sits on one line of the markup.
-                        p_body = p_body.Replace("\r\n", "");
+                        l_strBody = l_strBody.Replace("\r\n", "");
                         // Non-breaking spaces become "&nbsp;" entities, which the entity
                         // lookbehind below then keeps from being highlighted.
-                        p_body = p_body.Replace("\u00A0", "&nbsp;");
+                        l_strBody = l_strBody.Replace("\u00A0", "&nbsp;");
 
-                        if (null != HighlightTokens)
+                        if (null != l_objHighlightTokens)
                         {
                             string[] highlightTokensArray = null;
                             // Hits are collected from the unmodified content, so each returned
                             // string keeps the casing that appears in the message.
-                            highlightTokensArray = getCaseSensitiveHighlightTokens(p_bodyContent, HighlightTokens);
+                            highlightTokensArray = getCaseSensitiveHighlightTokens(p_bodyContent, l_objHighlightTokens);
                             foreach (string strValue in highlightTokensArray)
                             {
                                 // The display text has doubled single quotes collapsed and angle
@@ -332,8 +329,8 @@ namespace SelriVel.Search.FastSearch
                                 // Backslashes are doubled before espaceSpecialCharacters runs. If
                                 // the order were swapped, the backslashes that method inserts
                                 // would be doubled as well.
-                                p_searchString = text.Replace("\\", "\\\\");
-                                p_searchString = espaceSpecialCharacters(p_searchString);
+                                l_strSearchPattern = text.Replace("\\", "\\\\");
+                                l_strSearchPattern = espaceSpecialCharacters(l_strSearchPattern);
                                 // A term whose escaped pattern is still invalid is logged and
                                 // skipped, and the remaining terms are still applied.
                                 try
@@ -355,7 +352,7 @@ namespace SelriVel.Search.FastSearch
                                     // inside an entity. For example, "nbsp" in "&nbsp;" is not
                                     // wrapped, and neither is a term inside an attribute such as
                                     // <a title="term">.
-                                    p_body = Regex.Replace(p_body, p_searchString + patternTag + patternEscape + patternHeadTag, highlightString);
+                                    l_strBody = Regex.Replace(l_strBody, l_strSearchPattern + patternTag + patternEscape + patternHeadTag, highlightString);
                                 }
                                 catch (Exception p_objEx)
                                 {
@@ -371,7 +368,7 @@ namespace SelriVel.Search.FastSearch
                 m_objLoggerException.LogError("MailPreviewControlAdapter", "displayHtmlBodyForEmailPreview", p_objEx.Message.ToString() + p_objEx.StackTrace.ToString());
             }
 
-            return p_body;
+            return l_strBody;
         }
 
         /// <summary>
@@ -415,7 +412,7 @@ namespace SelriVel.Search.FastSearch
                 // collected.
                 try
                 {
-                    //Bug #62311 & Bug#60921 : Special Characters are not handled for Standard Analyzer index case.
+                    //Special Characters are not handled for Standard Analyzer index case.
                     strWithoutSpecialChars = removeSpecialChars_forStandardAnalyzer(p_CompleteString);
                     //for case in sensitive hight light, find the string to higlight and maneuveur, find the comparison in form of string..
                     mc = Regex.Matches(strWithoutSpecialChars, token.value.Trim('\\').Trim('"'), RegexOptions.IgnoreCase);
@@ -430,7 +427,7 @@ namespace SelriVel.Search.FastSearch
                             // and the same positions. The length is the trimmed token value's
                             // length, so the result is the body's own spelling and casing of the
                             // hit.
-                            s = p_CompleteString.Substring(ms.Index, token.value.Trim('\\').Trim('"').ToString().Length);
+                            s = p_CompleteString.Substring(ms.Index, token.value.Trim('\\').Trim('"').Length);
                             // Only distinct spellings are kept, but ones that differ only by case
                             // are each kept. For example, "Mail" and "mail" both end up in the
                             // list and are highlighted separately.
@@ -440,19 +437,19 @@ namespace SelriVel.Search.FastSearch
                         }
                         catch (Exception ex)
                         {
-                            m_objLoggerException.LogError("MailPreviewControlAdapter".ToString(), "getCaseSensitiveHighlightTokens()", ex.Message + ex.StackTrace);
+                            m_objLoggerException.LogError("MailPreviewControlAdapter", "getCaseSensitiveHighlightTokens()", ex.Message + ex.StackTrace);
                         }
                     }
                 }
                 catch (Exception p_objException)
                 {
-                    m_objLoggerException.LogError("MailPreviewControlAdapter".ToString(), "getCaseSensitiveHighlightTokens()", p_objException.Message + p_objException.StackTrace);
+                    m_objLoggerException.LogError("MailPreviewControlAdapter", "getCaseSensitiveHighlightTokens()", p_objException.Message + p_objException.StackTrace);
                 }
             }
             return highlightTokenList.ToArray();
         }
         /// <summary>
-        /// Bug #62311 & Bug#60921 : Special Characters are not handled for Standard Analyzer index case.
+        /// Special Characters are not handled for Standard Analyzer index case.
         /// Removing specific characters that are breaking down query name, but query value is not having those, so replaing them with ' '
         /// These characters are breaking the query
         /// </summary>

@@ -49,8 +49,7 @@ namespace SelriVel.Search.FastSearch
             {
                 // PickFolder shows a folder picker; if it is cancelled, the null folder makes the
                 // path step throw, and the exception is logged.
-                Outlook.Folder fold = p_objOutlookNamespace.Session.PickFolder() as Outlook.Folder;
-                Outlook.MAPIFolder rootFolder = fold;
+                Outlook.MAPIFolder rootFolder = p_objOutlookNamespace.Session.PickFolder() as Outlook.Folder;
 
                 m_objOutlookApp = p_objOutlookApp;
 

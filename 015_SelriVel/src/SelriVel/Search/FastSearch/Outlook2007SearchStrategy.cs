@@ -69,7 +69,7 @@ namespace SelriVel.Search.FastSearch
                     if (m_objOutlookToSysMessagingItemConverter != null)
                     {                   
                         m_objGenericSysMessagingItemMessage = 
-                            (GenericMessageItem)m_objOutlookToSysMessagingItemConverter.GetSysMessagingGenericItemFromOutlookItem(
+                            m_objOutlookToSysMessagingItemConverter.GetSysMessagingGenericItemFromOutlookItem(
                                       m_objOutlookNamespace.GetItemFromID(((MailID)m_objAttachmentID.m_objItemID).m_strMailID, m_objAttachmentID.m_objItemID.m_objFolderID.m_objMailboxId.m_strMailboxID)
                                     , m_objAttachmentID.m_objItemID.m_objFolderID);
     
@@ -418,7 +418,7 @@ namespace SelriVel.Search.FastSearch
             }
         }
 
-        private void RemoveSearchObjectFromArrayList(ref ArrayList m_objArrayListSearchOjects, Outlook.Search p_SearchObjectForCheck)
+        private void RemoveSearchObjectFromArrayList(ref ArrayList p_objSearchList, Outlook.Search p_SearchObjectForCheck)
         {
             ArrayList l_objArrayListSearchOjectsCopy = null;
 
@@ -426,13 +426,13 @@ namespace SelriVel.Search.FastSearch
             {
                 // The loop walks a copy because removing from an ArrayList while enumerating it
                 // throws.
-                l_objArrayListSearchOjectsCopy = (ArrayList)m_objArrayListSearchOjects.Clone();
+                l_objArrayListSearchOjectsCopy = (ArrayList)p_objSearchList.Clone();
 
                 foreach (Outlook.Search l_objSearch in l_objArrayListSearchOjectsCopy)
                 {
                     if (l_objSearch.Tag.Equals(p_SearchObjectForCheck.Tag))
                     {
-                        m_objArrayListSearchOjects.Remove(l_objSearch);
+                        p_objSearchList.Remove(l_objSearch);
                     }
                 }
             }

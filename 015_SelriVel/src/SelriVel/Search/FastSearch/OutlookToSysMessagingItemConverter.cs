@@ -145,7 +145,7 @@ namespace SelriVel.Search.FastSearch
                 else if (f_objOutlookItem is Microsoft.Office.Interop.Outlook.JournalItem)
                 {
                     p_strFolderID.m_FolderType = (int)FolderType.Jornal;
-                    objGenericMessageItem = GetSysJournalItemFromOutlookNote((Microsoft.Office.Interop.Outlook.JournalItem)f_objOutlookItem, p_strFolderID);
+                    objGenericMessageItem = GetSysJournalItemFromOutlookJournal((Microsoft.Office.Interop.Outlook.JournalItem)f_objOutlookItem, p_strFolderID);
                 }                
             }
             catch (Exception ex)
@@ -162,7 +162,7 @@ namespace SelriVel.Search.FastSearch
         /// properties returns the item with only the fields filled so far, and some attachments may
         /// already have been collected.
         /// </summary>
-        private GenericMessageItem GetSysJournalItemFromOutlookNote(Microsoft.Office.Interop.Outlook.JournalItem p_objOutlookJournalItem, FolderID p_strFolderID)
+        private GenericMessageItem GetSysJournalItemFromOutlookJournal(Microsoft.Office.Interop.Outlook.JournalItem p_objOutlookJournalItem, FolderID p_strFolderID)
         {
             JournalItem objJournalItem = null;
 
@@ -673,40 +673,40 @@ namespace SelriVel.Search.FastSearch
             /// listed, for example distribution lists or posts, falls back to Inbox. Rethrowing
             /// with "throw ex" resets the stack trace, although the switch itself cannot throw.
             /// </summary>
-            private int GetFolderType(Microsoft.Office.Interop.Outlook.OlItemType OlItemType)
+            private int GetFolderType(Microsoft.Office.Interop.Outlook.OlItemType p_enumItemType)
             {
-                int retPersonalFolder = 0;
+                int l_intFolderType = 0;
 
                 try
                 {
-                    switch (OlItemType)
+                    switch (p_enumItemType)
                     {
                         case Microsoft.Office.Interop.Outlook.OlItemType.olMailItem:
-                            retPersonalFolder = (int)FolderType.Inbox;
+                            l_intFolderType = (int)FolderType.Inbox;
                             break;
 
                         case Microsoft.Office.Interop.Outlook.OlItemType.olContactItem:
-                            retPersonalFolder = (int)FolderType.Contact;
+                            l_intFolderType = (int)FolderType.Contact;
                             break;
 
                         case Microsoft.Office.Interop.Outlook.OlItemType.olAppointmentItem:
-                            retPersonalFolder = (int)FolderType.Calender;
+                            l_intFolderType = (int)FolderType.Calender;
                             break;
 
                         case Microsoft.Office.Interop.Outlook.OlItemType.olTaskItem:
-                            retPersonalFolder = (int)FolderType.Task;
+                            l_intFolderType = (int)FolderType.Task;
                             break;
 
                         case Microsoft.Office.Interop.Outlook.OlItemType.olJournalItem:
-                            retPersonalFolder = (int)FolderType.Jornal;
+                            l_intFolderType = (int)FolderType.Jornal;
                             break;
 
                         case Microsoft.Office.Interop.Outlook.OlItemType.olNoteItem:
-                            retPersonalFolder = (int)FolderType.Note;
+                            l_intFolderType = (int)FolderType.Note;
                             break;
 
                         default:
-                            retPersonalFolder = (int)FolderType.Inbox;
+                            l_intFolderType = (int)FolderType.Inbox;
                             break;
                     }
                 }
@@ -715,7 +715,7 @@ namespace SelriVel.Search.FastSearch
                     throw ex;
                 }
 
-                return retPersonalFolder;
+                return l_intFolderType;
             }
 
 			/// <summary>

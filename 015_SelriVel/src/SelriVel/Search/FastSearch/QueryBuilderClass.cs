@@ -383,7 +383,7 @@ namespace SelriVel.Search.FastSearch
                 filters = new ArrayList();
                 // Only contacts and mail map to a name; other types give an empty string and so an
                 // empty list.
-                itemTypeAsString = Map_ISearchItemTypeToMessagingItemType(p_itemType);
+                itemTypeAsString = Map_MessagingItemTypeToISearchItemType(p_itemType);
                 if (!String.IsNullOrEmpty(itemTypeAsString))
                 {
                     // Uses OR so several item type filters widen the search instead of narrowing
@@ -407,7 +407,7 @@ namespace SelriVel.Search.FastSearch
         /// </summary>
         /// <param name="p_itemType"></param>
         /// <returns></returns>
-        private string Map_ISearchItemTypeToMessagingItemType(MessagingItemType p_itemType)
+        private string Map_MessagingItemTypeToISearchItemType(MessagingItemType p_itemType)
         {
             string value = null;
             try

@@ -159,11 +159,11 @@ namespace SelriVel.Search.FastSearch
             ArrayList                                           l_objArryListNoneTypeFilter = null;
 
             /// to store left over query DASL string 
-            string l_strFilterAttachmentBydaslquerystring = null;
+            string l_strAndDaslQuery = null;
 
 
             /// to store left over query JET string 
-            string l_strFilterAttachmentBydaslquerystring1 = null;
+            string l_strAndJetQuery = null;
 
            
             // Both outputs start as empty strings, so a caller gets a string even when building
@@ -199,39 +199,39 @@ namespace SelriVel.Search.FastSearch
                             {
                                 case "subject":
 
-                                    l_strFilterAttachmentBydaslquerystring += @"urn:schemas:mailheader:subject LIKE '%" + EscapeQueryValue(l_objfilter.Operand2) + "%'";
+                                    l_strAndDaslQuery += @"urn:schemas:mailheader:subject LIKE '%" + EscapeQueryValue(l_objfilter.Operand2) + "%'";
 
                                     break;
 
                                 case "senderemailaddress":
 
-                                    l_strFilterAttachmentBydaslquerystring += @"urn:schemas:httpmail:fromemail LIKE '%" + EscapeQueryValue(l_objfilter.Operand2) + "%'";
+                                    l_strAndDaslQuery += @"urn:schemas:httpmail:fromemail LIKE '%" + EscapeQueryValue(l_objfilter.Operand2) + "%'";
                                    
                                     
                                     break;
 
                                 case "to":
 
-                                    l_strFilterAttachmentBydaslquerystring += @"urn:schemas:httpmail:displayto LIKE '%" + EscapeQueryValue(l_objfilter.Operand2) + "%'";
+                                    l_strAndDaslQuery += @"urn:schemas:httpmail:displayto LIKE '%" + EscapeQueryValue(l_objfilter.Operand2) + "%'";
 
                                     break;
 
                                 case "cc":
 
-                                    l_strFilterAttachmentBydaslquerystring += @"urn:schemas:httpmail:displaycc LIKE '%" + EscapeQueryValue(l_objfilter.Operand2) + "%'";
+                                    l_strAndDaslQuery += @"urn:schemas:httpmail:displaycc LIKE '%" + EscapeQueryValue(l_objfilter.Operand2) + "%'";
 
                                     break;
 
                                 case "bcc":
 
-                                    l_strFilterAttachmentBydaslquerystring += @"urn:schemas:httpmail:displaybcc LIKE '%" + EscapeQueryValue(l_objfilter.Operand2) + "%'";
+                                    l_strAndDaslQuery += @"urn:schemas:httpmail:displaybcc LIKE '%" + EscapeQueryValue(l_objfilter.Operand2) + "%'";
 
                                     break;
 
                                 case "body":
 
                                     // Body uses a phrase match rather than a LIKE substring match.
-                                    l_strFilterAttachmentBydaslquerystring += @"urn:schemas:httpmail:textdescription ci_phrasematch '" + EscapeQueryValue(l_objfilter.Operand2) + "'";
+                                    l_strAndDaslQuery += @"urn:schemas:httpmail:textdescription ci_phrasematch '" + EscapeQueryValue(l_objfilter.Operand2) + "'";
                                     
                                     break;
 
@@ -241,7 +241,7 @@ namespace SelriVel.Search.FastSearch
 
                                     // Attachment, date and modification filters go to the JET
                                     // string; header and body filters go to the DASL string.
-                                    l_strFilterAttachmentBydaslquerystring1 += @"@SQL=""http://schemas.microsoft.com/mapi/proptag/0x0EA5001E"" ci_startswith '" + EscapeQueryValue(l_objfilter.Operand2) + "'";
+                                    l_strAndJetQuery += @"@SQL=""http://schemas.microsoft.com/mapi/proptag/0x0EA5001E"" ci_startswith '" + EscapeQueryValue(l_objfilter.Operand2) + "'";
                                   
                                     break;
 
@@ -250,16 +250,16 @@ namespace SelriVel.Search.FastSearch
                                     // The date range is inclusive at both ends: Operand2 is the
                                     // lower bound and Operand3 the upper bound. Both are inserted
                                     // as quoted text without reformatting.
-                                    l_strFilterAttachmentBydaslquerystring1 += @"[SentOn] >= '" + EscapeQueryValue(l_objfilter.Operand2) + "' AND [SentOn] <= '" + EscapeQueryValue(l_objfilter.Operand3) + "'";
+                                    l_strAndJetQuery += @"[SentOn] >= '" + EscapeQueryValue(l_objfilter.Operand2) + "' AND [SentOn] <= '" + EscapeQueryValue(l_objfilter.Operand3) + "'";
                                     break;
 
                                 case "lastmodificationtime":
 
-                                    l_strFilterAttachmentBydaslquerystring1 += @"[LastModificationTime] >= '" + EscapeQueryValue(l_objfilter.Operand2) + "' AND [LastModificationTime] <= '" + EscapeQueryValue(l_objfilter.Operand3) + "'";
+                                    l_strAndJetQuery += @"[LastModificationTime] >= '" + EscapeQueryValue(l_objfilter.Operand2) + "' AND [LastModificationTime] <= '" + EscapeQueryValue(l_objfilter.Operand3) + "'";
                                     break;
 
                                 case "receiveddatetime":
-                                    l_strFilterAttachmentBydaslquerystring1 += @"[ReceivedTime] >= '" + EscapeQueryValue(l_objfilter.Operand2) + "' AND [ReceivedTime] <= '" + EscapeQueryValue(l_objfilter.Operand3) + "'";
+                                    l_strAndJetQuery += @"[ReceivedTime] >= '" + EscapeQueryValue(l_objfilter.Operand2) + "' AND [ReceivedTime] <= '" + EscapeQueryValue(l_objfilter.Operand3) + "'";
                                     break;
                             }
                         }
@@ -341,8 +341,8 @@ namespace SelriVel.Search.FastSearch
 
                 // Appending null to a string adds nothing, so unused buffers leave the result
                 // unchanged.
-                f_strSearchDASLQuery += l_strFilterAttachmentBydaslquerystring;
-                f_strSearchJETQueryy += l_strFilterAttachmentBydaslquerystring1;
+                f_strSearchDASLQuery += l_strAndDaslQuery;
+                f_strSearchJETQueryy += l_strAndJetQuery;
                 
              
             }
@@ -375,8 +375,7 @@ namespace SelriVel.Search.FastSearch
         /// <returns></returns>
         public virtual GenericMessageItem GetItemFromUniqueID(FolderID p_objFolderId)
         {
-            GenericMessageItem l_objGetGenericOutlookItem = null;
-            return l_objGetGenericOutlookItem;
+            return null;
         }
         #endregion//Search Implemetation
 
@@ -406,12 +405,8 @@ namespace SelriVel.Search.FastSearch
             if (Finish != null)
             {
 
-                SelriVel.Search.FastSearch.ExplorationFinishEventArgs
-                    l_objifo = new SelriVel.Search.FastSearch.ExplorationFinishEventArgs();
                 // sender must itself be an ExplorationFinishEventArgs, otherwise this cast throws.
-                // The instance created just above is replaced by sender.
-                l_objifo = (SelriVel.Search.FastSearch.ExplorationFinishEventArgs)sender;
-                Finish(sender, l_objifo);
+                Finish(sender, (SelriVel.Search.FastSearch.ExplorationFinishEventArgs)sender);
             }
         }
 
@@ -425,11 +420,9 @@ namespace SelriVel.Search.FastSearch
             if (Progess != null)
             {
 
-                SelriVel.Search.FastSearch.ExplorationProgressEventArgs
-                    l_objifo = new SelriVel.Search.FastSearch.ExplorationProgressEventArgs();
                 // Handlers receive new, empty event arguments; the path parameter is not placed
                 // into them.
-                Progess(sender, l_objifo);
+                Progess(sender, new SelriVel.Search.FastSearch.ExplorationProgressEventArgs());
             }
         }
 

@@ -12,7 +12,7 @@ namespace SysFramework.Tools.SysButton
         #region Fields
 
         private Control m_parent;
-        private Point PanelMouseDownLocation;
+        private Point m_objMouseDownLocation;
 
         internal bool m_movable;
 
@@ -51,8 +51,8 @@ namespace SysFramework.Tools.SysButton
             // nothing moves until a press has found the parent.
             if ((e.Button == MouseButtons.Left) && (m_parent != null) && (m_movable))
             {
-                m_parent.Left += e.X - PanelMouseDownLocation.X;
-                m_parent.Top += e.Y - PanelMouseDownLocation.Y;
+                m_parent.Left += e.X - m_objMouseDownLocation.X;
+                m_parent.Top += e.Y - m_objMouseDownLocation.Y;
             }
         }
 
@@ -85,7 +85,7 @@ namespace SysFramework.Tools.SysButton
                     getParentForm(this.Parent);
 
                 if ((e.Button == MouseButtons.Left))
-                    PanelMouseDownLocation = e.Location;
+                    m_objMouseDownLocation = e.Location;
             }
         }
 

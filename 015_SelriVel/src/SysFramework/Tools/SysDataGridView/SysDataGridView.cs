@@ -293,7 +293,6 @@ namespace SysFramework.Tools.SysDataGridView
             try
             {
                 string l_strSortDir = null;
-                string l_strSort = null;
                 // Clicking the same column again flips between ASC and DESC. Clicking a new column
                 // always starts with ASC.
                 if (m_prevColName.Equals(p_strColName))
@@ -321,8 +320,7 @@ namespace SysFramework.Tools.SysDataGridView
                 // The header text, or the column name when the header is empty, is used as the
                 // DataView sort expression. A name with spaces or one that is not in the table
                 // throws, and the sort is skipped.
-                l_strSort = p_strColName + " " + l_strSortDir;
-                ResortTable(l_strSort);
+                ResortTable(p_strColName + " " + l_strSortDir);
             }
 
             catch

@@ -32,7 +32,7 @@ namespace SysFramework.Tools.SysPanel
 			Green
 		}
 
-		private MyEnum r;
+		private MyEnum m_enumPanelBorderColor;
 
 		public bool DoubleBuffer
 		{
@@ -64,8 +64,8 @@ namespace SysFramework.Tools.SysPanel
 
 		public MyEnum PanelBorderColor
 		{
-			get { return this.r;}
-			set { this.r=value;}
+			get { return this.m_enumPanelBorderColor;}
+			set { this.m_enumPanelBorderColor=value;}
 		}
 
 
