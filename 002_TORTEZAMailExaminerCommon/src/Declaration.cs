@@ -647,19 +647,19 @@ using System.Collections;
         [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.NoInlining)]
         public static DataTable getTableWithSearchTableCols()
         {
-            DataTable tblEvdList = new DataTable();
+            DataTable tblSearchList = new DataTable();
             try
             {
                 // Columns of Search Results Table
-                tblEvdList.Columns.Add("CaseID");
-                tblEvdList.Columns.Add("SearchResultsFileID");
-                tblEvdList.Columns.Add("SearchResultsFilePath");
-                tblEvdList.Columns.Add("SearchResultsFileDeleted");
+                tblSearchList.Columns.Add("CaseID");
+                tblSearchList.Columns.Add("SearchResultsFileID");
+                tblSearchList.Columns.Add("SearchResultsFilePath");
+                tblSearchList.Columns.Add("SearchResultsFileDeleted");
             }
             catch
             {
             }
-            return tblEvdList;
+            return tblSearchList;
         }
     }
 

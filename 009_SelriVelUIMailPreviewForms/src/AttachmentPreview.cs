@@ -128,10 +128,10 @@ namespace SelriVel.UI.MailPreview.Forms
         {
             try
             {
-                string dllPath = "/s " + "\"" + filePath + "\"";
+                string arguments = "/s " + "\"" + filePath + "\"";
                 Process processHTMLREG = new Process();
                 processHTMLREG.StartInfo.FileName = "regsvr32.exe";
-                processHTMLREG.StartInfo.Arguments = dllPath;
+                processHTMLREG.StartInfo.Arguments = arguments;
                 processHTMLREG.StartInfo.UseShellExecute = false;
                 processHTMLREG.StartInfo.CreateNoWindow = true;
                 processHTMLREG.StartInfo.RedirectStandardOutput = true;
@@ -540,7 +540,7 @@ namespace SelriVel.UI.MailPreview.Forms
                             webBrowser_AttachmentPreview.ScriptErrorsSuppressed = true;
                             // The handler is attached just before navigation and removes itself
                             // after the first Navigated event, so the Refresh runs only once.
-                            webBrowser_AttachmentPreview.Navigated += new WebBrowserNavigatedEventHandler(m_objBrowser_Navigated);
+                            webBrowser_AttachmentPreview.Navigated += new WebBrowserNavigatedEventHandler(webBrowser_AttachmentPreview_Navigated);
                             webBrowser_AttachmentPreview.Navigate(m_AttachmentPath);
                         }
                     }
@@ -562,10 +562,10 @@ namespace SelriVel.UI.MailPreview.Forms
         /// <summary>
         /// Refreshes once after the first navigation completes, then detaches itself.
         /// </summary>
-        private void m_objBrowser_Navigated(object sender, WebBrowserNavigatedEventArgs e)
+        private void webBrowser_AttachmentPreview_Navigated(object sender, WebBrowserNavigatedEventArgs e)
         {
             webBrowser_AttachmentPreview.Refresh();
-            webBrowser_AttachmentPreview.Navigated -= new WebBrowserNavigatedEventHandler(m_objBrowser_Navigated);
+            webBrowser_AttachmentPreview.Navigated -= new WebBrowserNavigatedEventHandler(webBrowser_AttachmentPreview_Navigated);
         }
 
         public void CreateNOpreviewAvailable()
@@ -661,16 +661,16 @@ namespace SelriVel.UI.MailPreview.Forms
                 {
                     throw new Exception("File Path is null.");
                 }
-                string strFileName = Path.GetExtension(FilePath);
+                string strExtension = Path.GetExtension(FilePath);
 
-                if (string.IsNullOrEmpty(strFileName))
+                if (string.IsNullOrEmpty(strExtension))
                 {
                     throw new Exception("Invalid File. File does not have any extension");
                 }
-                strFileName = strFileName.TrimStart('.');
-                if (objDictionayFileDetails.ContainsKey(strFileName.ToLower()))
+                strExtension = strExtension.TrimStart('.');
+                if (objDictionayFileDetails.ContainsKey(strExtension.ToLower()))
                 {
-                    objFileDetails = objDictionayFileDetails[strFileName.ToLower()];
+                    objFileDetails = objDictionayFileDetails[strExtension.ToLower()];
                 }
             }
             catch (Exception excp)
@@ -695,12 +695,12 @@ namespace SelriVel.UI.MailPreview.Forms
                 {
                     throw new Exception("File Path is null.");
                 }
-                string strFileName = Path.GetExtension(FilePath);
-                if (string.IsNullOrEmpty(strFileName))
+                string strExtension = Path.GetExtension(FilePath);
+                if (string.IsNullOrEmpty(strExtension))
                 {
                     throw new Exception("Invalid File. File does not have any extension");
                 }
-                strFileName = strFileName.TrimStart('.');
+                strExtension = strExtension.TrimStart('.');
 
 
                 for (int i = 0; i < strList_MSOfficeDocs.Length; i++)
@@ -709,7 +709,7 @@ namespace SelriVel.UI.MailPreview.Forms
                     {
                         if (strList_MSOfficeDocs[i] != "")
                         {
-                            if (strList_MSOfficeDocs[i].ToLower() == strFileName.ToLower())
+                            if (strList_MSOfficeDocs[i].ToLower() == strExtension.ToLower())
                             {
                                 blnIsMSOfficeFile = true;
                                 break;

@@ -45,9 +45,9 @@ namespace TORTEZA.MessagingHelper
             {
                 // "Subject" and "senderemailaddress" have no case here. They fall through to the
                 // reflection branch, and there only a property with exactly that name matches.
-                foreach (string temp_value in MD5PropertyList)
+                foreach (string propertyName in MD5PropertyList)
                 {
-                    switch (temp_value)
+                    switch (propertyName)
                     {
                         case MessageCLASS.ReceivedDateTime:
                             DateTime dtReceivedDateTime = p_objMail.ReceivedDateTime;
@@ -115,10 +115,9 @@ namespace TORTEZA.MessagingHelper
                             // value adds an empty field, because Convert.ToString turns null into
                             // an empty string.
                             Type type = p_objMail.GetType();
-                            if (type.GetProperty(temp_value) != null)
+                            if (type.GetProperty(propertyName) != null)
                             {
-                                object TempValue = type.GetProperty(temp_value).GetValue(p_objMail, null);
-                                temp = Convert.ToString(TempValue);
+                                temp = Convert.ToString(type.GetProperty(propertyName).GetValue(p_objMail, null));
                                 resultText = resultText + temp + ",";
                             }
                             break;
@@ -331,9 +330,7 @@ namespace TORTEZA.MessagingHelper
                     type = p_objJournal.Type;
                 }
                 DateTime dtStart = p_objJournal.Start;
-                // AddSeconds(0) returns the same instant, so dtStart1 equals dtStart.
-                DateTime dtStart1 = dtStart.AddSeconds(0);
-                string formatedStart = ANSIDateFormat(dtStart1.Year, dtStart1.Month, dtStart1.Day, dtStart1.Hour, dtStart1.Minute, dtStart1.Second, false);
+                string formatedStart = ANSIDateFormat(dtStart.Year, dtStart.Month, dtStart.Day, dtStart.Hour, dtStart.Minute, dtStart.Second, false);
                 hashString = subject.Trim() + "," + type.Trim() + "," + formatedStart;
 
             }
@@ -380,8 +377,7 @@ namespace TORTEZA.MessagingHelper
                 }
 
                 DateTime dtStart = p_objTask.StartDate;
-                DateTime dtStart1 = dtStart.AddSeconds(0);
-                string formatedStart = ANSIDateFormat(dtStart1.Year, dtStart1.Month, dtStart1.Day, dtStart1.Hour, dtStart1.Minute, dtStart1.Second, false);
+                string formatedStart = ANSIDateFormat(dtStart.Year, dtStart.Month, dtStart.Day, dtStart.Hour, dtStart.Minute, dtStart.Second, false);
                 hashString = subject.Trim() + "," + categories.Trim() + "," + owner.Trim() + "," + formatedStart;
 
             }
@@ -549,15 +545,15 @@ namespace TORTEZA.MessagingHelper
             {
                 day = p_iDay;
                 month = p_iMonth;
-                min = p_iSec;
-                sec = p_iMin;
+                sec = p_iSec;
+                min = p_iMin;
                 hr = p_iHr;
                 strYear = p_iYear.ToString();
 
                 int checksec = 0;
-                if (min > 0)
+                if (sec > 0)
                 {
-                    checksec = min;
+                    checksec = sec;
                     if (checksec < 10)
                     {
                         strSec = "0" + checksec.ToString();
@@ -569,20 +565,20 @@ namespace TORTEZA.MessagingHelper
                 }
                 else
                 {
-                    checksec = min;
-                    if (sec > 0)
+                    checksec = sec;
+                    if (min > 0)
                     {
-                        sec = sec - 1;
+                        min = min - 1;
                     }
                     strSec = "0" + checksec.ToString();
                 }
-                if (sec < 10)
+                if (min < 10)
                 {
-                    strMin = "0" + sec.ToString();
+                    strMin = "0" + min.ToString();
                 }
                 else
                 {
-                    strMin = sec.ToString();
+                    strMin = min.ToString();
                 }
                 if (hr < 10)
                 {

@@ -128,15 +128,15 @@ namespace SysFramework.Widgets.BriroNex.TabPages.Presenter
                     {
                         try
                         {
-                            TORTEZA.SysMessagingItems.Attachment AT = (TORTEZA.SysMessagingItems.Attachment)arrAttch[counter];
+                            TORTEZA.SysMessagingItems.Attachment attachment = (TORTEZA.SysMessagingItems.Attachment)arrAttch[counter];
 
                             // A zero size becomes 1 so the attachment never shows as empty. The KB
                             // rounding below also clamps to 1.
-                            intSize = Convert.ToInt32(AT.FileSize) == 0 ? 1 : AT.FileSize;
+                            intSize = attachment.FileSize == 0 ? 1 : attachment.FileSize;
 
-                            strName = AT.FileName;
+                            strName = attachment.FileName;
 
-                            if (AT.IsEmbeded)                           
+                            if (attachment.IsEmbeded)                           
                             {
                                 // Embedded items always get ".eml" appended, because the
                                 // check-for-extension flag is false. For example, "Re: Hi" becomes
@@ -145,9 +145,9 @@ namespace SysFramework.Widgets.BriroNex.TabPages.Presenter
                                 TORTEZA.SysMessagingItems.Mail objEMAILObj = null;
                                 // The type is compared by its full name, ignoring case, before
                                 // casting to Mail.
-                                if ((AT.EmbeddedMessage != null) && (AT.EmbeddedMessage.GetType().ToString().ToLower().Equals("torteza.sysmessagingitems.mail")))
+                                if ((attachment.EmbeddedMessage != null) && (attachment.EmbeddedMessage.GetType().ToString().ToLower().Equals("torteza.sysmessagingitems.mail")))
                                 {
-                                    objEMAILObj = (TORTEZA.SysMessagingItems.Mail)(object)AT.EmbeddedMessage;
+                                    objEMAILObj = (TORTEZA.SysMessagingItems.Mail)attachment.EmbeddedMessage;
                                 }
                                 if (objEMAILObj != null)
                                 {
@@ -166,7 +166,7 @@ namespace SysFramework.Widgets.BriroNex.TabPages.Presenter
                                 }
                             }
 
-                            strExtension = GetExtensionForEmbededFile(AT.IsEmbeded, AT.Extension);
+                            strExtension = GetExtensionForEmbededFile(attachment.IsEmbeded, attachment.Extension);
 
                             // Lookups use the lower-cased extension, so the category map must hold
                             // lower-case keys. Unknown or missing extensions fall back to the
@@ -197,12 +197,12 @@ namespace SysFramework.Widgets.BriroNex.TabPages.Presenter
                             // For example, 500 bytes gives 0, shown as 1; 3000 bytes gives 2, not
                             // 2.93.
                             sysDGV.Rows[counter].Cells[MessageClass.constants.AttachmentsDTCols.ATTACHMENT_SIZE].Value = (intSize / 1024) == 0 ? 1 : intSize / 1024; // In KB
-                            sysDGV.Rows[counter].Cells[MessageClass.constants.AttachmentsDTCols.Mail_ID_CLASS_OBJECT].Value = AT.Attachment_ID.m_objItemID;
-                            sysDGV.Rows[counter].Cells[MessageClass.constants.AttachmentsDTCols.ATTACHMENT_ID_CLASS_OBJECT].Value = AT.Attachment_ID;
+                            sysDGV.Rows[counter].Cells[MessageClass.constants.AttachmentsDTCols.Mail_ID_CLASS_OBJECT].Value = attachment.Attachment_ID.m_objItemID;
+                            sysDGV.Rows[counter].Cells[MessageClass.constants.AttachmentsDTCols.ATTACHMENT_ID_CLASS_OBJECT].Value = attachment.Attachment_ID;
 
                             // Per-attachment failures are caught below, so one bad attachment does
                             // not stop the remaining rows.
-                            AT = null;
+                            attachment = null;
                         }
                         catch (Exception innerException)
                         {
@@ -302,8 +302,8 @@ namespace SysFramework.Widgets.BriroNex.TabPages.Presenter
                                             // A Sub_Category child adds a row under its own
                                             // display name and icon. The name is lower-cased to
                                             // match how categories are looked up.
-                                            this.m_dtCategoryAndIcon.Rows.Add(Convert.ToString(xnode1.Attributes[MessageClass.Attachment.DISPLAY_NAME].Value).ToLower(),
-                                                                                Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location) + @"\Images\" + Convert.ToString(xnode1.Attributes["Icon"].Value));
+                                            this.m_dtCategoryAndIcon.Rows.Add(xnode1.Attributes[MessageClass.Attachment.DISPLAY_NAME].Value.ToLower(),
+                                                                                Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location) + @"\Images\" + xnode1.Attributes["Icon"].Value);
                                         
                                     
                                         }
@@ -312,8 +312,8 @@ namespace SysFramework.Widgets.BriroNex.TabPages.Presenter
                                             // Any other child adds a row for the parent category,
                                             // so a parent with several such children gets
                                             // duplicate rows.
-                                            this.m_dtCategoryAndIcon.Rows.Add(Convert.ToString(xnode.Attributes[MessageClass.Attachment.DISPLAY_NAME].Value).ToLower(),
-                                                                                Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location) + @"\Images\" + Convert.ToString(xnode.Attributes["Icon"].Value));
+                                            this.m_dtCategoryAndIcon.Rows.Add(xnode.Attributes[MessageClass.Attachment.DISPLAY_NAME].Value.ToLower(),
+                                                                                Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location) + @"\Images\" + xnode.Attributes["Icon"].Value);
                                                                                
                                         }
 

@@ -212,7 +212,7 @@ namespace SysFramework.Widgets.BriroNex.TabPages.Presenter
                                 String l_IPAddress = String.Empty;
                                 if (matches.Count > 0)
                                 {
-                                    l_IPAddress = matches[0].Value.ToString();
+                                    l_IPAddress = matches[0].Value;
                                 }
 
                                 // Without an IPv4 address the host name before "with" is used; if
@@ -272,7 +272,7 @@ namespace SysFramework.Widgets.BriroNex.TabPages.Presenter
                                 String l_IPAddress = String.Empty;
                                 if (matches.Count > 0)
                                 {
-                                    l_IPAddress = matches[0].Value.ToString();                                 
+                                    l_IPAddress = matches[0].Value;                                 
                                 }
 
                                 if (String.IsNullOrEmpty(l_IPAddress))
@@ -349,7 +349,7 @@ namespace SysFramework.Widgets.BriroNex.TabPages.Presenter
         string GetTheDateTime(string f_Line)
         {
             string dateTime = null;
-            int iSNull = -1;
+            int semicolonIndex = -1;
             try
             {
                 // Returns null for null input and also when the line has no ';', so callers may
@@ -360,8 +360,8 @@ namespace SysFramework.Widgets.BriroNex.TabPages.Presenter
                 }
                 if (f_Line.Contains (";"))
                 {
-                    iSNull = f_Line.IndexOf(";");
-                    dateTime = f_Line.Substring(iSNull + 1);
+                    semicolonIndex = f_Line.IndexOf(";");
+                    dateTime = f_Line.Substring(semicolonIndex + 1);
                     dateTime = dateTime.Trim();
                 }
 

@@ -235,7 +235,7 @@ namespace SysFramework.Widgets.BriroNex.TabPages.Presenter
                     if (msgIntHeaders != null && msgIntHeaders.Count > 0)
                     {
                         ArrayList arrList;
-                        int count4, i;
+                        int valueNumber, i;
                         foreach (KeyValuePair<string, System.Collections.ArrayList> kvp in msgIntHeaders)
                         {
                             arrList = kvp.Value;
@@ -246,18 +246,18 @@ namespace SysFramework.Widgets.BriroNex.TabPages.Presenter
                                 // "Received_1" and "Received_2", with no gap for the null.
                                 if (arrList.Count > 1)
                                 {
-                                    count4 = 0;
+                                    valueNumber = 0;
                                     for (i = 0; i < arrList.Count; i++)
                                     {
                                         if (arrList[i] != null)
                                         {
-                                            count4++;
+                                            valueNumber++;
                                             // Both the row name and its description use the
                                             // suffixed key, since no resource text exists for
                                             // arbitrary header names.
-                                            objProperty = new CustomProperty(kvp.Key + "_" + count4,
+                                            objProperty = new CustomProperty(kvp.Key + "_" + valueNumber,
                                                 arrList[i],
-                                                true, true, "Internet Header Details", kvp.Key + "_" + count4);
+                                                true, true, "Internet Header Details", kvp.Key + "_" + valueNumber);
                                             CustomProperties.Add(objProperty);
                                         }
                                     }

@@ -192,26 +192,26 @@ namespace SysFramework.Widgets.BriroNex.TabPages.Presenter
         /// </summary>
         private OfficeComponent GetOfficeComponentPath(OfficeComponent p_officeComponent)
         {
-            string _officeComponentName = string.Empty;
-            string _path = string.Empty;
+            string _installationPath = string.Empty;
+            string _executableName = string.Empty;
             Microsoft.Win32.RegistryKey key;
             string _officeVersion;
             int _officeVersionOnSystem;
 
             try
             {
-                // Any value other than the three *2003ORBELOW members leaves _path empty, so the
+                // Any value other than the three *2003ORBELOW members leaves _executableName empty, so the
                 // lookup opens the App Paths key itself and the final switch returns NONE.
                 switch (p_officeComponent)
                 {
                     case OfficeComponent.WORD2003ORBELOW:
-                        _path = "winword.exe";
+                        _executableName = "winword.exe";
                         break;
                     case OfficeComponent.EXCEL2003ORBELOW:
-                        _path = "excel.exe";
+                        _executableName = "excel.exe";
                         break;
                     case OfficeComponent.PPT2003ORBELOW:
-                        _path = "powerpnt.exe";
+                        _executableName = "powerpnt.exe";
                         break;
                 }
 
@@ -219,13 +219,13 @@ namespace SysFramework.Widgets.BriroNex.TabPages.Presenter
 
                 try
                 {
-                    key = key.OpenSubKey("Software" + "\\" + "Microsoft" + "\\" + "Windows" + "\\" + "CurrentVersion" + "\\" + "App Paths" + "\\" + _path, false);
+                    key = key.OpenSubKey("Software" + "\\" + "Microsoft" + "\\" + "Windows" + "\\" + "CurrentVersion" + "\\" + "App Paths" + "\\" + _executableName, false);
 
                     if (key != null)
                     {
                         // A key without a "Path" value makes GetValue return null and ToString
                         // throw; this is caught and logged, and the machine hive is tried next.
-                        _officeComponentName = key.GetValue("Path").ToString();
+                        _installationPath = key.GetValue("Path").ToString();
                     }
                 }
                 catch (Exception objEx)
@@ -237,15 +237,15 @@ namespace SysFramework.Widgets.BriroNex.TabPages.Presenter
                 // left after the machine lookup is closed below.
                 key = Microsoft.Win32.Registry.LocalMachine;
 
-                if (string.IsNullOrEmpty(_officeComponentName))
+                if (string.IsNullOrEmpty(_installationPath))
                 {
                     try
                     {
-                        key = key.OpenSubKey("Software" + "\\" + "Microsoft" + "\\" + "Windows" + "\\" + "CurrentVersion" + "\\" + "App Paths" + "\\" + _path, false);
+                        key = key.OpenSubKey("Software" + "\\" + "Microsoft" + "\\" + "Windows" + "\\" + "CurrentVersion" + "\\" + "App Paths" + "\\" + _executableName, false);
 
                         if (key != null)
                         {
-                            _officeComponentName = key.GetValue("Path").ToString();
+                            _installationPath = key.GetValue("Path").ToString();
                         }
                     }
                     catch (Exception objEx)
@@ -264,7 +264,7 @@ namespace SysFramework.Widgets.BriroNex.TabPages.Presenter
                 return OfficeComponent.NONE;
             }
 
-            if (!string.IsNullOrEmpty(_officeComponentName))
+            if (!string.IsNullOrEmpty(_installationPath))
             {
                 _officeVersion = string.Empty;
                 _officeVersionOnSystem = 0;
@@ -272,11 +272,11 @@ namespace SysFramework.Widgets.BriroNex.TabPages.Presenter
                 // Worked example: "C:\Program Files\Microsoft Office\Office14\" is trimmed to
                 // "...\Office14", the last segment is "Office14", its last two characters "14"
                 // give version 14, which is at least 12, so the 2007-or-above value is returned.
-                _officeComponentName = _officeComponentName.TrimEnd('\\');
+                _installationPath = _installationPath.TrimEnd('\\');
                 
-                if (_officeComponentName.LastIndexOf('\\') != -1)
+                if (_installationPath.LastIndexOf('\\') != -1)
                 {
-                    _officeVersion = _officeComponentName.Substring(_officeComponentName.LastIndexOf('\\'));
+                    _officeVersion = _installationPath.Substring(_installationPath.LastIndexOf('\\'));
 
                     _officeVersion = _officeVersion.Trim('\\');
 
@@ -663,7 +663,7 @@ namespace SysFramework.Widgets.BriroNex.TabPages.Presenter
             string f_strFileName = string.Empty;
             string f_strFileExtension = string.Empty;
             String f_strMovedFilePath = string.Empty;
-            bool IsEmbededImage = false;
+            bool isEmbeddedItem = false;
             p_attachmnetDetails = null;
             try
             {
@@ -703,19 +703,19 @@ namespace SysFramework.Widgets.BriroNex.TabPages.Presenter
                     {
                         return false;
                     }
-                    IsEmbededImage = p_objAttachmentobj.IsEmbeded;
+                    isEmbeddedItem = p_objAttachmentobj.IsEmbeded;
                     // The base name is always "Attachment", e.g. "Attachment.docx". Collisions are
                     // resolved below by appending a counter.
                     f_strFileName = "Attachment" + f_strFileExtension;
 
                     // ToUpper() can never equal ".eml", so that clause never holds. Entry depends
                     // on the bytes or the embedded flag, and embedded items then return false.
-                    if(p_objAttachmentobj.AsArray != null || f_strFileExtension.ToUpper() == ".eml" || IsEmbededImage)
+                    if(p_objAttachmentobj.AsArray != null || f_strFileExtension.ToUpper() == ".eml" || isEmbeddedItem)
                     {                        
                         string newFilePath=string.Empty; 
                         try
                         {
-                            if (!IsEmbededImage)
+                            if (!isEmbeddedItem)
                             {
                                 f_strMovedFilePath = Path.Combine(MessageClass.str_AppFilePreviewPath, f_strFileName);
                                 if (File.Exists(f_strMovedFilePath))
@@ -841,29 +841,29 @@ namespace SysFramework.Widgets.BriroNex.TabPages.Presenter
         /// <summary>
         /// Same probing as CalCulateFileNameAndExtention.
         /// </summary>
-        private void CalCulateFilePathForPDFExtention(ref string p_strfilename, ref string p_strFileExtention, string f_strOldFilePath, ref string f_newFilePath)
+        private void CalCulateFilePathForPDFExtention(ref string p_strfilename, ref string p_strFileExtention, string p_strFolderPath, ref string f_newFilePath)
         {
             int i = 0;
             try
             {
-                String oldFilePath = string.Empty;
+                String candidatePath = string.Empty;
                 String strAttachmentFileName = p_strfilename;
 
 
-                oldFilePath = f_strOldFilePath;
-                oldFilePath = oldFilePath + p_strfilename + p_strFileExtention;
+                candidatePath = p_strFolderPath;
+                candidatePath = candidatePath + p_strfilename + p_strFileExtention;
 
-                while (File.Exists(oldFilePath))
+                while (File.Exists(candidatePath))
                 {
                     strAttachmentFileName = p_strfilename;
                     strAttachmentFileName = strAttachmentFileName + i;
                     strAttachmentFileName = strAttachmentFileName + p_strFileExtention;
-                    oldFilePath = f_strOldFilePath + strAttachmentFileName;
+                    candidatePath = p_strFolderPath + strAttachmentFileName;
                     i++;
                 }
                
                 
-                f_newFilePath = oldFilePath;
+                f_newFilePath = candidatePath;
                 
 
 
@@ -875,33 +875,33 @@ namespace SysFramework.Widgets.BriroNex.TabPages.Presenter
         }
 
         /// <summary>
-        /// f_strOldFilePath must end with a separator. The plain name is tried first, then name0,
+        /// p_strFolderPath must end with a separator. The plain name is tried first, then name0,
         /// name1, and so on, until one does not exist. If an exception occurs, f_newFilePath keeps
         /// its incoming value.
         /// </summary>
-        private void CalCulateFileNameAndExtention(ref string p_strfilename, ref string p_strFileExtention, string f_strOldFilePath, ref string f_newFilePath)
+        private void CalCulateFileNameAndExtention(ref string p_strfilename, ref string p_strFileExtention, string p_strFolderPath, ref string f_newFilePath)
         {
             int i = 0;
             try
             {
-                String oldFilePath = string.Empty;
+                String candidatePath = string.Empty;
                 String strAttachmentFileName = p_strfilename;
 
 
-                oldFilePath = f_strOldFilePath;
-                oldFilePath = oldFilePath + p_strfilename + p_strFileExtention;
+                candidatePath = p_strFolderPath;
+                candidatePath = candidatePath + p_strfilename + p_strFileExtention;
 
-                while (File.Exists(oldFilePath))
+                while (File.Exists(candidatePath))
                 {
                     strAttachmentFileName = p_strfilename;
                     strAttachmentFileName = strAttachmentFileName + i;
                     strAttachmentFileName = strAttachmentFileName + p_strFileExtention;
-                    oldFilePath = f_strOldFilePath + strAttachmentFileName;
+                    candidatePath = p_strFolderPath + strAttachmentFileName;
                     i++;
                 }
 
 
-                f_newFilePath = oldFilePath;
+                f_newFilePath = candidatePath;
 
 
 

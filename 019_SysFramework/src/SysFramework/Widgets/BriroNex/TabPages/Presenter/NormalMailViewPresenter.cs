@@ -116,16 +116,16 @@ namespace SysFramework.Widgets.BriroNex.TabPages.Presenter
                 }                
 
                 //To Add View Details
-                String senderEID = mailToDisplay.SenderEmailAddress;
+                String senderAddressOrName = mailToDisplay.SenderEmailAddress;
                 // The From header falls back to the display name when there is no address. The
                 // tokens always come from the "SenderEmailAddress" key, even when the name is
                 // used.
-                if (String.IsNullOrEmpty(senderEID))
+                if (String.IsNullOrEmpty(senderAddressOrName))
                 {
-                    senderEID = mailToDisplay.SenderName;
+                    senderAddressOrName = mailToDisplay.SenderName;
                 }              
 
-                bodyStr = senderEID;
+                bodyStr = senderAddressOrName;
                 viewDetails.AddHeaderDetails(MailControl.AttributeName.From, bodyStr, GetToken(searchObtainedTokens, "SenderEmailAddress"));
 
                 bodyStr = mailToDisplay.To;
@@ -234,7 +234,7 @@ namespace SysFramework.Widgets.BriroNex.TabPages.Presenter
         internal Byte[] MailControl_EventGetSelectedAttachmentData(Object p_selectedAttachmentTag)
         {
             Attachment attachmentToView = null;
-            Byte[] base64AttachmentBytees = null;
+            Byte[] attachmentBytes = null;
             
             try
             {
@@ -247,11 +247,11 @@ namespace SysFramework.Widgets.BriroNex.TabPages.Presenter
                     // also handle null when the lookup fails.
                     if (attachmentToView.IsEmbeded == false)
                     {
-                        base64AttachmentBytees = attachmentToView.AsArray;
+                        attachmentBytes = attachmentToView.AsArray;
                     }
                     else
                     {
-                        base64AttachmentBytees = null;
+                        attachmentBytes = null;
                     }
                 }
             }
@@ -264,7 +264,7 @@ namespace SysFramework.Widgets.BriroNex.TabPages.Presenter
                 p_selectedAttachmentTag = null;
                 attachmentToView = null;
             }
-            return base64AttachmentBytees;
+            return attachmentBytes;
         }
                 
         /// <summary>

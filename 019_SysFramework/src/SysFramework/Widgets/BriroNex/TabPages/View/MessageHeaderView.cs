@@ -100,7 +100,6 @@ namespace SysFramework.Widgets.BriroNex.TabPages.View
         internal override bool LoadViewDetails(object p_viewDetails)
         {
             bool bolRetVal = false;
-            string strHeader = string.Empty;
             try
             {
                 // The text box is hidden before the null check, so a null input leaves the
@@ -115,8 +114,7 @@ namespace SysFramework.Widgets.BriroNex.TabPages.View
                 this.txtMessageHeader.Visible = true;
                 // Convert.ToString turns any object into text, so a non-string value shows its
                 // ToString form rather than failing the cast.
-                strHeader = Convert.ToString(p_viewDetails);
-                this.txtMessageHeader.Text = strHeader;
+                this.txtMessageHeader.Text = Convert.ToString(p_viewDetails);
                 bolRetVal = true;
             }
             catch (System.Exception ex)
@@ -125,10 +123,9 @@ namespace SysFramework.Widgets.BriroNex.TabPages.View
             }
             finally
             {
-                // Clearing the parameter and local only affects this method's copies; the caller's
+                // Clearing the parameter only affects this method's copy; the caller's
                 // object is not touched.
                 p_viewDetails = null;
-                strHeader = null;
             }
             return bolRetVal;
         }

@@ -222,7 +222,7 @@ namespace SysFramework.Widgets.BriroNex.TabPages.View
                         this.Controls.Add(this.m_axFramerOfficePreview);
                         m_axFramerOfficePreview.Dock = DockStyle.Fill;
 
-                        //BUG FIX: Killed the process if already opened with same work book.
+                        //Killed the process if already opened with same work book.
                         KillExcelOpenedWorkBook();
 
                         // The extension is lower-cased, so ".PPTX" matches too. Presentation files
@@ -275,7 +275,7 @@ namespace SysFramework.Widgets.BriroNex.TabPages.View
                         m_axFramerOfficePreview.Dock = DockStyle.Fill;
                         // A failure to open is caught by the outer handler and logged, and the
                         // empty host, already made visible, stays on screen.
-                        m_axFramerOfficePreview.Open((Object)objPreviewAttachmentsDetails.FilePath);
+                        m_axFramerOfficePreview.Open(objPreviewAttachmentsDetails.FilePath);
                     }
                     else if (objPreviewAttachmentsDetails.IsPDFFile)
                     {
@@ -386,10 +386,10 @@ namespace SysFramework.Widgets.BriroNex.TabPages.View
         }
         #endregion WebBrowser Navigated
 
-        #region BRD-211
-        #region BRD-311 Excel Upgrade
+        #region Office preview
+        #region Excel upgrade
 
-        #region BRD-104
+        #region Remove_axFramerOfficePreview
         /// <summary>
         /// To remove the instance of Excel Object
         /// </summary>
@@ -418,7 +418,7 @@ namespace SysFramework.Widgets.BriroNex.TabPages.View
         }
         #endregion
 
-        #region BRD-104
+        #region TryGetExistingExcelApplication
         /// <summary>
         /// Try getting an existing Excel application.
         /// </summary>
@@ -446,7 +446,7 @@ namespace SysFramework.Widgets.BriroNex.TabPages.View
         }
         #endregion
 
-        #region BRD-104
+        #region KillExcelOpenedWorkBook
         /// <summary>
         /// To kill i instance all opened Excel Worksheet
         /// </summary>
@@ -454,20 +454,20 @@ namespace SysFramework.Widgets.BriroNex.TabPages.View
         {
             try
             {
-                Microsoft.Office.Interop.Excel.Application excelWorkBook = TryGetExistingExcelApplication();
+                Microsoft.Office.Interop.Excel.Application excelApplication = TryGetExistingExcelApplication();
                 // Null means no running Excel, so there is nothing to close and the method
                 // returns.
-                if (excelWorkBook != null)
+                if (excelApplication != null)
                 {
                     object missing = System.Reflection.Missing.Value;
 
-                    Microsoft.Office.Interop.Excel.Workbooks sheets = excelWorkBook.Workbooks;
+                    Microsoft.Office.Interop.Excel.Workbooks workbooks = excelApplication.Workbooks;
 
                     System.GC.Collect();
 
-                    foreach (Microsoft.Office.Interop.Excel.Workbook sheet in sheets)
+                    foreach (Microsoft.Office.Interop.Excel.Workbook workbook in workbooks)
                     {
-                        string WorkBookPath = sheet.FullName;
+                        string WorkBookPath = workbook.FullName;
                         // The folder is the full name up to the last backslash:
                         // "C:\Preview\book.xlsx" gives "C:\Preview". An unsaved workbook such as
                         // "Book1" has no backslash and is skipped.
@@ -476,15 +476,15 @@ namespace SysFramework.Widgets.BriroNex.TabPages.View
                         {
                             continue;
                         }
-                        string filePath = WorkBookPath.Substring(0, lastSeparatorIndex);
+                        string folderPath = WorkBookPath.Substring(0, lastSeparatorIndex);
                         // The comparison is exact and case-sensitive. "C:\Preview" matches only a
                         // preview path stored exactly as "C:\Preview", not "C:\preview" or
                         // "C:\Preview\".
-                        if (filePath.Equals(MessageClass.str_AppFilePreviewPath))
+                        if (folderPath.Equals(MessageClass.str_AppFilePreviewPath))
                         {
                             // Passing true saves changes before closing. Only workbooks from the
                             // preview folder are closed; others in the same Excel stay open.
-                            sheet.Close(true, missing, missing);
+                            workbook.Close(true, missing, missing);
                         }
                     }
                 }
@@ -500,7 +500,7 @@ namespace SysFramework.Widgets.BriroNex.TabPages.View
         }
         #endregion
 
-        #region BRD-104
+        #region KillExcelInstanceIfWorkBookZFailure
         /// <summary>
         /// Kill Excel.exe instance
         /// </summary>
@@ -514,7 +514,7 @@ namespace SysFramework.Widgets.BriroNex.TabPages.View
                 {
                     // The match is on the exact, case-sensitive process name "EXCEL". It takes
                     // every such process on the machine, not only ones holding preview files.
-                    if (clsProcess.ProcessName.ToString().Equals("EXCEL"))
+                    if (clsProcess.ProcessName.Equals("EXCEL"))
                     {
                         // If Kill throws, for example when access is denied, the single catch
                         // below ends the loop, so later processes are not visited.
@@ -529,7 +529,7 @@ namespace SysFramework.Widgets.BriroNex.TabPages.View
             }
         }
         #endregion
-        #endregion BRD-311 Excel Upgrade
+        #endregion Excel upgrade
 
         #region ResetControl
         /// <summary>
@@ -577,18 +577,18 @@ namespace SysFramework.Widgets.BriroNex.TabPages.View
                 // The path is quoted so spaces survive: "C:\Program Files\Tools\dsoframer.ocx"
                 // becomes /s "C:\Program Files\Tools\dsoframer.ocx". The /s switch keeps regsvr32
                 // from showing its result dialog.
-                string value = "/s \"" + filePath + "\"";
-                System.Diagnostics.Process cmd = new System.Diagnostics.Process();
-                cmd.StartInfo.FileName = "regsvr32.exe";
-                cmd.StartInfo.Arguments = value;
-                cmd.StartInfo.UseShellExecute = false;
-                cmd.StartInfo.CreateNoWindow = true;
-                cmd.StartInfo.RedirectStandardOutput = true;
-                cmd.Start();
+                string arguments = "/s \"" + filePath + "\"";
+                System.Diagnostics.Process regsvr32 = new System.Diagnostics.Process();
+                regsvr32.StartInfo.FileName = "regsvr32.exe";
+                regsvr32.StartInfo.Arguments = arguments;
+                regsvr32.StartInfo.UseShellExecute = false;
+                regsvr32.StartInfo.CreateNoWindow = true;
+                regsvr32.StartInfo.RedirectStandardOutput = true;
+                regsvr32.Start();
                 // The exit code is not read and any exception is swallowed, so a failed
                 // registration is not reported here.
-                cmd.WaitForExit();
-                cmd.Close();
+                regsvr32.WaitForExit();
+                regsvr32.Close();
 
             }
             catch (System.Exception)
@@ -597,7 +597,7 @@ namespace SysFramework.Widgets.BriroNex.TabPages.View
             }
         }
         #endregion Registar_Dll
-        #endregion BRD-211
+        #endregion Office preview
         #endregion Methods
         /// <summary>
         /// Method to refresh the html preivew
