@@ -43,7 +43,8 @@ namespace FastSearchExample
             Common.m_objResorceReader = Common.ResourceReader.GetInstance("SelriVel.Search.FastSearch");
             Common.m_objFastSearchInputParams = new FastSerachInputParams("Example Company", "Fast Search Example 1.0", "en-US",
                 new Font("Tahoma", 8.25F), Common.m_objLogger, "", Path.Combine(l_strDataDir, "Temp"), Path.Combine(l_strDataDir, "Previews"),
-                "", "", l_objReaderFiles, "", MailPreviewControlAdapter.GetTabVisibility(), AttachmentPreviewControlAdapter.GetTabVisibility());
+                "", Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "XML", "AttachmentCategory.xml"), "", l_objReaderFiles, "",
+                MailPreviewControlAdapter.GetTabVisibility(), AttachmentPreviewControlAdapter.GetTabVisibility());
             Common.m_highlightingTokensDictionary = new Dictionary<MessagingItemType, MultimapDictionary>();
 
             System.Windows.Forms.Application.Run(new SearchForm(l_objReaderFiles, args));

@@ -64,6 +64,14 @@ namespace Search.Tests
 
             Assert.Equal("urn:schemas:mailheader:subject LIKE '%Bob''s%' OR urn:schemas:httpmail:displaycc LIKE '%a%'", l_strQueries[0]);
             Assert.Equal("[ReceivedTime] >= '3/1/2024 12:00 AM' AND [ReceivedTime] <= '3/31/2024 11:59 PM'", l_strQueries[1]);
+
+            // Rows joined by AND are joined by AND to each other and to the rows before them.
+            l_objQuery = new QueryBuilderClass();
+            l_objQuery.AddTextFilterToFiltersList("Subject", "x", null, "2", MessagingItemType.MAIL, FilterType.None);
+            l_objQuery.AddTextFilterToFiltersList("To", "y", null, "2", MessagingItemType.MAIL, FilterType.None);
+            l_objQuery.AddTextFilterToFiltersList("CC", "z", null, "0", MessagingItemType.MAIL, FilterType.None);
+            Assert.Equal("urn:schemas:httpmail:displaycc LIKE '%z%' AND urn:schemas:mailheader:subject LIKE '%x%' AND urn:schemas:httpmail:displayto LIKE '%y%'",
+                Queries(l_objQuery)[0]);
         }
 
         [Theory]
@@ -115,12 +123,41 @@ namespace Search.Tests
         }
 
         [Fact]
+        public void DateSearchCompletesOnceAfterEveryNamedStore()
+        {
+            string l_strFirst = Path.Combine(m_strDir, "a.pst");
+            string l_strSecond = Path.Combine(m_strDir, "b.pst");
+            m_objSession.AddStore(l_strFirst);
+            m_objSession.AddStore(l_strSecond);
+            AddMail(m_objSession.Stores[1].GetRootFolder().Folders.Add("Inbox"), "first store");
+            AddMail(m_objSession.Stores[2].GetRootFolder().Folders.Add("Inbox"), "second store");
+            QueryBuilderClass l_objQuery = new QueryBuilderClass();
+            l_objQuery.AddDateFilterToFiltersList("ReceivedDateTime", "1/1/2000 12:00 AM", "12/31/2099 11:59 PM", "2", MessagingItemType.MAIL);
+
+            SearchManager l_objManager = new SearchManager();
+            List<string> l_objEvents = new List<string>();
+            l_objManager.SEARCH_STRATEGY.Finish += delegate (object sender, ExplorationFinishEventArgs e)
+            {
+                l_objEvents.Add(e.SEARCH_COMPLETED ? "completed" : ((Mail)e.GENERIC_SYS_MESSEGING_ITEM).Subject);
+            };
+            l_objManager.StartSearch(l_objQuery, new Dictionary<string, string> { { "reader-1", l_strFirst }, { "reader-2", l_strSecond } });
+
+            for (int i = 0; i < 100 && !l_objEvents.Contains("completed"); i++)
+                Application.DoEvents();
+            Assert.Equal(new[] { "first store", "second store", "completed" }, l_objEvents);
+        }
+
+        [Fact]
         public void ConverterCopiesMailWithAttachment()
         {
             m_objSession.AddStore(Path.Combine(m_strDir, "a.pst"));
             Outlook.MAPIFolder l_objInbox = m_objSession.Stores[1].GetRootFolder().Folders.Add("Inbox");
             Outlook.MailItem l_objOutlookMail = AddMail(l_objInbox, "Quote");
             l_objOutlookMail.ReceivedTime = new DateTime(2024, 3, 4, 9, 15, 0);
+            // The first attachment's name is too long for its temporary file: it is left out, the next one is copied.
+            string l_strLong = Path.Combine(m_strDir, new string('n', 230) + ".txt");
+            File.WriteAllText(l_strLong, "long name");
+            l_objOutlookMail.Attachments.Add(l_strLong);
             string l_strFile = Path.Combine(m_strDir, "quote.txt");
             File.WriteAllText(l_strFile, "12 licences");
             l_objOutlookMail.Attachments.Add(l_strFile);
@@ -135,7 +172,7 @@ namespace Search.Tests
             Attachment l_objAttachment = (Attachment)Assert.Single(l_objMail.Attachments);
             Assert.Equal("quote.txt", l_objAttachment.FileName);
             Assert.Equal("12 licences", System.Text.Encoding.ASCII.GetString(l_objAttachment.AsArray));
-            Assert.Equal("1", l_objAttachment.Attachment_ID.m_strAttachmentID);
+            Assert.Equal("2", l_objAttachment.Attachment_ID.m_strAttachmentID);
         }
 
         [Fact]

@@ -108,6 +108,7 @@ namespace SelriVel.Search.FastSearch
         /// <param name="p_strAppDestinationPath"></param>
         /// <param name="p_strAppFilePreviewPath"></param>
         /// <param name="p_strSearchFilterXMLFilePath"></param>
+        /// <param name="p_strAttachmentIconXMLFilePath"></param>
         /// <param name="p_strDSOFramerDLLPath"></param>
         /// <param name="p_ReaderId_FilePath"></param>
         /// <param name="p_strReaderID"></param>
@@ -122,6 +123,7 @@ namespace SelriVel.Search.FastSearch
                                     string p_strAppDestinationPath,
                                     string p_strAppFilePreviewPath,
                                     string p_strSearchFilterXMLFilePath,
+                                    string p_strAttachmentIconXMLFilePath,
                                     string p_strDSOFramerDLLPath,
                                     Dictionary<string, string> p_ReaderId_FilePath,
                                     string p_strReaderID,
@@ -140,7 +142,7 @@ namespace SelriVel.Search.FastSearch
             m_strAppDestinationPath = p_strAppDestinationPath;
             m_strAppPreviewPath = p_strAppFilePreviewPath;
             m_strSearchFilterXMLFilePath = p_strSearchFilterXMLFilePath;
-            m_strAttachmentIconXMLFilePath = p_strSearchFilterXMLFilePath;
+            m_strAttachmentIconXMLFilePath = p_strAttachmentIconXMLFilePath;
             m_strDSOFramerDLLPath = p_strDSOFramerDLLPath;
             // Only the dictionary reference is stored, so entries the caller adds or removes
             // afterwards are seen through this field as well.

@@ -293,8 +293,8 @@ namespace SelriVel.Search.FastSearch
                         }
                         else if (m_objQueryBuilder.isBooleanFilter(objCurrentControl.Name, l_objItemType))
                         {
-                            objCurrentControl.Controls[ControlNames.SearchWord.ToString()].Text = ((ComboBox)objCurrentControl.Controls[ControlNames.SearchWord.ToString()]).Items[0].ToString();
-                            ((ComboBox)objCurrentControl.Controls[ControlNames.SearchWord.ToString()]).SelectedIndex = 0;
+                            objCurrentControl.Controls["comboBox_" + objCurrentControl.Name].Text = ((ComboBox)objCurrentControl.Controls["comboBox_" + objCurrentControl.Name]).Items[0].ToString();
+                            ((ComboBox)objCurrentControl.Controls["comboBox_" + objCurrentControl.Name]).SelectedIndex = 0;
                             ((ComboBox)objCurrentControl.Controls[ControlNames.Conjunction.ToString()]).SelectedIndex = 0;
                         }
                         else
@@ -321,7 +321,7 @@ namespace SelriVel.Search.FastSearch
         }
 
         /// <summary>
-        /// Signature matching StartQueryBuilding, used to post it onto the UI thread.
+        /// Signature matching StartQueryBuilding, used to run it on the UI thread.
         /// </summary>
         private delegate QueryBuilderClass delegate_GetFiltersFromUI();
 
@@ -342,14 +342,10 @@ namespace SelriVel.Search.FastSearch
             try
             {
                 bool l_isDateTimePickerPresent = false;
-                // From a worker thread the call is posted with BeginInvoke and null comes back at
-                // once; the posted call later rebuilds m_objQueryBuilder on the UI thread, but its
-                // return value is dropped.
+                // From a worker thread the call runs on the UI thread, and its result is returned.
                 if (this.sysBaseTblLaoutPnl.InvokeRequired)
                 {
-                    this.BeginInvoke(new delegate_GetFiltersFromUI(StartQueryBuilding));
-
-                    return null;
+                    return (QueryBuilderClass)this.Invoke(new delegate_GetFiltersFromUI(StartQueryBuilding));
                 }
 
                 // Reset first so filters from the previous call don't carry over into this query.

@@ -129,8 +129,8 @@ namespace SelriVel.Search.FastSearch
                     {
                         try
                         {
-                            // Stores with no reader id are skipped entirely, and for them no
-                            // completion signal is raised from this branch.
+                            // Stores with no reader id are skipped entirely. Completion is
+                            // raised by StartFastSearch once every store has been searched.
                             if (m_objDictionaryStoreId_ReaderID.ContainsKey(l_objInfpObj.m_objMapiSearchFolder.StoreID))
                             {
                                 l_strStoreID = null;
@@ -204,13 +204,6 @@ namespace SelriVel.Search.FastSearch
                                         }
                                     }
                                 }
-
-                                
-                                // Completion here covers only the table pass; an AdvancedSearch
-                                // started below reports through its own completion handler.
-                                m_objFinishArgs.SEARCH_COMPLETED            = true;
-                                m_objFinishArgs.GENERIC_SYS_MESSEGING_ITEM  = null;
-                                OnFinish(m_objFinishArgs);
                             }
                         }
                         catch(Exception ex)
@@ -231,7 +224,7 @@ namespace SelriVel.Search.FastSearch
                 }
                 else
                 {
-                    m_objLoggerObject.LogError("Outlook2007SearchStrategy", " StartFastSearch()", "Search Is Not Instantiated");
+                    m_objLoggerObject.LogError("Outlook2007SearchStrategy", " StartFastSearch()", "Instant search is disabled on the default store");
                 }
             }
             catch (Exception ex)
@@ -282,6 +275,15 @@ namespace SelriVel.Search.FastSearch
                         m_objDictionaryStoreId_ReaderID.Add(m_objInfpObj.m_strPSTStoreUniqueId, m_strReaderID);
                         this.StartSearch(m_objInfpObj);
                     }
+                }
+
+                // The table passes have all run; a pending AdvancedSearch raises completion from
+                // its own handler when the last one finishes.
+                if (CheckSearchStatus())
+                {
+                    ExplorationFinishEventArgs l_objFinishArgs = new ExplorationFinishEventArgs();
+                    l_objFinishArgs.SEARCH_COMPLETED = true;
+                    OnFinish(l_objFinishArgs);
                 }
             }
             catch (Exception ex)

@@ -637,22 +637,19 @@ namespace SelriVel.Search.FastSearch
 								objSysAttachment.FileName = objOLAttachment.FileName;
 								objSysAttachment.FileSize = objOLAttachment.Size;
 								objSysAttachment.Extension = System.IO.Path.GetExtension(objOLAttachment.FileName.ToString());
-								// A failed SaveAsFile is swallowed here, and ReadAllBytes then
-								// runs anyway. If the file is missing, the exception it throws
-								// skips this loop's remaining attachments. It also skips the
-								// assignment of objMail.Attachments and every later step, which
-								// leaves the Mail object partly filled in.
+								// An attachment that fails to save or read back is left out; the
+								// remaining attachments are still copied.
 								try
 								{
 								  objOLAttachment.SaveAsFile(strAttachmentFilePath);
+								  objSysAttachment.AsArray = System.IO.File.ReadAllBytes(strAttachmentFilePath);
+								  System.IO.File.Delete(strAttachmentFilePath);
+								  objArrSysAttachments.Add(objSysAttachment);
 																					}
 								catch (Exception ex)
 								{
 				
 								}
-								objSysAttachment.AsArray = System.IO.File.ReadAllBytes(strAttachmentFilePath);
-								System.IO.File.Delete(strAttachmentFilePath);
-								objArrSysAttachments.Add(objSysAttachment);
 
 								objSysAttachment = null;
 							}

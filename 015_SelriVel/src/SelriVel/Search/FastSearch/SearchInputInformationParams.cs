@@ -193,6 +193,8 @@ namespace SelriVel.Search.FastSearch
                         /// if filter expression match condition ami
                         if (l_objfilter.Conjuntion.Equals(PrinoVex.ISearch.ISearch.Conjuntions.AND))
                         {
+                            int l_intAndDaslLength = l_strAndDaslQuery == null ? 0 : l_strAndDaslQuery.Length;
+                            int l_intAndJetLength = l_strAndJetQuery == null ? 0 : l_strAndJetQuery.Length;
 
                             /// Switch cases id for all filter option contains in outlook query builder
                             switch (l_objfilter.Operand1.ToLower())
@@ -262,6 +264,9 @@ namespace SelriVel.Search.FastSearch
                                     l_strAndJetQuery += @"[ReceivedTime] >= '" + EscapeQueryValue(l_objfilter.Operand2) + "' AND [ReceivedTime] <= '" + EscapeQueryValue(l_objfilter.Operand3) + "'";
                                     break;
                             }
+                            // A clause added after an earlier AND clause of the same string is joined to it by AND.
+                            if (l_intAndDaslLength > 0 && l_strAndDaslQuery.Length > l_intAndDaslLength) l_strAndDaslQuery = l_strAndDaslQuery.Insert(l_intAndDaslLength, " AND ");
+                            if (l_intAndJetLength > 0 && l_strAndJetQuery.Length > l_intAndJetLength) l_strAndJetQuery = l_strAndJetQuery.Insert(l_intAndJetLength, " AND ");
                         }
                         else
                         {
@@ -340,7 +345,10 @@ namespace SelriVel.Search.FastSearch
                 }
 
                 // Appending null to a string adds nothing, so unused buffers leave the result
-                // unchanged.
+                // unchanged. AND clauses after a clause are joined to it by AND, unless the string
+                // already ends in a filter's own conjunction (followed by a space).
+                if (f_strSearchDASLQuery.Length > 0 && !f_strSearchDASLQuery.EndsWith(" ") && !String.IsNullOrEmpty(l_strAndDaslQuery)) f_strSearchDASLQuery += " AND ";
+                if (f_strSearchJETQueryy.Length > 0 && !f_strSearchJETQueryy.EndsWith(" ") && !String.IsNullOrEmpty(l_strAndJetQuery)) f_strSearchJETQueryy += " AND ";
                 f_strSearchDASLQuery += l_strAndDaslQuery;
                 f_strSearchJETQueryy += l_strAndJetQuery;
                 

@@ -47,6 +47,7 @@ namespace SysFramework.Tools.SysButton
 
         protected override void OnMouseMove(MouseEventArgs e)
         {
+            base.OnMouseMove(e);
             // Moves the parent by how far the mouse moved since the press, in label coordinates;
             // nothing moves until a press has found the parent.
             if ((e.Button == MouseButtons.Left) && (m_parent != null) && (m_movable))

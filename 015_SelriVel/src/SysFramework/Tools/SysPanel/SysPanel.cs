@@ -120,11 +120,11 @@ namespace SysFramework.Tools.SysPanel
 		}
 
 		/// <summary>
-		/// base.OnMouseMove is not called, so MouseMove subscribers on this panel receive no
-		/// events.
+		/// Raises MouseMove, then drags the window while the left button is held.
 		/// </summary>
 		protected override void OnMouseMove(MouseEventArgs e)
 		{
+			base.OnMouseMove(e);
 			if (e.Button == MouseButtons.Left && m_parent != null && m_movable)
 			{
 				// e is relative to the panel, which moves with the window, so the grab point stays
