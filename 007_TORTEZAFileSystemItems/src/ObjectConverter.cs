@@ -1,5 +1,6 @@
 using System;
 using System.IO;
+using System.Runtime.Serialization;
 using System.Runtime.Serialization.Formatters.Binary;
 
 namespace TORTEZA.FileSystemItems
@@ -32,6 +33,38 @@ namespace TORTEZA.FileSystemItems
               
              return Bytes;  
          }  
+
+        /// <summary>
+        /// Lets the formatter build only what ObjectToString writes for the file system items: their
+        /// own types, lists of them, strings and primitive values. Any other type stops the read.
+        /// </summary>
+        private sealed class FileSystemItemsBinder : SerializationBinder
+        {
+            public override Type BindToType(string assemblyName, string typeName)
+            {
+                Type objType = Type.GetType(typeName + ", " + assemblyName);
+                if (objType == null || !IsAllowed(objType))
+                {
+                    throw new SerializationException("Type not allowed in object metadata: " + typeName);
+                }
+                return objType;
+            }
+
+            private static bool IsAllowed(Type p_objType)
+            {
+                if (p_objType.IsArray)
+                {
+                    return IsAllowed(p_objType.GetElementType());
+                }
+                if (p_objType.IsGenericType)
+                {
+                    return p_objType.GetGenericTypeDefinition() == typeof(System.Collections.Generic.List<>)
+                        && Array.TrueForAll(p_objType.GetGenericArguments(), IsAllowed);
+                }
+                return p_objType.Assembly == typeof(ObjectConverter).Assembly || p_objType.IsPrimitive
+                    || p_objType == typeof(string) || p_objType == typeof(DateTime);
+            }
+        }
         #endregion
         /// <summary>
         /// Serialize string with object info. The resulting string has the format
@@ -95,6 +128,7 @@ namespace TORTEZA.FileSystemItems
                 arrBytes = HexStringToByteArray(strHexString);
                 objMemoryStream = new MemoryStream(arrBytes);
                 objBinaryFormatter = new BinaryFormatter();
+                objBinaryFormatter.Binder = new FileSystemItemsBinder();
                 objReturn = objBinaryFormatter.Deserialize(objMemoryStream);
             }
             catch (Exception)
@@ -116,7 +150,8 @@ namespace TORTEZA.FileSystemItems
                 return string.Empty;
             }
 
-            return p_String.Substring(0, p_String.IndexOf(","));
+            // The type and hex parts hold no comma, so the path ends at the second comma from the end.
+            return p_String.Substring(0, p_String.LastIndexOf(",", p_String.LastIndexOf(",") - 1));
         }
     }
 }

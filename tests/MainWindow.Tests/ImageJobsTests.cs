@@ -25,7 +25,8 @@ namespace MainWindow.Tests
         public ImageJobsTests(Fat32Image p_objImage)
         {
             m_objImage = p_objImage;
-            m_strPath = Path.Combine(Path.GetDirectoryName(p_objImage.Path), Guid.NewGuid().ToString("N") + ".E01");
+            // A comma is legal in a file name; the viewer's argument must keep the whole path.
+            m_strPath = Path.Combine(Path.GetDirectoryName(p_objImage.Path), Guid.NewGuid().ToString("N") + ",copy.E01");
             File.Copy(p_objImage.Path, m_strPath);
         }
 
@@ -142,6 +143,18 @@ namespace MainWindow.Tests
                 {
                     Scan(objForm, objDriver, "", m_strPath + ".missing");
                     Assert.Equal(new[] { "Please select an input type: File or Folder.", "The selected file path is not valid." }, objDriver.Alerts);
+                    // A click on the filter grid's column header (row -1) is ignored.
+                    Exception objHeaderClick = null;
+                    objDriver.OnDialog = objDialog =>
+                    {
+                        if (!(objDialog is AddFileView))
+                            return;
+                        try { Call(objDialog, "sysDataGridViewFilters_CellClick", null, new DataGridViewCellEventArgs(0, -1)); }
+                        catch (Exception objExc) { objHeaderClick = objExc; }
+                        ((AddFileView)objDialog).sysButtonCancel.PerformClick();
+                    };
+                    Field<ToolStripButton>(objForm, "toolStripBtn_Scan").PerformClick();
+                    Assert.Null(objHeaderClick);
                     // A path typed after an earlier scan is scanned alone: the earlier image gets no second node.
                     string strSecond = m_strPath.Replace(".E01", "b.E01");
                     File.Copy(m_strPath, strSecond);
@@ -166,6 +179,11 @@ namespace MainWindow.Tests
                 Assert.Equal(new object[] { false, false, true }, Grid(objExplore).Rows.Cast<DataGridViewRow>().Select(r => r.Cells["Deleted"].Value).ToArray());
                 ClickNode(objTree, "Partition0");
                 Assert.Equal(new[] { "MAIL.PST", "README.TXT" }, Names(objExplore));
+                // Ticked rows (the header box ticks them all) are selected by their file ids.
+                Field<CheckBox>(objExplore, "m_objChkBox").Checked = true;
+                System.Collections.ArrayList colIds = (System.Collections.ArrayList)Call(objExplore, "getSelectedIds");
+                Assert.Equal(Grid(objExplore).Rows.Cast<DataGridViewRow>().Select(r => Convert.ToInt64(r.Cells["File_ID"].Value)),
+                    colIds.Cast<TORTEZA.FileSystemItems.FileID>().Select(f => f.FileNodeNumber));
             });
         }
 
@@ -201,6 +219,9 @@ namespace MainWindow.Tests
                 for (int intWait = 0; intWait < 300 && !File.Exists(strLog); intWait++)
                     Thread.Sleep(100);
                 Assert.Equal("OutlookViewer asked to open MAIL.PST (Partition0\\MAIL.PST, 3000 bytes) of image " + m_strPath, File.ReadAllText(strLog).Trim());
+                // The viewer's argument gives back the file system items only, no other type.
+                TORTEZA.FileSystemItems.ObjectConverter objConverter = new TORTEZA.FileSystemItems.ObjectConverter();
+                Assert.Null(objConverter.StringToObject(objConverter.ObjectToString(m_strPath, new System.Text.StringBuilder("x"))));
             });
             // The viewer's window stays open until closed; end this test's viewer (its argument names this image).
             foreach (string strProc in Directory.GetDirectories("/proc").Where(d => File.Exists(d + "/cmdline")))

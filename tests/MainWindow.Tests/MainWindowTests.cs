@@ -63,6 +63,17 @@ namespace MainWindow.Tests
                 Assert.True(objSearchTree.Visible);
                 Assert.False(objExploreTree.Visible);
                 Assert.Contains(Field<Control>(objForm, "m_objSrchUsrCntrl"), Field<SplitContainer>(objForm, "nonFlickerSplitContainer_Navigate").Panel2.Controls.Cast<Control>());
+
+                // The search panel's own label and panel raise MouseMove to their subscribers.
+                Control objLabel = Field<Control>(Field<Control>(objForm, "m_objSrchUsrCntrl"), "lblDate");
+                Control objPanel = Driver.All(Field<Control>(objForm, "m_objSrchUsrCntrl")).OfType<SysFramework.Tools.SysPanel.SysPanel>().First();
+                int intMoves = 0;
+                foreach (Control objControl in new[] { objLabel, objPanel })
+                {
+                    objControl.MouseMove += delegate { intMoves++; };
+                    objControl.GetType().GetMethod("OnMouseMove", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(objControl, new object[] { new MouseEventArgs(MouseButtons.None, 0, 1, 1, 0) });
+                }
+                Assert.Equal(2, intMoves);
             });
         }
     }

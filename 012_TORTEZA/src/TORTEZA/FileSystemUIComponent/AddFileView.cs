@@ -358,9 +358,9 @@ namespace TORTEZA.FileSystemUIComponent
         /// </summary>
         private void sysDataGridViewFilters_CellClick(object sender, DataGridViewCellEventArgs e)
         {
-            bool blnCheck = (bool)sysDataGridViewFilters.Rows[e.RowIndex].Cells[0].Value;
             try
             {
+                bool blnCheck = (bool)sysDataGridViewFilters.Rows[e.RowIndex].Cells[0].Value;
                 if (e.ColumnIndex == 0)
                 {
                     sysDataGridViewFilters.Rows[e.RowIndex].Cells[0].Value = !(blnCheck);

@@ -449,8 +449,8 @@ namespace TORTEZA.FileSystemUIComponent
 
         /// <summary>
         /// Every row is cast straight from the " " cell. A null or DBNull value throws, and the
-        /// list built so far is returned. Each checked row adds a FileID built with its default
-        /// constructor.
+        /// list built so far is returned. Each checked row adds a FileID with the row's file node
+        /// number.
         /// </summary>
         internal ArrayList getSelectedIds(ref SysPropertyGridView dataGridView)
         {
@@ -464,6 +464,7 @@ namespace TORTEZA.FileSystemUIComponent
                     if (bChecked)
                     {
                         FileID objFileID=new FileID();
+                        objFileID.FileNodeNumber = Convert.ToInt64(strFileID);
                         arrSelectedfileids.Add(objFileID);
                     }
                 }
@@ -555,15 +556,21 @@ namespace TORTEZA.FileSystemUIComponent
                     ExtractedFilePath.EndsWith(".jpeg", StringComparison.CurrentCultureIgnoreCase)||
                     ExtractedFilePath.EndsWith(".png", StringComparison.CurrentCultureIgnoreCase))
                 {
-                    p_webBrowse.DocumentText = "<html><body><img src= \""  + ExtractedFilePath + "\"></body></html>";
+                    p_webBrowse.DocumentText = "<html><body><img src= \""  + System.Net.WebUtility.HtmlEncode(ExtractedFilePath) + "\"></body></html>";
                 }
                 else if (ExtractedFilePath.EndsWith(".xml", StringComparison.CurrentCultureIgnoreCase))
                 {
                     p_webBrowse.Navigate(ExtractedFilePath);
                 }
-                else
+                else if (ExtractedFilePath.EndsWith(".htm", StringComparison.CurrentCultureIgnoreCase) ||
+                    ExtractedFilePath.EndsWith(".html", StringComparison.CurrentCultureIgnoreCase))
                 {
                     p_webBrowse.DocumentText = System.IO.File.ReadAllText(ExtractedFilePath);
+                }
+                else
+                {
+                    // Text, log and ini files are shown as text, not read as markup.
+                    p_webBrowse.DocumentText = "<html><body><pre>" + System.Net.WebUtility.HtmlEncode(System.IO.File.ReadAllText(ExtractedFilePath)) + "</pre></body></html>";
                 }
             }
             catch (Exception objExc)
@@ -907,8 +914,9 @@ namespace TORTEZA.FileSystemUIComponent
         }
 
         /// <summary>
-        /// This counts checked nodes with a Tag below the root level. Each one adds a default
-        /// FolderID, and the whole subtree is searched whether or not the parent is checked.
+        /// This counts checked nodes with a Tag below the root level. Each one adds a FolderID with
+        /// the tag's folder node number, and the whole subtree is searched whether or not the
+        /// parent is checked.
         /// </summary>
         private void findSelectedNodesRecursively(TreeNodeCollection SubNodeColl, ref ArrayList arrSelFolderIds)
         {
@@ -921,6 +929,7 @@ namespace TORTEZA.FileSystemUIComponent
                     {
                         string strFolderId = (string)treeNode.Tag;
                         objFolderId = new FolderID();
+                        objFolderId.FolderNodeNumber = Convert.ToInt64(strFolderId);
                         arrSelFolderIds.Add(objFolderId);
                     }
                     if (treeNode.Nodes != null && treeNode.Nodes.Count > 0)

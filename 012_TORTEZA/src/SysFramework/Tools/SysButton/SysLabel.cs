@@ -28,6 +28,7 @@ namespace SysFramework.Tools.SysButton
 		}
 		protected override void OnMouseMove(MouseEventArgs e)
 		{
+			base.OnMouseMove(e);
 			// The label moves with its parent, so e.X stays near the grab point and the offset
 			// stays small. Clicking at X=10 and dragging to X=15 shifts the parent 5 pixels right.
 			if (e.Button == MouseButtons.Left && m_parent != null && m_movable)
