@@ -79,10 +79,10 @@ namespace QUABEVIK.Libewfcs
             // SetInput is given the whole array; input is expected to end on its own stream end
             // before numCompressedBytes.
             inflater.SetInput(compressedBytes);
-            // The input is cached before inflating, so if inflation throws, the cached input and
-            // the stale output length no longer belong together.
+            // The input is cached before inflating but counts as cached only once inflation has
+            // finished, so input whose inflation threw is inflated again, never matched.
             Array.Copy(compressedBytes, 0, cachedCompressedBytes, 0, numCompressedBytes);
-            cachedNumCompressedBytes = numCompressedBytes;
+            cachedNumCompressedBytes = -1;
             cachedNumDecompressedBytes = inflater.Inflate(cachedDecompressedBytes, 0,
                 cachedDecompressedBytes.Length);
             // An unfinished stream means the output filled the buffer or the input ran out; both
@@ -97,6 +97,7 @@ namespace QUABEVIK.Libewfcs
                                                " remaining.  Needs input = " +
                                                inflater.IsNeedingInput);
             }
+            cachedNumCompressedBytes = numCompressedBytes;
         }
 
         [MethodImpl(MethodImplOptions.NoInlining)]

@@ -407,7 +407,11 @@ namespace TORTEZA.E01Reader
                 // stream is reused.
                 InitializeStream();
 
-                // subscribe for events
+                // subscribe for events, once however often Scan is called
+                this.FileSystemReader.eGetBufferEvent -= FileSystemReader_eGetBufferEvent;
+                this.FileSystemReader.eFileFoundEvent -= FileSystemReader_eFileFoundEvent;
+                this.FileSystemReader.eFolderFoundEvent -= FileSystemReader_eFolderFoundEvent;
+                this.FileSystemReader.eUpdatePercent -= FileSystemReader_eUpdatePercent;
                 this.FileSystemReader.eGetBufferEvent += FileSystemReader_eGetBufferEvent;
                 this.FileSystemReader.eFileFoundEvent += FileSystemReader_eFileFoundEvent;
                 this.FileSystemReader.eFolderFoundEvent += FileSystemReader_eFolderFoundEvent;

@@ -102,8 +102,10 @@ namespace TORTEZA.FAT32Reader
 
             public byte Attribute;
 
-            [MarshalAs(UnmanagedType.ByValArray, SizeConst = 2)]
+            [MarshalAs(UnmanagedType.ByValArray, SizeConst = 1)]
             public byte[] Unused1;
+
+            public byte SNFChecksum;
 
             [MarshalAs(UnmanagedType.ByValArray, SizeConst = 12)]
             public byte[] FileNameSecondPart;
@@ -113,8 +115,6 @@ namespace TORTEZA.FAT32Reader
 
             [MarshalAs(UnmanagedType.ByValArray, SizeConst = 4)]
             public byte[] FileNameThirdPart;
-
-            public byte SNFChecksum;
         }
 
         //Normal(SFN) entr structure (32 bytes)

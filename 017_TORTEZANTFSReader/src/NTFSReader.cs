@@ -661,7 +661,7 @@ namespace TORTEZA.NTFSReader
 
                   BytesPerSector = objRecordReader.ReadInt16();
 
-                  SectorsPerCluster = objRecordReader.ReadInt64();
+                  SectorsPerCluster = objRecordReader.ReadByte();
 
                   BytesPerCluster = (int)(BytesPerSector * SectorsPerCluster);
                }

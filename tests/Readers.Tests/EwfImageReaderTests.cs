@@ -76,6 +76,22 @@ namespace Readers.Tests
             reader.Close();
         }
 
+        [Fact]
+        public void DamagedCompressedChunkFailsEachTimeItIsRead()
+        {
+            File.WriteAllBytes(Path.Combine(folder, "raw.img"), new byte[1048576]);
+            string e01 = TestImages.MakeE01(Path.Combine(folder, "raw.img"), "img", "-c deflate:fast");
+            byte[] segment = File.ReadAllBytes(e01);
+            int chunkStart = IndexOf(segment, "sectors") + 76;
+            segment[chunkStart + 10] ^= 0xFF;
+            File.WriteAllBytes(e01, segment);
+
+            EWFImageReader reader = new EWFImageReader(new EWFSegmentFileStreamProvider(), e01);
+            Assert.ThrowsAny<Exception>(() => reader.ReadImageBytes(0, new byte[100], 0, 100));
+            Assert.ThrowsAny<Exception>(() => reader.ReadImageBytes(0, new byte[100], 0, 100));
+            reader.Close();
+        }
+
         [Theory]
         [InlineData("/x/img.E99", "/x/img.EAA")]
         [InlineData("/x/img.ezz", "/x/img.faa")]

@@ -67,6 +67,12 @@ namespace Readers.Tests
             Assert.True(reader.Scan(scanParams));
             Assert.Contains("Mail", folders);
             Assert.Contains(files, name => name.Equals("inbox.pst", StringComparison.OrdinalIgnoreCase));
+
+            // A second scan of the same reader reports each item once more, not twice.
+            List<string> firstFiles = new List<string>(files);
+            files.Clear();
+            Assert.True(reader.Scan(scanParams));
+            Assert.Equal(firstFiles, files);
         }
 
         [Fact]
