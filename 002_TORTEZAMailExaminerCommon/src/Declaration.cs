@@ -730,6 +730,7 @@ using System.Collections;
             }
             catch (Exception exp)
             {
+                return false;
             }
             return true;
         }

@@ -17,8 +17,9 @@ namespace Items.Tests
             {
                 Assert.Equal(xml, new FileProtection().DecryptXMLFile(path));
                 Assert.Null(new FileProtection().DecryptXMLFile(path + ".missing"));
+                Assert.False(new FileProtection().EncryptXMLFile(path + ".missing"));
             }
-            finally { File.Delete(path); }
+            finally { File.Delete(path); File.Delete(path.Replace(".xml", ".xml_Temp.missing")); }
         }
     }
 }

@@ -86,7 +86,10 @@ namespace Widgets.Tests
         public void AttachmentListHasIconNameAndSizeInKB()
         {
             SysMailPreviewTabControl.AttachmentIconPathXML = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "XML", "AttachmentCategory.xml");
-            SysDataGridView grid = (SysDataGridView)new AttachmentViewPresenter().InitViewDetails(MakeMail());
+            // An entry that fails before its row is added leaves the later rows whole.
+            Mail mail = MakeMail();
+            mail.Attachments.Insert(0, null);
+            SysDataGridView grid = (SysDataGridView)new AttachmentViewPresenter().InitViewDetails(mail);
 
             Assert.Equal(2, grid.Rows.Count);
             Assert.Equal("notes.txt", grid.Rows[0].Cells["ATTACHMENT_NAME"].Value);
@@ -114,6 +117,16 @@ namespace Widgets.Tests
             {
                 Directory.Delete(folder, true);
             }
+        }
+
+        [Fact]
+        public void OfficeHostIsDisposedWhenTheNextAttachmentIsLoaded()
+        {
+            SysFramework.Widgets.BriroNex.TabPages.View.NormalAttachmentView view = new SysFramework.Widgets.BriroNex.TabPages.View.NormalAttachmentView();
+            view.LoadViewDetails(new PreviewAttachmentsDetails { FilePath = "/tmp/report.docx", IsOfficeFile = true });
+            Control host = Field<Control>(view, "m_axFramerOfficePreview");
+            view.LoadViewDetails(new PreviewAttachmentsDetails { FilePath = "" });
+            Assert.True(host.IsDisposed);
         }
 
         static T Field<T>(object owner, string name)

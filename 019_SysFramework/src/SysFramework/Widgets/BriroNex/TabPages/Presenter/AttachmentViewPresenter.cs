@@ -182,23 +182,22 @@ namespace SysFramework.Widgets.BriroNex.TabPages.Presenter
                                 objIconBlob = GetCategoryIconImage(m_objExtWithCategory[strExtension.ToLower()]);
                             }
 
-                            sysDGV.Rows.Add();
+                            // The new row is addressed by the index Add returns, so an attachment
+                            // that failed before its row was added shifts no later row.
+                            int intRowIndex = sysDGV.Rows.Add();
 
-                            // Rows are addressed by the loop counter, which assumes the grid
-                            // starts empty and exactly one row is added per attachment before this
-                            // point.
-                            sysDGV.Rows[counter].Cells[MessageClass.constants.AttachmentsDTCols.SELECT_ALL].Value = false;
-                            sysDGV.Rows[counter].Cells[MessageClass.constants.AttachmentsDTCols.ATTACHMENT_ICON].Value = objIconBlob;
-                            sysDGV.Rows[counter].Cells[MessageClass.constants.AttachmentsDTCols.ATTACHMENT_NAME].Value = strName;
-                            sysDGV.Rows[counter].Cells[MessageClass.constants.AttachmentsDTCols.MAIL_SUBJECT].Value = strSubject;
-                            sysDGV.Rows[counter].Cells[MessageClass.constants.AttachmentsDTCols.EXTENSION].Value = strExtension;
-                            sysDGV.Rows[counter].Cells[MessageClass.constants.AttachmentsDTCols.SOURCE_FILE_NAME].Value = "";
+                            sysDGV.Rows[intRowIndex].Cells[MessageClass.constants.AttachmentsDTCols.SELECT_ALL].Value = false;
+                            sysDGV.Rows[intRowIndex].Cells[MessageClass.constants.AttachmentsDTCols.ATTACHMENT_ICON].Value = objIconBlob;
+                            sysDGV.Rows[intRowIndex].Cells[MessageClass.constants.AttachmentsDTCols.ATTACHMENT_NAME].Value = strName;
+                            sysDGV.Rows[intRowIndex].Cells[MessageClass.constants.AttachmentsDTCols.MAIL_SUBJECT].Value = strSubject;
+                            sysDGV.Rows[intRowIndex].Cells[MessageClass.constants.AttachmentsDTCols.EXTENSION].Value = strExtension;
+                            sysDGV.Rows[intRowIndex].Cells[MessageClass.constants.AttachmentsDTCols.SOURCE_FILE_NAME].Value = "";
                             // Integer division truncates and anything under 1 KB is shown as 1.
                             // For example, 500 bytes gives 0, shown as 1; 3000 bytes gives 2, not
                             // 2.93.
-                            sysDGV.Rows[counter].Cells[MessageClass.constants.AttachmentsDTCols.ATTACHMENT_SIZE].Value = (intSize / 1024) == 0 ? 1 : intSize / 1024; // In KB
-                            sysDGV.Rows[counter].Cells[MessageClass.constants.AttachmentsDTCols.Mail_ID_CLASS_OBJECT].Value = attachment.Attachment_ID.m_objItemID;
-                            sysDGV.Rows[counter].Cells[MessageClass.constants.AttachmentsDTCols.ATTACHMENT_ID_CLASS_OBJECT].Value = attachment.Attachment_ID;
+                            sysDGV.Rows[intRowIndex].Cells[MessageClass.constants.AttachmentsDTCols.ATTACHMENT_SIZE].Value = (intSize / 1024) == 0 ? 1 : intSize / 1024; // In KB
+                            sysDGV.Rows[intRowIndex].Cells[MessageClass.constants.AttachmentsDTCols.Mail_ID_CLASS_OBJECT].Value = attachment.Attachment_ID.m_objItemID;
+                            sysDGV.Rows[intRowIndex].Cells[MessageClass.constants.AttachmentsDTCols.ATTACHMENT_ID_CLASS_OBJECT].Value = attachment.Attachment_ID;
 
                             // Per-attachment failures are caught below, so one bad attachment does
                             // not stop the remaining rows.

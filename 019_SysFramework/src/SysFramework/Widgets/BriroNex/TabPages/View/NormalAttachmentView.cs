@@ -397,15 +397,15 @@ namespace SysFramework.Widgets.BriroNex.TabPages.View
         {
             try
             {
-                // Only the Controls entry and the reference are dropped here. The office branch
-                // runs this before building a new host, so only one host sits in Controls at a
-                // time.
+                // The host is taken out of Controls and disposed. The office branch runs this
+                // before building a new host, so only one host sits in Controls at a time.
                 if (m_axFramerOfficePreview != null)
                 {
                     if (this.Controls.Contains(m_axFramerOfficePreview))
                     {
                         this.Controls.Remove(m_axFramerOfficePreview);
                     }
+                    m_axFramerOfficePreview.Dispose();
                     m_axFramerOfficePreview = null;
                 }
             }
