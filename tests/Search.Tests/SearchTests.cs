@@ -145,6 +145,12 @@ namespace Search.Tests
             for (int i = 0; i < 100 && !l_objEvents.Contains("completed"); i++)
                 Application.DoEvents();
             Assert.Equal(new[] { "first store", "second store", "completed" }, l_objEvents);
+
+            // With instant search off on the default store nothing is searched, and the search still completes.
+            m_objSession.DefaultStore.IsInstantSearchEnabled = false;
+            l_objEvents.Clear();
+            l_objManager.StartSearch(l_objQuery, new Dictionary<string, string> { { "reader-1", l_strFirst }, { "reader-2", l_strSecond } });
+            Assert.Equal(new[] { "completed" }, l_objEvents);
         }
 
         [Fact]
