@@ -872,12 +872,14 @@ namespace TORTEZA.FAT32Reader
                     return blIsValid;
                 }
 
-                if ((btReadBuffer[11] != 0x01) &&//read only flag
-                    (btReadBuffer[11] != 0x02) &&//hidden file
-                    (btReadBuffer[11] != 0x04) &&//system file
+                // Read only, hidden, system, directory and archive combine (hidden plus archive is
+                // 0x22); the other values stand alone.
+                if (((btReadBuffer[11] & 0x01) != 0x01) &&//read only flag
+                    ((btReadBuffer[11] & 0x02) != 0x02) &&//hidden file
+                    ((btReadBuffer[11] & 0x04) != 0x04) &&//system file
                     (btReadBuffer[11] != 0x08) &&//Volume Label
-                    (btReadBuffer[11] != 0x10) &&//Directory
-                    (btReadBuffer[11] != 0x20) &&//Archive
+                    ((btReadBuffer[11] & 0x10) != 0x10) &&//Directory
+                    ((btReadBuffer[11] & 0x20) != 0x20) &&//Archive
                     (btReadBuffer[11] != 0x40) &&//Device Entry
                     (btReadBuffer[11] != 0x80) &&//Normal
                     (btReadBuffer[11] != 0x0F))//long file name entry

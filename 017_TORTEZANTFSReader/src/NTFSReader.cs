@@ -21,6 +21,8 @@ namespace TORTEZA.NTFSReader
 
       private int m_intNoOfMFTEntries;
       private uint m_intMFTStartOffset;
+      // $MFT itself: its runs tell where each MFT record lies.
+      private SysFile m_objMFTFile;
 
       //defines the logging framework to use
       internal static ILog LogFile;
@@ -164,7 +166,7 @@ namespace TORTEZA.NTFSReader
             byte[] rBuffer = null;
             uint currentFileOffset = 0;
 
-            uint mftRecordOffset = 0;
+            long mftRecordOffset = 0;
             try
             {
                 if (eGetBufferEvent != null)
@@ -202,7 +204,7 @@ namespace TORTEZA.NTFSReader
                         //MFT Size / 1024.
                         for (int cnt = 1; cnt < TotalMFTEntries; cnt++)
                         {
-                            mftRecordOffset += 1024;
+                            mftRecordOffset = GetMFTRecordOffset(cnt);
 
                             eGetBufferEvent(out rBuffer, mftRecordOffset, 1024);
                             UpdateSequenceBytes(ref rBuffer);
@@ -281,6 +283,26 @@ namespace TORTEZA.NTFSReader
                 folderObjs = SubFolderAndObjsList.ToArray();
             }
             return folderObjs;
+        }
+
+        /// <summary>
+        /// Byte offset of MFT record p_lngRecord, found along the runs of $MFT's data, which need
+        /// not lie one after another.
+        /// </summary>
+        private long GetMFTRecordOffset(long p_lngRecord)
+        {
+            long lngOffset = p_lngRecord * 1024;
+
+            if (m_objMFTFile != null)
+            {
+                for (int intRun = 0; intRun < m_objMFTFile.Offsets.Count; intRun++)
+                {
+                    if (lngOffset < m_objMFTFile.Sizes[intRun])
+                        return m_objMFTFile.Offsets[intRun] + lngOffset;
+                    lngOffset -= m_objMFTFile.Sizes[intRun];
+                }
+            }
+            return MFTStartOffset + p_lngRecord * 1024;
         }
 
         /// <summary>
@@ -1092,7 +1114,8 @@ namespace TORTEZA.NTFSReader
                   {
                      // The $MFT record's size on disk divided by 1024 gives the record count; for
                      // example 262144 bytes gives 256 records, which NormalScan then walks.
-                     TotalMFTEntries = (int)tmpSysFile.SizeOnDisk / 1024;
+                     TotalMFTEntries = (int)(tmpSysFile.SizeOnDisk / 1024);
+                     m_objMFTFile = tmpSysFile;
                   }
 
                   //once the file name and the run is found out we will search for the parent.
@@ -1174,9 +1197,9 @@ namespace TORTEZA.NTFSReader
                   p_objReader.BaseStream.Seek(22, SeekOrigin.Begin);
                   fileFlags = p_objReader.ReadInt16();
 
-                  // For folders the test is against 0x03, so either the in-use or the directory
-                  // bit counts as not deleted.
-                  if (Convert.ToBoolean(fileFlags & 0x03))
+                  // As for files, only the in-use bit counts; a deleted folder keeps its directory
+                  // bit.
+                  if (Convert.ToBoolean(fileFlags & 0x01))
                      tmpSysFolder.Deleted = false;
                   else
                      tmpSysFolder.Deleted = true;
@@ -1302,19 +1325,18 @@ namespace TORTEZA.NTFSReader
                if (FolderToSubObjectsMap == null)
                   FolderToSubObjectsMap = new Dictionary<long, List<object>>();
 
-               // A folder creates its parent's list only when there is none; a folder whose parent
-               // already has a list is not added to it.
+               // A folder creates its parent's list when there is none and is added to it.
                if (!FolderToSubObjectsMap.ContainsKey(tmpFolderObj.ParentFolderID))
                {
-                  fileFolderObjList.Add(tmpFolderObj);
                   FolderToSubObjectsMap.Add(tmpFolderObj.ParentFolderID, fileFolderObjList);
                }
+               FolderToSubObjectsMap[tmpFolderObj.ParentFolderID].Add(tmpFolderObj);
 
                if (!FolderToSubObjectsMap.ContainsKey(tmpFolderObj.FolderID.FolderNodeNumber))
                {
-                  // The folder's own node number maps to that same list object, so files added
-                  // under this folder share a list with its parent entry.
-                  FolderToSubObjectsMap.Add(tmpFolderObj.FolderID.FolderNodeNumber, fileFolderObjList);
+                  // The folder's own node number gets a list of its own for the files and folders
+                  // under it.
+                  FolderToSubObjectsMap.Add(tmpFolderObj.FolderID.FolderNodeNumber, new List<object>());
                }
             }
             else
@@ -1521,7 +1543,7 @@ namespace TORTEZA.NTFSReader
 
         private bool GetParentName(int p_intParentID, ref string p_strName, HashSet<int> p_objVisitedFolders)
         {
-            uint parentOffset = 0;
+            long parentOffset = 0;
             int bytesread = 0;
             byte[] buff = null;
             bool bStatus = false;
@@ -1539,10 +1561,9 @@ namespace TORTEZA.NTFSReader
             {
                 if (p_intParentID != 0)
                 {
-                   // The record offset is the node number times 1024 plus the MFT start, computed
-                   // in uint; for example node 5 with the MFT at 3221225472 gives 3221230592. Node
-                   // 0 is read at the MFT start itself.
-                   parentOffset = (uint)((p_intParentID * 1024) + MFTStartOffset);
+                   // The record is found along the runs of $MFT; node 0 is read at the MFT start
+                   // itself.
+                   parentOffset = GetMFTRecordOffset(p_intParentID);
                 }
                 else
                     parentOffset = MFTStartOffset;

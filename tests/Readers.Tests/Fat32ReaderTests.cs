@@ -80,6 +80,8 @@ namespace Readers.Tests
                 stream.Write(BitConverter.GetBytes(2), 0, 4);
             }
             TestImages.Run(folder, "mcopy", "-i fat32.img pst ::/inbox.pst");
+            // inbox.pst, which takes the root's first entry (the deleted hole's), is hidden: hidden plus archive.
+            TestImages.Run(folder, "mattrib", "-i fat32.img +h ::/inbox.pst");
 
             IFileSystemReader reader = TestImages.Open(image);
             SysFile pst = TestImages.Scan(reader).OfType<SysFile>().Single(f => f.Name == "INBOX.PST");
