@@ -75,11 +75,12 @@ namespace MainWindow.Tests
             string strFolder = TestImages.NewFolder();
             File.WriteAllText(System.IO.Path.Combine(strFolder, "note.txt"), "hello text file\n");
             File.WriteAllBytes(System.IO.Path.Combine(strFolder, "mail.pst"), new byte[3000]);
+            File.WriteAllBytes(System.IO.Path.Combine(strFolder, "pic.png"), new byte[20000]);
             using (FileStream objStream = File.Create(System.IO.Path.Combine(strFolder, "fat.img"))) objStream.SetLength(40 * 1024 * 1024);
             TestImages.Run(strFolder, "mkfs.vfat", "-F 32 -S 512 -s 1 fat.img");
             TestImages.Run(strFolder, "mmd", "-i fat.img ::/docs");
             TestImages.Run(strFolder, "mcopy", "-i fat.img note.txt ::/docs/note.txt");
-            TestImages.Run(strFolder, "mcopy", "-i fat.img mail.pst ::/docs/pic.png");
+            TestImages.Run(strFolder, "mcopy", "-i fat.img pic.png ::/docs/pic.png");
             TestImages.Run(strFolder, "mcopy", "-i fat.img note.txt ::/docs/gone.txt");
             TestImages.Run(strFolder, "mdel", "-i fat.img ::/docs/gone.txt");
             TestImages.Run(strFolder, "mcopy", "-i fat.img mail.pst ::/mail.pst");

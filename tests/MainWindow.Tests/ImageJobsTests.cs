@@ -197,6 +197,17 @@ namespace MainWindow.Tests
                 ClickNode(objTree, "DOCS");
                 ClickRow(objExplore, "NOTE.TXT");
                 Assert.Equal("hello text file\n", File.ReadAllText(Path.Combine(s_strBin, "Previews", "NOTE.TXT")));
+                // A save over an older, longer file of that name replaces it; a save whose write fails (a full
+                // disk) gives no path.
+                FileSystemUIComponentPresenter objPresenter = (FileSystemUIComponentPresenter)typeof(FileSystemUIComponent)
+                    .GetField("objFSUICompPresenter", BindingFlags.NonPublic | BindingFlags.Static).GetValue(null);
+                TORTEZA.FileSystemItems.FileID objPic = new TORTEZA.FileSystemItems.FileID();
+                objPic.FileNodeNumber = Convert.ToInt64(Grid(objExplore).Rows.Cast<DataGridViewRow>().First(r => (string)r.Cells["Name"].Value == "PIC.PNG").Cells["File_ID"].Value);
+                string strFolder = Path.GetDirectoryName(m_strPath);
+                File.WriteAllBytes(Path.Combine(strFolder, "PIC.PNG"), new byte[30000]);
+                Assert.Equal(Path.Combine(strFolder, "PIC.PNG"), objPresenter.ExtractFileForPreview(strFolder, "PIC.PNG", objPic, Field<string>(objForm, "ReaderID")));
+                Assert.Equal(20000, new FileInfo(Path.Combine(strFolder, "PIC.PNG")).Length);
+                Assert.Null(objPresenter.ExtractFileForPreview("/dev", "full", objPic, Field<string>(objForm, "ReaderID")));
                 ClickNode(objTree, "Partition0");
                 ClickRow(objExplore, "MAIL.PST");
                 Control objMailView = Field<Control>(objExplore, "m_objFileDataView");

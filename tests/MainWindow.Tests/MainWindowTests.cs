@@ -50,6 +50,15 @@ namespace MainWindow.Tests
         }
 
         [Fact]
+        public void NodeCollectionAtFollowsTheIndexOnItsLevel()
+        {
+            SysFramework.Tools.SysTreeView.SysTreeView objTree = new SysFramework.Tools.SysTreeView.SysTreeView();
+            objTree.Nodes.Add("a");
+            objTree.Nodes.Add("b").Nodes.Add("c");
+            Assert.Equal("c", new Helper().GetNodeCollectionAt(0, 1, ref objTree)[0].Text);
+        }
+
+        [Fact]
         public void ClickOnSearchPanelSwapsTheTrees()
         {
             WithMainWindow(objForm =>

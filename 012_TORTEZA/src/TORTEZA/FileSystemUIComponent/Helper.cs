@@ -868,9 +868,8 @@ namespace TORTEZA.FileSystemUIComponent
         }
 
         /// <summary>
-        /// Each pass resets nIndex to 0, so only the first child at each level is followed. The
-        /// loop ends at the first node whose level is p_iNodeLevel when p_iNodeIndex is 0, or at a
-        /// node with no children.
+        /// Follows the first child at each level down to p_iNodeLevel and returns the child nodes
+        /// of the node at p_iNodeIndex on that level; a node with no children ends the search.
         /// </summary>
         internal TreeNodeCollection GetNodeCollectionAt(int p_iNodeLevel,int p_iNodeIndex, ref SysTreeView p_sysTreeView)
         {
@@ -880,9 +879,9 @@ namespace TORTEZA.FileSystemUIComponent
                 for (int nIndex = 0; nIndex < subNodes.Count; nIndex = 0)
                 {
                     TreeNode treeNode = subNodes[nIndex];
-                    if (treeNode.Level == p_iNodeLevel && nIndex == p_iNodeIndex)
+                    if (treeNode.Level == p_iNodeLevel)
                     {
-                        subNodes = treeNode.Nodes;
+                        subNodes = subNodes[p_iNodeIndex].Nodes;
                         break;
                     }
                     else

@@ -302,7 +302,7 @@ namespace TORTEZA.FileSystemUIComponent
             FileStream objFileStream = null;
             byte[] bytBuffer = null;
             int newReadCount = 0;
-            int size = 0;
+            long size = 0;
             FileID[] objFileIDs = null;
             SysFile[] objFile = null;
             SysFile objFileToRead = null;
@@ -335,16 +335,15 @@ namespace TORTEZA.FileSystemUIComponent
                 // Reads in chunks of 512000 bytes. The last chunk shrinks to the remainder: for
                 // ActualSize 1200000 the reads are 512000, 512000 and 176000.
                 intChunkSize = 512000;
-                // FileMode.Append extends an existing file of the same name instead of replacing
-                // it.
-                objFileStream = new FileStream(p_strFolderPath + Path.DirectorySeparatorChar + p_strFileName, FileMode.Append, FileAccess.Write);
+                // An existing file of the same name is replaced.
+                objFileStream = new FileStream(p_strFolderPath + Path.DirectorySeparatorChar + p_strFileName, FileMode.Create, FileAccess.Write);
                 while (size < objFileToRead.ActualSize)
                 {
                     try
                     {
                         if (objFileToRead.ActualSize - size < intChunkSize)
                         {
-                            intChunkSize = (int)objFileToRead.ActualSize - size;
+                            intChunkSize = (int)(objFileToRead.ActualSize - size);
                         }
                         newReadCount = objReader.Read(p_objFileID, out bytBuffer, size, intChunkSize);
                         // Writes bytBuffer.Length bytes, so the reader must return a buffer
@@ -356,15 +355,14 @@ namespace TORTEZA.FileSystemUIComponent
                     }
                     catch
                     {
-                        // Any read or write error ends the loop quietly. The partial file is kept
-                        // and its path is still returned.
-                        break;
+                        // A read or write error ends the save: the partial file is closed, the
+                        // error is logged below and no path is returned.
+                        objFileStream.Close();
+                        throw;
                     }
                 }
                 objFileStream.Close();
                 objFileStream = null;
-                // Returned path only means the loop ended, not that all ActualSize bytes were
-                // written.
                 strFilePath = p_strFolderPath + Path.DirectorySeparatorChar + p_strFileName;
             }
             catch (Exception ex)
@@ -829,7 +827,7 @@ namespace TORTEZA.FileSystemUIComponent
                 objFileIDs[0]=p_objFileID;
                 objFile=m_StorageReader.GetFiles(objFileIDs);
                 objFileToRead = objFile[0];
-                objFileStream = new FileStream(p_strPath, FileMode.Append, FileAccess.Write);
+                objFileStream = new FileStream(p_strPath, FileMode.Create, FileAccess.Write);
                 // Chunks of 524288 bytes. For ActualSize 1200000 the reads are 524288, 524288 and
                 // 151424.
                 intSize = 524288;
