@@ -40,10 +40,9 @@ namespace TORTEZA.PrinoVex.Recovery.SysFileFinder.FileFinderEngine
         public enum MachineType {Local, Network};
         internal static ILog m_objLogFile;
         /// <summary>
-        /// The flag is a plain bool with no volatile or locking. It is meant to be set by
-        /// StopSearch on another thread while a search runs.
+        /// Volatile, as StopSearch sets it on another thread while a search runs.
         /// </summary>
-        private bool m_blStopFlag;
+        private volatile bool m_blStopFlag;
 
         static FileFinder()
         {
@@ -73,6 +72,8 @@ namespace TORTEZA.PrinoVex.Recovery.SysFileFinder.FileFinderEngine
         public DataTable Search(MachineType p_strMachineType, string p_strMachineName, string p_strUserName, string p_strPassword, string p_strExtension, ArrayList p_LstDriveLst)
         {
             DataTable l_dtTblFilInfo = null;
+            // A stop that came after the last operation ended does not cancel this one.
+            m_blStopFlag = false;
 
             try
             {
@@ -96,9 +97,8 @@ namespace TORTEZA.PrinoVex.Recovery.SysFileFinder.FileFinderEngine
                 if (p_LstDriveLst == null || p_LstDriveLst.Count == 0)
                     throw new FileFinderException("SysFileFinder.FileFinderEngine.FileFinder.Search() has some invalid arguments. Drive list is either null or empty");
 
-                // A stop requested before the search starts is consumed here. The flag is reset so
-                // that the next Search call runs normally, and this call returns null instead of a
-                // table.
+                // A stop requested while the arguments were checked is consumed here, and this
+                // call returns null instead of a table.
                 if (m_blStopFlag)
                 {
                     // Every stop check in this class resets the flag when it acts on it. One
@@ -265,6 +265,7 @@ namespace TORTEZA.PrinoVex.Recovery.SysFileFinder.FileFinderEngine
             ConnectionOptions l_objConOpt = null;
             ObjectQuery l_objQuery = null;
             String l_strDomain = string.Empty;
+            m_blStopFlag = false;
             try
             {
                 if(m_blStopFlag)
@@ -422,8 +423,8 @@ namespace TORTEZA.PrinoVex.Recovery.SysFileFinder.FileFinderEngine
             try
             {
                 // This only sets a flag. The running operation notices it at its next check and
-                // resets it. If no operation is running, the flag cancels the next Search or
-                // drive-list call instead.
+                // resets it. If no operation is running, the next Search or drive-list call clears
+                // it.
                 m_blStopFlag = true;
             }
             catch (Exception objExp)

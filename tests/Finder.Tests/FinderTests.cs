@@ -65,6 +65,9 @@ namespace Finder.Tests
             Assert.Equal(1, l_iEvents);
             m_objFinder.FileFound -= l_objStop;
             Assert.Equal(2, SearchPst().Rows.Count);
+            // A stop after the search has ended does not cancel the next one.
+            m_objFinder.StopSearch();
+            Assert.Equal(2, SearchPst().Rows.Count);
         }
 
         [Theory]
